@@ -1,0 +1,55 @@
+Partial Class Main
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents dgvConstraints As System.Windows.Forms.DataGridView
+    Friend WithEvents tpgDataFiles As System.Windows.Forms.TabPage
+    Friend WithEvents gbxOutputFiles As System.Windows.Forms.GroupBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents optExcelWorkbook As System.Windows.Forms.RadioButton
+    Friend WithEvents optCommaDelimited As System.Windows.Forms.RadioButton
+    Friend WithEvents optTabDelimited As System.Windows.Forms.RadioButton
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents btnBrowseOutput As System.Windows.Forms.Button
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txtOutputFolder As System.Windows.Forms.TextBox
+    Friend WithEvents gbxInputFiles As System.Windows.Forms.GroupBox
+    Friend WithEvents btnApplyMV As System.Windows.Forms.Button
+    Friend WithEvents optReplaceMVPoints As System.Windows.Forms.RadioButton
+    Friend WithEvents optExcludeMVSamples As System.Windows.Forms.RadioButton
+    Friend WithEvents optEndTime As System.Windows.Forms.RadioButton
+    Friend WithEvents optBeginTime As System.Windows.Forms.RadioButton
+    Friend WithEvents lblDateTimeConvention As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txtMissingValue As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents btnBrowseConc As System.Windows.Forms.Button
+    Friend WithEvents btnBrowseUnc As System.Windows.Forms.Button
+    Friend WithEvents lblUnc As System.Windows.Forms.Label
+    Friend WithEvents txtUncData As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents txtConcData As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents btnExit As System.Windows.Forms.Button
+    Friend WithEvents gbxProgramConfig As System.Windows.Forms.GroupBox
+    Friend WithEvents btnLoadConfig As System.Windows.Forms.Button
+    Friend WithEvents btnBrowseConfig As System.Windows.Forms.Button
+    Friend WithEvents txtConfigFile As System.Windows.Forms.TextBox
+    Friend WithEvents btnSaveConfig As System.Windows.Forms.Button
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents StackedGraphsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tcModelExecution As System.Windows.Forms.TabControl
+    Friend WithEvents tpgBaseModelRuns As System.Windows.Forms.TabPage
+    Friend WithEvents tpgBaseModelResults As System.Windows.Forms.TabPage
+    Friend WithEvents tpgBaseModelBootstrapResults As System.Windows.Forms.TabPage
+    Friend WithEvents tcBaseModelResults As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage7 As System.Windows.Forms.TabPage
+    Friend WithEvents tcBootstrapResults As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage8 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage9 As System.Windows.Forms.TabPage
+    Friend WithEvents tcRotationalTools As System.Windows.Forms.TabControl
+    Friend WithEvents tpgFpeakRotation As System.Windows.Forms.TabPage
+    Friend WithEvents tpgGControls As System.Windows.Forms.TabPage
+End Class
