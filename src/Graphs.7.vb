@@ -31,6 +31,7 @@ Partial Module Graphs
         Dim xBarCenter, xTextCenter As Single
         Dim baseFV(,) As Double
         Dim currFV() As Double
+        Dim minValue, maxValue, minValueSum, maxValueSum As Double
 
         ' The plot area must have positive width. For example, a bmWidth of 120 puts both side
         ' margins at 60, so nothing is drawn.

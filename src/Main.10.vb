@@ -235,7 +235,7 @@ Partial Public Class Main
     ''' The status-strip labels are shared by all tabs. Each tab's Paint handler shows or hides
     ''' them, and tabs with no status notes hide all six.
     ''' </summary>
-    Private Sub tpgResidualAnalysis_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgResidualAnalysis_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgResidualAnalysis.Paint
 
         currentSubTab = tpgResidualAnalysis.Name
 
@@ -321,7 +321,7 @@ Partial Public Class Main
 #End Region
 
 #Region "Concentration Scatter Plot Tab: Click Handlers"
-    Private Sub tpgConcentrationScatterPlot_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgConcentrationScatterPlot_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgConcentrationScatterPlot.Paint
 
         currentSubTab = tpgConcentrationScatterPlot.Name
 
@@ -340,7 +340,7 @@ Partial Public Class Main
 #End Region
 
 #Region "Species Time Series Tab: Events, Methods and Functions"
-    Private Sub tpgConcentrationTimeSeries_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgConcentrationTimeSeries_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgConcentrationTimeSeries.Paint
 
         Dim numSamples As Integer
 
@@ -417,7 +417,7 @@ Partial Public Class Main
 #End Region
 
 #Region "Data Exceptions Tab: Events, Methods and Functions"
-    Private Sub tpgDataExceptions_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgDataExceptions_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgDataExceptions.Paint
 
         currentSubTab = tpgDataExceptions.Name
 
@@ -496,7 +496,7 @@ Partial Public Class Main
 
 #Region "Observed vs. Predicted Tab: Events, Methods and Functions"
 
-    Private Sub tpgObservedPredictedSP_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgObservedPredictedSP_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgObservedPredictedSP.Paint
 
         currentSubTab = tpgObservedPredictedSP.Name
 
@@ -506,7 +506,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub tpgObservedPredictedTS_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgObservedPredictedTS_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgObservedPredictedTS.Paint
 
         currentSubTab = tpgObservedPredictedTS.Name
 
@@ -525,7 +525,7 @@ Partial Public Class Main
 #End Region
 
 #Region "Factor Profiles and Contributions Tab: Click Handlers"
-    Private Sub tpgProfilesContributions_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgProfilesContributions_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgProfilesContributions.Paint
 
         currentSubTab = tpgProfilesContributions.Name
 
@@ -547,7 +547,7 @@ Partial Public Class Main
 #End Region
 
 #Region "Aggregate Contributions Tab: Click Handlers and Functions"
-    Private Sub tpgAggregateContributions_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgAggregateContributions_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgAggregateContributions.Paint
 
         currentSubTab = tpgAggregateContributions.Name
 
@@ -565,7 +565,7 @@ Partial Public Class Main
 #End Region
 
 #Region "G-Space Tab"
-    Private Sub tpgGSpacePlot_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgGSpacePlot_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgGSpacePlot.Paint
 
         currentSubTab = tpgGSpacePlot.Name
 
@@ -584,7 +584,7 @@ Partial Public Class Main
 #End Region
 
 #Region "Factor Pie Chart Tab"
-    Private Sub tpgFactorPieChart_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgFactorPieChart_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgFactorContributions.Paint
 
         currentSubTab = tpgFactorContributions.Name
 
@@ -604,7 +604,7 @@ Partial Public Class Main
 #End Region
 
 #Region "Diagnostics Tab: Events, Methods and Functions"
-    Private Sub tpgDiagnostics_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgDiagnostics_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgDiagnostics.Paint
         currentSubTab = tpgDiagnostics.Name
 
         CheckStatus()
@@ -620,7 +620,7 @@ Partial Public Class Main
 #End Region
 
 #Region "Bootstrap Tab: Sub Tab"
-    Private Sub tpgBoxPlots_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgBoxPlots_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgBaseBootstrapBoxPlots.Paint
 
         Dim sample As Integer
 
@@ -654,7 +654,7 @@ Partial Public Class Main
 #End Region
 
 #Region "Bootstrap Tab: Summary Sub Tab"
-    Private Sub tpgSummary_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgSummary_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgBaseBootstrapSummary.Paint
 
         currentSubTab = tpgBaseBootstrapSummary.Name
 
@@ -707,7 +707,7 @@ Partial Public Class Main
 #End Region
 
 #Region "Fpeak Profiles/Contributions Tab"
-    Private Sub tpgFpeakProfilesContribs_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgFpeakProfilesContribs_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgFpeakProfilesContribs.Paint
 
         currentSubTab = tpgFpeakProfilesContribs.Name
 
@@ -727,7 +727,7 @@ Partial Public Class Main
 #End Region
 
 #Region "Fpeak G-Space Tab"
-    Private Sub tpgFpeakGSpace_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+    Private Sub tpgFpeakGSpace_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgFpeakGSpace.Paint
 
         currentSubTab = tpgFpeakGSpace.Name
 

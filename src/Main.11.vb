@@ -98,7 +98,7 @@ Partial Public Class Main
     Private Sub tpgHelp_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles tpgHelp.Enter
     End Sub
 
-    Private Sub tpgConcentrationUncertainty_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tpgConcentrationUncertainty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles tpgConcentrationUncertainty.Enter
         currentSubTab = Me.tpgConcentrationUncertainty.Name
         CheckStatus()
         UpdateCUScatterPlot(currentSpecies)
@@ -285,7 +285,7 @@ Partial Public Class Main
     End Sub
 #End Region
 
-    Private Sub tpgFpeakDiag_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tpgFpeakDiag_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles tpgFpeakDiag.Enter
         currentSubTab = Me.tpgFpeakDiag.Name
         CheckStatus()
         Me.tssl1.Visible = False
@@ -397,7 +397,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub tsmiPullToX_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsmiPullToX_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiPullToX.Click
 
         If selectedPointIndex.Count = 0 OrElse Me.lstGSSPYAxis.SelectedIndex = -1 Then
             Exit Sub
@@ -478,7 +478,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub pbxFactorContributions_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxFactorContributions_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxFactorContributions.MouseUp
         mouseIsDown = False
         ' Release any cursor confinement that was set when the button went down.
         Cursor.Clip = Nothing

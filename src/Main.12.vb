@@ -9,7 +9,7 @@ Partial Public Class Main
     ''' hidden after CheckStatus, so this page shows no status labels whatever CheckStatus leaves
     ''' visible.
     ''' </summary>
-    Private Sub tpgConstrainedBSDISPSummary_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub tpgConstrainedBSDISPSummary_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles tpgConstrainedBSDISPSummary.Paint
         currentSubTab = tpgConstrainedBSDISPSummary.Name
         CheckStatus()
         tssl1.Visible = False
@@ -21,7 +21,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub tpgConstrainedDISPSummary_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub tpgConstrainedDISPSummary_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles tpgConstrainedDISPSummary.Paint
         currentSubTab = tpgConstrainedDISPSummary.Name
         CheckStatus()
         tssl1.Visible = False
@@ -70,7 +70,7 @@ Partial Public Class Main
         tssl6.Visible = False
     End Sub
 
-    Private Sub tpgInputData_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub tpgInputData_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles tpgInputData.Paint
         currentSubTab = tpgInputData.Name
         CheckStatus()
         tssl1.Visible = False
@@ -81,7 +81,7 @@ Partial Public Class Main
         tssl6.Visible = False
     End Sub
 
-    Private Sub tpgModelExecution_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub tpgModelExecution_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles tpgModelExecution.Paint
         currentSubTab = tpgModelExecution.Name
         CheckStatus()
         tssl1.Visible = False
@@ -115,7 +115,7 @@ Partial Public Class Main
     End Sub
 
 
-    Private Sub tpgConstrainedEESummary_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub tpgConstrainedEESummary_Paint(sender As Object, e As PaintEventArgs) Handles tpgConstrainedEESummary.Paint
         currentSubTab = tpgConstrainedEESummary.Name
         CheckStatus()
         tssl1.Visible = False
@@ -130,13 +130,13 @@ Partial Public Class Main
     ''' <summary>
     ''' Only a right click is recorded. lastRightClick names the graph that was clicked.
     ''' </summary>
-    Private Sub pbxCEESConcentration_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub pbxCEESConcentration_MouseDown(sender As Object, e As MouseEventArgs) Handles pbxCEESConcentration.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             lastRightClick = "CEESConcentration_Factor"
         End If
     End Sub
 
-    Private Sub pbxCEESRatio_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub pbxCEESRatio_MouseDown(sender As Object, e As MouseEventArgs) Handles pbxCEESRatio.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             lastRightClick = "CEESRatio_Factor"
         End If
@@ -145,13 +145,13 @@ Partial Public Class Main
     ''' <summary>
     ''' A resize redraws only once constrained results exist and a factor has been chosen.
     ''' </summary>
-    Private Sub pbxCEESConcentration_ClientSizeChanged(sender As Object, e As EventArgs)
+    Private Sub pbxCEESConcentration_ClientSizeChanged(sender As Object, e As EventArgs) Handles pbxCEESConcentration.ClientSizeChanged
         If haveConstrainedBootResults = True OrElse haveConstrainedBSDISPResults = True OrElse haveConstrainedDISPResults = True Then
             If currentFactor > 0 Then UpdateCEESConcentrationGraph(currentFactor, False, Nothing)
         End If
     End Sub
 
-    Private Sub pbxCEESRatio_ClientSizeChanged(sender As Object, e As EventArgs)
+    Private Sub pbxCEESRatio_ClientSizeChanged(sender As Object, e As EventArgs) Handles pbxCEESRatio.ClientSizeChanged
         Dim maxIR As Single
 
         ' IIf evaluates both branches, so Val runs even on text that is not numeric. The limit is
@@ -163,7 +163,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub tscbCEESFactors_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub tscbCEESFactors_SelectedIndexChanged(sender As Object, e As EventArgs) Handles tscbCEESFactors.SelectedIndexChanged
         Dim maxEESIR As Single
         Dim maxCIRR As Single
 
@@ -216,7 +216,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub tttbIRMax_TextChanged(sender As Object, e As EventArgs)
+    Private Sub tttbIRMax_TextChanged(sender As Object, e As EventArgs) Handles tttbIRMax.TextChanged
         Dim maxCEESIR As Single
 
 
@@ -230,7 +230,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub tttbCIRMax_TextChanged(sender As Object, e As EventArgs)
+    Private Sub tttbCIRMax_TextChanged(sender As Object, e As EventArgs) Handles tttbCIRMax.TextChanged
         Dim maxCIRR As Single
 
         maxCIRR = IIf(IsNumeric(tttbCIRMax.Text), Val(tttbCIRMax.Text), -9999)
@@ -241,7 +241,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub chkRandomStart_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkRandomStart_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkRandomStart.CheckedChanged
         ' Setting Checked while the form loads raises this event too; the guard keeps that from
         ' rewriting the saved seed before loading ends.
         If loaded = False Then Exit Sub
@@ -265,18 +265,18 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub Main_ResizeBegin(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Main_ResizeBegin(ByVal sender As Object, ByVal e As EventArgs) Handles Me.ResizeBegin
         ' Layout stays suspended while the edge is dragged and resumes in ResizeEnd, so the
         ' splitters are reset once rather than on every step of the drag.
         Me.SuspendLayout()
     End Sub
 
-    Private Sub Main_ResizeEnd(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Main_ResizeEnd(ByVal sender As Object, ByVal e As EventArgs) Handles Me.ResizeEnd
         Me.ResumeLayout()
         SquareScatterplots()
     End Sub
 
-    Private Sub Main_Resize(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Main_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
         ' Maximizing or restoring raises no ResizeBegin or ResizeEnd, so the plots are squared
         ' here in that case.
         If Me.WindowState = FormWindowState.Maximized Then SquareScatterplots()
@@ -308,7 +308,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub dgvFactorNames_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub dgvFactorNames_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvFactorNames.KeyDown
         If e.KeyCode = Keys.Enter Then
             Dim nc, nr As Integer
             nc = dgvFactorNames.ColumnCount
@@ -331,21 +331,21 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub dgvFactorNames_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgvFactorNames_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvFactorNames.CellEndEdit
         ' Ending an edit with Enter moves the grid down a row, and this puts the selection back so
         ' the KeyDown stepping stays on the edited row. On the last row there is no move down, so
         ' no key is sent.
         If dgvFactorNames.CurrentCell.RowIndex < dgvFactorNames.RowCount - 1 Then SendKeys.Send("{up}")
     End Sub
 
-    Private Sub cmbDateFormat_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbDateFormat_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbDateFormat.TextChanged
         cfg.Remove("dateFormat")
         cfg.Add("dateFormat", cmbDateFormat.Text)
         dirtyCfgData = True
 
     End Sub
 
-    Private Sub optExcel0710_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub optExcel0710_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optExcelXLSX.CheckedChanged
         If loaded = False Then Exit Sub
         ' Choosing this option always sets the output type to XLSX; loading the form does not
         ' change it.
@@ -356,7 +356,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub chkOverwriteWarning_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkOverwriteWarning_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkOverwriteWarning.CheckedChanged
 
         If loaded = False Then Exit Sub
         cfg.Remove("chkOverwriteWarning")
@@ -368,7 +368,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles SiteComboBox.SelectedIndexChanged
 
         If File.Exists(txtConcData.Text) Then
             ' The grids, constraints and factor names depend on the loaded data and are cleared
@@ -403,7 +403,7 @@ Partial Public Class Main
     End Sub
 
 
-    Private Sub DateTimeComboBox_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub DateTimeComboBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles DateTimeComboBox.SelectedIndexChanged
 
         If File.Exists(txtConcData.Text) Then
             dgvExpressions.Rows.Clear()
@@ -435,7 +435,7 @@ Partial Public Class Main
     End Sub
 
 
-    Private Sub SelectedSiteListBox_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub SelectedSiteListBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles SelectedSiteListBox.SelectedIndexChanged
         ' A change of site selection marks these results as gone, and CheckStatus runs after the
         ' flags are cleared.
         haveBaseResults = False
@@ -470,7 +470,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles SiteListAll.CheckedChanged
 
         ' for submission
         lblDirtyConfig.Visible = True

@@ -10,7 +10,7 @@ Partial Public Class Main
     ''' Arrow keys move the chart selection one sample at a time. selSample is indexed in step with
     ''' currentGraphData, and x receives a selected index after the shift, or stays -1.
     ''' </summary>
-    Private Sub Main_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Main_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         Dim x As Integer = -1
 
@@ -297,7 +297,7 @@ Partial Public Class Main
     ''' Notes are saved before asking about the configuration, so they are kept even when closing is
     ''' cancelled.
     ''' </summary>
-    Private Sub Main_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Main_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         btnSaveNotes_Click(Me, e)
 

@@ -434,10 +434,16 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtOutputFileQualifier_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtOutputFileQualifier_TextChanged(sender As Object, e As EventArgs) Handles txtOutputFileQualifier.TextChanged
+        If Not loaded Then Return
+
+        cfg.Remove("outFileQual")
+        cfg.Add("outFileQual", txtOutputFileQualifier.Text)
+        dirtyCfgData = True
+
     End Sub
 
-    Private Sub txtNumBaseRuns_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtNumBaseRuns_TextChanged(sender As Object, e As EventArgs) Handles txtNumBaseRuns.TextChanged
         If Not loaded Then Return
 
         ' reset outputs when configuration changes
@@ -464,7 +470,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtSeedNumber_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtSeedNumber_TextChanged(sender As Object, e As EventArgs) Handles txtSeedNumber.TextChanged
         ' Skips only when not loaded and the text is non-empty. An empty box is still processed
         ' during loading.
         If Not loaded AndAlso txtSeedNumber.Text <> "" Then Return
@@ -503,7 +509,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub txtNumBaseFactors_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtNumBaseFactors_TextChanged(sender As Object, e As EventArgs) Handles txtNumBaseFactors.TextChanged
         If Not loaded Then Return
 
         ' reset outputs when configuration changes
@@ -531,7 +537,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtNumBootRuns_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtNumBootRuns_TextChanged(sender As Object, e As EventArgs) Handles txtNumBootRuns.TextChanged
         If Not loaded Then Return
 
         cfg.Remove("numBootRuns")
@@ -540,7 +546,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtMinCorr_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtMinCorr_TextChanged(sender As Object, e As EventArgs) Handles txtMinCorr.TextChanged
         If Not loaded Then Return
 
         cfg.Remove("minCorr")
@@ -549,7 +555,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtBootBlockSize_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtBootBlockSize_TextChanged(sender As Object, e As EventArgs) Handles txtBootBlockSize.TextChanged
         If Not loaded Then Return
 
         cfg.Remove("bootBlockSize")

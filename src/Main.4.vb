@@ -10,7 +10,7 @@ Partial Public Class Main
 
 #Region "Buttons and Commands"
 
-    Private Sub btnStartBootRuns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnStartBootRuns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartBootRuns.Click
         runType = rnType.Boot
         If Not ValidateBootRunInput() Then Exit Sub
         If OverwriteCheckFail() Then Exit Sub
@@ -260,7 +260,7 @@ EndRunQuitProcessing:
     End Sub
 
 
-    Private Sub btnStrong_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnStrong_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStrong.Click
         Me.Cursor = Windows.Forms.Cursors.WaitCursor
         If Not (haveConData And haveUncData) Then Exit Sub
         ' The row index is saved so the selection can be restored after the grids refresh.
@@ -297,7 +297,7 @@ EndRunQuitProcessing:
 
     End Sub
 
-    Private Sub btnWeak_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnWeak_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWeak.Click
         Me.Cursor = Windows.Forms.Cursors.WaitCursor
         If Not (haveConData And haveUncData) Then Exit Sub
         Dim c As Integer = dgvInputData.CurrentRow.Index
@@ -329,7 +329,7 @@ EndRunQuitProcessing:
 
     End Sub
 
-    Private Sub btnBad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnBad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBad.Click
         Me.Cursor = Windows.Forms.Cursors.WaitCursor
         If Not (haveConData And haveUncData) Then Exit Sub
         Dim c As Integer = dgvInputData.CurrentRow.Index
@@ -371,7 +371,7 @@ EndRunQuitProcessing:
 
     End Sub
 
-    Private Sub txtEMU_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtEMU_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtEMU.TextChanged
         ' Changes made while the form loads do not count as user edits.
         If Not loaded Then Exit Sub
         ' The key is removed and added again to replace the stored value.
@@ -389,7 +389,7 @@ EndRunQuitProcessing:
 
     End Sub
 
-    Private Sub btnStopRuns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnStopRuns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStopRuns.Click
         stopButtonPressed = True
     End Sub
 
@@ -398,7 +398,7 @@ EndRunQuitProcessing:
 #Region "Run Selection Grid Management"
 
     ' runs grid at bottom of page
-    Private Sub dgvBaseRuns_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgvBaseRuns_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvBaseRuns.RowEnter
 
         ' update form current run because ckeckstate disables run changing during processing
         If runInProgress Then Exit Sub

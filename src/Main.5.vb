@@ -304,7 +304,7 @@ Partial Public Class Main
         End If
 
     End Sub
-    Private Sub dgvBaseStats_RowEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgvBaseStats_RowEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvBaseStats.RowEnter
 
 
         ' While neverMind is set, row changes are ignored.
@@ -326,7 +326,7 @@ Partial Public Class Main
         End If
 
     End Sub
-    Private Sub optDatesBySpecies_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optDatesBySpecies_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optDatesBySpecies.CheckedChanged
         If Not loaded Then Exit Sub
 
         ' CheckedChanged fires on both radio buttons when the choice changes. Refreshing only for
@@ -336,7 +336,7 @@ Partial Public Class Main
         End If
 
     End Sub
-    Private Sub optSpeciesByDates_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optSpeciesByDates_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optSpeciesByDates.CheckedChanged
 
         If Not loaded Then Exit Sub
 
@@ -346,7 +346,7 @@ Partial Public Class Main
         End If
 
     End Sub
-    Private Sub txtASRGT_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtASRGT_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtASRGT.KeyPress
         ' Chr(13) is the Enter key, so the grid is rebuilt once when the entry is confirmed, not
         ' on every keystroke.
         If e.KeyChar = Chr(13) Then
@@ -357,7 +357,7 @@ Partial Public Class Main
     ''' <summary>
     ''' Double-clicking rebuilds the bootstrap summary text from the current results.
     ''' </summary>
-    Private Sub txtBSSummary_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtBSSummary_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtBSSummary.MouseDoubleClick
 
         UpdateBootSummaryTab()
 
@@ -368,7 +368,7 @@ Partial Public Class Main
     Private Sub tspBootBoxPlots_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
 
     End Sub
-    Private Sub CopyToClipboardToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CopyToClipboardToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyToClipboardToolStripMenuItem.Click
 
         Dim selectedPicture As PictureBox
         ' SourceControl is the control that opened cmsGraph. The menu must only be attached to

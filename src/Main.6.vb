@@ -10,7 +10,7 @@ Partial Public Class Main
 #Region "Menu handlers"
 
 
-    Private Sub SaveAsTIFFToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SaveAsTIFFToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveAsTIFFToolStripMenuItem.Click
         If IsNothing(lastRightClick) Then
             Exit Sub
         End If
@@ -225,7 +225,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub PrintToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PrintToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem.Click
         Dim doc As New System.Drawing.Printing.PrintDocument
         AddHandler doc.PrintPage, AddressOf Me.Print_PrintPage
         ' Graphs are wide, so the page is set to landscape before printing. Any exception from
@@ -256,7 +256,7 @@ Partial Public Class Main
         e.Graphics.DrawImage(bmp, recF)
     End Sub
 
-    Private Sub FloatingWindowToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FloatingWindowToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FloatingWindowToolStripMenuItem.Click
         If IsNothing(cmsGraph.SourceControl) Then
             Exit Sub
         End If
@@ -281,7 +281,7 @@ Partial Public Class Main
 
 #End Region
 
-    Private Sub lstSpecies_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lstSpecies_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstSpecies.SelectedIndexChanged
         If neverMind Then
             Exit Sub
         End If
@@ -316,7 +316,7 @@ Partial Public Class Main
         UpdateCurrentSpecies()
     End Sub
 
-    Private Sub tpgBoxPlots_ClientSizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tpgBoxPlots_ClientSizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tpgBaseBootstrapBoxPlots.ClientSizeChanged
         'We want to make 2 graphs inside the picture boxes added in the Designer
         pbxBootBoxPlot0.Size = New Size(tpgBaseBootstrapBoxPlots.ClientRectangle.Width, (tpgBaseBootstrapBoxPlots.ClientRectangle.Height - 25) / 2)
         pbxBootBoxPlot1.Location = New Point(0, (tpgBaseBootstrapBoxPlots.ClientRectangle.Height - 25) / 2)
@@ -327,7 +327,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub dgvBaseRuns_SortCompare(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewSortCompareEventArgs)
+    Private Sub dgvBaseRuns_SortCompare(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewSortCompareEventArgs) Handles dgvBaseRuns.SortCompare
         ' Try to sort based on the cells in the current column.
         Dim value1, value2 As Single
         ' If either cell does not parse as an integer, Handled stays False and the grid falls back
@@ -351,25 +351,25 @@ Partial Public Class Main
         inputDataAnalyzed = True
     End Sub
 
-    Private Sub pbxCUScatterPlot_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxCUScatterPlot_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxCUScatterPlot.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             lastRightClick = "CUScatterPlot_" & currentSpeciesName
         End If
     End Sub
 
-    Private Sub pbxOPScatterPlot_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxOPScatterPlot_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxOPScatterPlot.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             lastRightClick = "OPScatterPlot_" & currentSpeciesName
         End If
     End Sub
 
-    Private Sub pbxHistogram_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxHistogram_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxHistogram.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             lastRightClick = "ResidualHistogram_" & currentSpeciesName
         End If
     End Sub
 
-    Private Sub pbxSpeciesProfile_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxSpeciesProfile_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxSpeciesProfile.MouseDown
 
         Dim xExp As Integer
         Dim xOper As Double 'the full total of all factor contributions
@@ -448,7 +448,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub pbxFactorContributions_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxFactorContributions_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxFactorContributions.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If showQQexp Then
                 lastRightClick = "FactorContributions"
@@ -473,30 +473,30 @@ Partial Public Class Main
     End Sub
 
 
-    Private Sub pbxBP0_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxBP0_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxBP0.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' Keys ending in "_Factor" take the per-factor export path when GraphEachFactor is
             ' checked, and they get currentFactor appended to the default file name.
             lastRightClick = "YearlyContributions_Factor"
         End If
     End Sub
-    Private Sub pbxBP1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxBP1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxBP1.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             lastRightClick = "SeasonalContributions_Factor"
         End If
     End Sub
-    Private Sub pbxBP2_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxBP2_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxBP2.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             lastRightClick = "WDWEContributions_Factor"
         End If
     End Sub
 
-    Private Sub pbxBootBoxPlot0_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxBootBoxPlot0_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxBootBoxPlot0.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             lastRightClick = "BSPercentage_Factor"
         End If
     End Sub
-    Private Sub pbxBootBoxPlot1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxBootBoxPlot1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxBootBoxPlot1.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             lastRightClick = "BSConcentration_Factor"
         End If

@@ -3,7 +3,7 @@ Partial Public Class Main
 
 #Region " Zoom Buttons "
 
-    Private Sub btnLeft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnLeft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLeft.Click
         If neverMind OrElse Me.clbSpecies.CheckedIndices.Count = 0 Then Exit Sub
         'Don't focus if there are no current sample or are they out of range.
         If idxMinSelTime > 0 Then
@@ -78,7 +78,7 @@ Partial Public Class Main
         clbSpecies.Focus()
     End Sub
 
-    Private Sub btnRight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRight.Click
         If neverMind OrElse Me.clbSpecies.CheckedIndices.Count = 0 Then Exit Sub
 
         'Don't focus if there are no current sample or are they out of range.
@@ -180,7 +180,7 @@ Partial Public Class Main
 
 #Region " Data Entry Tab "
 
-    Private Sub dgvInputData_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs)
+    Private Sub dgvInputData_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvInputData.CellFormatting
         ' Strong is green and Weak is orange. Any other category text, including empty, gets the
         ' third colour.
         If dgvInputData.Columns(e.ColumnIndex).Name = "dgvcCat" Then
@@ -204,7 +204,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub dgvInputData_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub dgvInputData_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgvInputData.SelectionChanged
         If neverMind OrElse Me.dgvInputData.SelectedRows.Count = 0 Then Exit Sub
         ' The selection colour follows the row's category, so a selected row keeps its category
         ' tint instead of the default highlight.
@@ -317,7 +317,7 @@ Partial Public Class Main
 
 #Region " Concentration Scatter Plot "
 
-    Private Sub pbxCScatterPlot_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxCScatterPlot_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxCScatterPlot.MouseDown
         ' The key records which plot and which axis pair were right-clicked, in the form
         ' "CScatterPlot_Y-X". Y axis A with X axis B gives "CScatterPlot_A-B".
         If e.Button = Windows.Forms.MouseButtons.Right Then lastRightClick = "CScatterPlot_" & Me.lstCSPYAxis.Text & "-" & Me.lstCSPXAxis.Text
@@ -363,7 +363,7 @@ Partial Public Class Main
 
 #Region " Species Timer "
 
-    Private Sub lbSpecies_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lbSpecies_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbSpecies.SelectedIndexChanged
         If neverMind Then Exit Sub
         Dim s As String = lbSpecies.Items(lbSpecies.SelectedIndex)
 
@@ -381,7 +381,7 @@ Partial Public Class Main
     Private Sub tspOPTimeSeries_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
     End Sub
 
-    Private Sub pbxOPTimeSeries_ClientSizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pbxOPTimeSeries_ClientSizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbxOPTimeSeries.ClientSizeChanged
         ' A resize redraws only when base results exist and a species is chosen; a negative
         ' currentModSpecies means that none is chosen.
         If Not haveBaseResults OrElse currentModSpecies < 0 Then Exit Sub
@@ -395,20 +395,20 @@ Partial Public Class Main
     Private Sub tspGSScatterPlot_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
     End Sub
 
-    Private Sub pbxGSScatterPlot_ClientSizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pbxGSScatterPlot_ClientSizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbxGSScatterPlot.ClientSizeChanged
         If Not haveBaseResults OrElse currentModSpecies < 0 Then Exit Sub
         UpdateGSScatterPlot(currentRun, lstGSSPYAxis.SelectedIndex, lstGSSPXAxis.SelectedIndex)
     End Sub
 
-    Private Sub lstGSSPYAxis_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lstGSSPYAxis_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstGSSPYAxis.SelectedIndexChanged
         UpdateGSScatterPlot(currentRun, lstGSSPYAxis.SelectedIndex, lstGSSPXAxis.SelectedIndex)
     End Sub
 
-    Private Sub lstGSSPXAxis_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lstGSSPXAxis_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstGSSPXAxis.SelectedIndexChanged
         UpdateGSScatterPlot(currentRun, lstGSSPYAxis.SelectedIndex, lstGSSPXAxis.SelectedIndex)
     End Sub
 
-    Private Sub btnSuggestBS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSuggestBS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSuggestBS.Click
         ' EMU is kept in cfg as a percentage and scaled to a fraction here, so 5 becomes 0.05.
         ' CSng throws if the stored text is not numeric.
         txtBootBlockSize.Text = BlockLengthCalc(modCon, modUnc, CSng(cfg("EMU").Value) * 0.01)
@@ -417,12 +417,12 @@ Partial Public Class Main
     Private Sub tspPieChart_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
     End Sub
 
-    Private Sub pbxFPieChart_ClientSizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pbxFPieChart_ClientSizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbxFPieChart.ClientSizeChanged
         If Not haveBaseResults OrElse currentModSpecies < 0 Then Exit Sub
         UpdateFPieChart(currentRun, currentModSpecies)
     End Sub
 
-    Private Sub dgvFPieChart_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub dgvFPieChart_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgvFPieChart.SelectionChanged
         If neverMind Then Exit Sub
         If dgvFPieChart.SelectedRows.Count > 0 Then
             ' Column 0 of the pie chart grid holds the species name.
@@ -443,7 +443,7 @@ Partial Public Class Main
 
 #Region " Base Runs Run Screens "
 
-    Private Sub btnTotalVar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnTotalVar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTotalVar.Click
         If dgvInputData.SelectedRows.Count = 0 Then Exit Sub
         Dim snam As String = dgvInputData.SelectedRows(0).Cells(0).Value
         Dim i As Integer = LookupSpeciesName(snam)
@@ -474,7 +474,7 @@ Partial Public Class Main
         UpdateConstrainedDISPSpeciesGrid()
     End Sub
 
-    Private Sub dgvBaseStats_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs)
+    Private Sub dgvBaseStats_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvBaseStats.CellFormatting
         If dgvBaseStats.Columns(e.ColumnIndex).Name = "Category" Then
             If e.Value = "Strong" Then
                 e.CellStyle.BackColor = Color.FromArgb(192, 255, 192)

@@ -22,7 +22,7 @@ Partial Public Class Main
     ''' The grid is used late-bound through sender, so this handler needs a DataGridView that
     ''' exposes SelectedRows and DefaultCellStyle.
     ''' </summary>
-    Private Sub dgvBaseStats_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dgvBaseStats_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgvBaseStats.SelectionChanged
 
         'If no species are present, exit the Sub procedure:
         '--------------------------------------------------
@@ -55,7 +55,7 @@ Partial Public Class Main
 #End Region
 
 #Region " Sub tsbMassUnits_CheckedChanged "
-    Sub tsbMassUnits_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Sub tsbMassUnits_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbMassUnits.CheckedChanged, tsbFpeakMassUnits.CheckedChanged, tsbConstrainedMassUnits.CheckedChanged
 
         ' useMassUnits always mirrors the button's checked state.
         If sender.Checked Then
@@ -73,7 +73,7 @@ Partial Public Class Main
 #End Region
 
 #Region " Sub pbxCScatterPlot_MouseMove "
-    Private Sub pbxCScatterPlot_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxCScatterPlot_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxCScatterPlot.MouseMove
 
         'If no results are present, exit the procedure:
         '----------------------------------------------
@@ -189,7 +189,7 @@ Partial Public Class Main
 #End Region
 
 #Region " Sub dgvResiduals_SortCompare "
-    Private Sub dgvResiduals_SortCompare(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewSortCompareEventArgs)
+    Private Sub dgvResiduals_SortCompare(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewSortCompareEventArgs) Handles dgvResiduals.SortCompare
 
         'This procedure performs a custom sort by ignoring the white character space that is
         'appended for proper display in the grid output:
@@ -225,7 +225,7 @@ Partial Public Class Main
 #End Region
 
 #Region " Sub pbxOPScatterPlot_MouseMove "
-    Private Sub pbxOPScatterPlot_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxOPScatterPlot_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxOPScatterPlot.MouseMove
 
         'If model is not run, exit the procedure:
         '----------------------------------------
@@ -328,7 +328,7 @@ Partial Public Class Main
 #End Region
 
 #Region " Sub pbxOPTimeSeries_MouseMove "
-    Private Sub pbxOPTimeSeries_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxOPTimeSeries_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxOPTimeSeries.MouseMove
 
         Static following As Boolean = False
         Static lastopTSVerts As Point
@@ -513,7 +513,7 @@ Partial Public Class Main
 #End Region
 
 #Region " Sub pbxGSScatterPlot_MouseMove "
-    Private Sub pbxGSScatterPlot_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxGSScatterPlot_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxGSScatterPlot.MouseMove
 
         Static lastgsVerts As Point
         Dim j As Integer

@@ -12,7 +12,7 @@ Partial Public Class Main
     ''' A left-button drag redraws the selection frame. Otherwise the graph point nearest the cursor
     ''' is boxed and its values are shown in the status bar.
     ''' </summary>
-    Private Sub pbxFactorContributions_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxFactorContributions_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxFactorContributions.MouseMove
 
         'If no graph data has been loaded, get out
         If Not haveBaseResults OrElse IsNothing(currentGraphData) Then Exit Sub
@@ -196,7 +196,7 @@ Partial Public Class Main
     ''' Every item is hidden first because the one menu is shared by all graphs. Each graph then
     ''' turns on its own items by control name, so renaming a picture box silently drops its items.
     ''' </summary>
-    Private Sub cmsGraph_Opening(sender As Object, e As ComponentModel.CancelEventArgs)
+    Private Sub cmsGraph_Opening(sender As Object, e As ComponentModel.CancelEventArgs) Handles cmsGraph.Opening
 
         'Disable or enable the Enable/Disable Constraint menu item
 
@@ -342,7 +342,7 @@ Partial Public Class Main
     ''' <summary>
     ''' While neverMind is set, selection changes are ignored.
     ''' </summary>
-    Private Sub clbSpecies_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub clbSpecies_SelectedIndexChanged(sender As Object, e As EventArgs) Handles clbSpecies.SelectedIndexChanged
         'When a new species is selected from the list, display the base run results (species profile and factor contributions)
         If neverMind Then Exit Sub
         Dim NewSpecies As String
@@ -357,7 +357,7 @@ Partial Public Class Main
     ''' <summary>
     ''' A right-click records which species' time series was clicked. A left-click starts a drag.
     ''' </summary>
-    Private Sub pbxOPTimeSeries_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub pbxOPTimeSeries_MouseDown(sender As Object, e As MouseEventArgs) Handles pbxOPTimeSeries.MouseDown
         Dim ct As Point
         If e.Button = MouseButtons.Right Then lastRightClick = "OPTimeSeries_" & currentSpeciesName
         'Clean up the last graph to be destroyed
@@ -398,7 +398,7 @@ Partial Public Class Main
     ''' A right-click records the axes in 1-based form, for example Y index 0 and X index 2 give
     ''' "G-SpacePlot_Factor1-Factor3". This happens before the check for loaded data.
     ''' </summary>
-    Private Sub pbxGSScatterPlot_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub pbxGSScatterPlot_MouseDown(sender As Object, e As MouseEventArgs) Handles pbxGSScatterPlot.MouseDown
 
         Dim br As Rectangle
         If e.Button = MouseButtons.Right Then
@@ -433,7 +433,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub pbxFPieChart_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub pbxFPieChart_MouseDown(sender As Object, e As MouseEventArgs) Handles pbxFPieChart.MouseDown
         If e.Button = MouseButtons.Right Then lastRightClick = "FactorPieChart_" & currentSpeciesName
     End Sub
 

@@ -584,6 +584,7 @@ Partial Public Class Main
     ''' share these values.
     ''' </summary>
     Dim loaded As Boolean
+    Private cf As Point
     ''' <summary>
     ''' A field keeps its value between runs. A True left over from an earlier stop stays True until
     ''' it is assigned again, and until then reads as a stop request for the next run.

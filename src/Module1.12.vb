@@ -499,7 +499,7 @@ CONTINUE_NEXT_RUN:
                     'report factor contributions of user-specified compound
 
                     'if user has specified a compound
-                    If cfg("TotalVar").Value <> "" Then
+                    If cfg("totalVar").Value <> "" Then
 
                         'these report totals of compound concentrations contributed by each factor
                         For K As Integer = 0 To cfg("numBaseRuns").Value - 1

@@ -123,7 +123,7 @@ Partial Module Module1
                     outFile_Profile.WriteLine()
                     ' An empty TotalVar only changes the block title. The scaling below is chosen
                     ' by whether the name is found among the modeled species.
-                    If cfg("TotalVar").Value = "" Then
+                    If cfg("totalVar").Value = "" Then
                         outFile_Profile.Write("Factor Profiles (% of factor total) from Base Run #" & CurrentBaseRun + 1)
                     Else
                         outFile_Profile.Write("Factor Profiles (% of total variable) from Base Run #" & CurrentBaseRun + 1)

@@ -279,7 +279,7 @@ TRYAGAIN:
                     'Output Factor Profiles (% of total variable)
                     For i As Integer = 0 To numFpeakRuns - 1
                         file2.WriteLine()
-                        If Not cfg("TotalVar").Value = "" Then
+                        If Not cfg("totalVar").Value = "" Then
                             file2.Write("Factor Profiles (% of total variable) from Fpeak Run #" & i + 1)
                         Else
                             file2.Write("Factor Profiles (% of factor total) from Fpeak Run #" & i + 1)
@@ -389,7 +389,7 @@ TRYAGAIN:
                     Next i
 
                     'OutputFactorConcs (if Total Variable is not "")
-                    If Not cfg("TotalVar").Value = "" Then
+                    If Not cfg("totalVar").Value = "" Then
                         For i As Integer = 0 To numFpeakRuns - 1
                             file2.WriteLine()
 

@@ -39,18 +39,18 @@ Partial Module Module1
         summarySheet.Cell(3, 0).Value = "Concentration file: "
         ' When a worksheet name is configured it is appended in double quotes (Chr(34)), e.g.
         ' data.xlsx ("Sheet1" worksheet).
-        If cfg.f("concSheet").Value.Length > 0 Then
-            summarySheet.Cell(3, 1).Value = cfg.f("concFile").Value & " (" & Chr(34) & cfg.f("concSheet").Value & _
+        If cfg("concSheet").Value.Length > 0 Then
+            summarySheet.Cell(3, 1).Value = cfg("concFile").Value & " (" & Chr(34) & cfg("concSheet").Value & _
                 Chr(34) & " worksheet)"
         Else
-            summarySheet.Cell(3, 1).Value = cfg.f("concFile").Value
+            summarySheet.Cell(3, 1).Value = cfg("concFile").Value
         End If
         summarySheet.Cell(4, 0).Value = "Uncertainty file: "
-        If cfg.f("uncSheet").Value.Length > 0 Then
-            summarySheet.Cell(4, 1).Value = cfg.f("uncFile").Value & " (" & Chr(34) & cfg.f("uncSheet").Value & _
+        If cfg("uncSheet").Value.Length > 0 Then
+            summarySheet.Cell(4, 1).Value = cfg("uncFile").Value & " (" & Chr(34) & cfg("uncSheet").Value & _
                 Chr(34) & " worksheet)"
         Else
-            summarySheet.Cell(4, 1).Value = cfg.f("uncFile").Value
+            summarySheet.Cell(4, 1).Value = cfg("uncFile").Value
         End If
         summarySheet.Cell(5, 0).Value = "Configuration file: "
         summarySheet.Cell(5, 1).Value = Main.txtConfigFile.Text
@@ -160,7 +160,7 @@ Partial Module Module1
         baseSheet.Cell(0, 0).Value = "**** Base Run Summary ****"
 
         baseSheet.Cell(2, 0).Value = "Number of base runs:"
-        baseSheet.Cell(2, 1).Value = Val(cfg.f("numBaseRuns").Value)
+        baseSheet.Cell(2, 1).Value = Val(cfg("numBaseRuns").Value)
         If Main.chkRandomStart.Checked = True Then
             baseSheet.Cell(3, 0).Value = "Base random seed:"
         Else
@@ -168,9 +168,9 @@ Partial Module Module1
         End If
         baseSheet.Cell(3, 1).Value = Math.Abs(Convert.ToInt32(baseSeed1))
         baseSheet.Cell(4, 0).Value = "Number of factors:"
-        baseSheet.Cell(4, 1).Value = Val(cfg.f("numBaseFactors").Value)
+        baseSheet.Cell(4, 1).Value = Val(cfg("numBaseFactors").Value)
         baseSheet.Cell(5, 0).Value = "Extra modeling uncertainty (%):"
-        baseSheet.Cell(5, 1).Value = Val(cfg.f("EMU").Value)
+        baseSheet.Cell(5, 1).Value = Val(cfg("EMU").Value)
 
         'write base run summary
         baseSheet.Cell(7, 0).Value = "Base run summary table:"
@@ -193,7 +193,7 @@ Partial Module Module1
         Dim qExp As Single
         ' The bound comes from a config string converted implicitly under Option Strict Off. base
         ' must hold at least that many runs.
-        For i As Integer = 0 To cfg.f("numBaseRuns").Value - 1
+        For i As Integer = 0 To cfg("numBaseRuns").Value - 1
             rowCtr = 9 + i
             baseSheet.Cell(rowCtr, 1).Value = i + 1
             baseSheet.Cell(rowCtr, 2).Value = base(i).qRobust
@@ -209,8 +209,8 @@ Partial Module Module1
             ' × times minus factors × species minus factors × times. For example, 20 species, 100
             ' times and 3 factors give 2000 - 60 - 300 = 1640, so Q(true) 3280 yields 2.0. VB "/"
             ' is floating-point, so a zero denominator gives Infinity or NaN, not an exception.
-            qExp = base(i).qTrue / (numModeledSpecies * numModeledTimes - cfg.f("numBaseFactors").Value * numModSpecies - _
-                cfg.f("numBaseFactors").Value * numModeledTimes)
+            qExp = base(i).qTrue / (numModeledSpecies * numModeledTimes - cfg("numBaseFactors").Value * numModSpecies - _
+                cfg("numBaseFactors").Value * numModeledTimes)
 
             baseSheet.Cell(rowCtr, 6).Value = qExp
 
@@ -228,14 +228,14 @@ Partial Module Module1
         ' The pair matrix is lower-triangular. Row labels are runs 2..N, column headers are runs
         ' 1..N-1, and only cells with i > j are filled, so each pair appears once. For example,
         ' with N = 3, row 2 has one value and row 3 has two.
-        For i As Integer = 1 To cfg.f("numBaseRuns").Value - 1
+        For i As Integer = 1 To cfg("numBaseRuns").Value - 1
             baseSheet.Cell(rowCtr, i + 1).Value = i
         Next i
 
         rowCtr += 1
-        For i As Integer = 1 To cfg.f("numBaseRuns").Value - 1
+        For i As Integer = 1 To cfg("numBaseRuns").Value - 1
             baseSheet.Cell(rowCtr, 1).Value = (i + 1)
-            For j As Integer = 0 To cfg.f("numBaseRuns").Value - 2
+            For j As Integer = 0 To cfg("numBaseRuns").Value - 2
                 If i > j Then
                     baseSheet.Cell(rowCtr, j + 2).Value = scaledResidSumSumSqrs(i, j)
                 End If
@@ -258,8 +258,8 @@ Partial Module Module1
 
         ' Same pairs as the matrix above, one row per pair (later run, earlier run), with one
         ' column per modeled species.
-        For i As Integer = 1 To cfg.f("numBaseRuns").Value - 1
-            For j As Integer = 0 To cfg.f("numBaseRuns").Value - 2
+        For i As Integer = 1 To cfg("numBaseRuns").Value - 1
+            For j As Integer = 0 To cfg("numBaseRuns").Value - 2
                 If i > j Then
                     baseSheet.Cell(rowCtr, 1).Value = i + 1
                     baseSheet.Cell(rowCtr, 2).Value = j + 1
@@ -274,7 +274,7 @@ Partial Module Module1
         rowCtr += 2
 
         'call write regression diagnostics which sticks some more info on raw output worksheet
-        WriteRegressionDiagnosticsXls(baseSheet, base, rowCtr, cfg.f("numBaseRuns").Value - 1, True)
+        WriteRegressionDiagnosticsXls(baseSheet, base, rowCtr, cfg("numBaseRuns").Value - 1, True)
 
         'bootstrap run data (only write if there is bootstrap run data!)
         If haveBootResults = True Then
@@ -290,14 +290,14 @@ Partial Module Module1
             bootSheet.Cell(0, 0).Value = "**** Bootstrap Summary of Base Run #" & selectedBootBaseRun & " ****"
 
             bootSheet.Cell(2, 0).Value = "Number of bootstrap runs:"
-            bootSheet.Cell(2, 1).Value = Val(cfg.f("numBootRuns").Value)
+            bootSheet.Cell(2, 1).Value = Val(cfg("numBootRuns").Value)
             bootSheet.Cell(3, 0).Value = "Bootstrap random seed:"
-            bootSheet.Cell(3, 1).Value = IIf(IsNumeric(cfg.f("bootRandomSeed").Value), _
-                Math.Abs(Convert.ToInt32(Val(cfg.f("bootRandomSeed").Value))), Math.Abs(Convert.ToInt32(cfg.f("bootRandomSeed").Value)))
+            bootSheet.Cell(3, 1).Value = IIf(IsNumeric(cfg("bootRandomSeed").Value), _
+                Math.Abs(Convert.ToInt32(Val(cfg("bootRandomSeed").Value))), Math.Abs(Convert.ToInt32(cfg("bootRandomSeed").Value)))
 
 
             bootSheet.Cell(4, 0).Value = "Min. Correlation R-Value:"
-            bootSheet.Cell(4, 1).Value = Val(cfg.f("minCorr").Value)
+            bootSheet.Cell(4, 1).Value = Val(cfg("minCorr").Value)
 
             ' The bootstrap sheet keeps its own row layout, so rowCtr restarts here.
             rowCtr = 6
@@ -314,7 +314,7 @@ Partial Module Module1
             rowCtr += 1
             ' All bootstrap runs are listed, including ones that did not converge; boot must hold
             ' numBootRuns entries.
-            For i As Integer = 0 To cfg.f("numBootRuns").Value - 1
+            For i As Integer = 0 To cfg("numBootRuns").Value - 1
                 bootSheet.Cell(rowCtr, 1).Value = i + 1
                 bootSheet.Cell(rowCtr, 2).Value = boot(i).qRobust
                 bootSheet.Cell(rowCtr, 3).Value = boot(i).qTrue
@@ -338,7 +338,7 @@ Partial Module Module1
             'bootstrap to base run factor mapping table
             If userFactorNames = True Then
                 colCtr = 1
-                For i As Integer = 0 To cfg.f("numBaseFactors").Value - 1
+                For i As Integer = 0 To cfg("numBaseFactors").Value - 1
                     ' selectedBootBaseRun is 1-based, so its factor-name row is at index
                     ' selectedBootBaseRun - 1.
                     bootSheet.Cell(rowCtr, colCtr).Value = dtFactorNames.Rows(selectedBootBaseRun - 1)(i)
@@ -347,7 +347,7 @@ Partial Module Module1
             Else
                 colCtr = 1
 
-                For i As Integer = 1 To cfg.f("numBaseFactors").Value
+                For i As Integer = 1 To cfg("numBaseFactors").Value
                     bootSheet.Cell(rowCtr, colCtr).Value = "Base Factor " & i.ToString
                     colCtr += 1
                 Next i
@@ -363,11 +363,11 @@ Partial Module Module1
             ' Row i counts how often boot factor i mapped to each base factor. Unmapped is the
             ' converged-run count minus the row total. For example, 100 converged runs with counts
             ' 90, 5 and 0 leave 5 unmapped.
-            For i As Integer = 1 To cfg.f("numBaseFactors").Value
+            For i As Integer = 1 To cfg("numBaseFactors").Value
                 mapSum = 0
                 bootSheet.Cell(rowCtr, 0).Value = "Boot Factor " & i.ToString
                 colCtr = 0
-                For j As Integer = 1 To cfg.f("numBaseFactors").Value
+                For j As Integer = 1 To cfg("numBaseFactors").Value
                     colCtr += 1
                     bootSheet.Cell(rowCtr, colCtr).Value = bootBaseFactorMatrix(i - 1, j - 1)
                     mapSum += bootBaseFactorMatrix(i - 1, j - 1)
@@ -391,9 +391,9 @@ Partial Module Module1
             Dim workingArrayOfDoubles() As Double
             ' The array stays index-aligned with boot. Non-converged runs get NaN so the Remove
             ' action below drops them, and the statistics then cover converged runs only.
-            ReDim workingArrayOfDoubles(cfg.f("numBootRuns").Value - 1)
+            ReDim workingArrayOfDoubles(cfg("numBootRuns").Value - 1)
 
-            For i As Integer = 0 To cfg.f("numBootRuns").Value - 1
+            For i As Integer = 0 To cfg("numBootRuns").Value - 1
                 If boot(i).converged = True Then
                     workingArrayOfDoubles(i) = boot(i).qRobust
                 Else
@@ -430,18 +430,18 @@ Partial Module Module1
             bootSheet.Cell(rowCtr, 7).Value = "95th"
 
             rowCtr += 1
-            For i As Integer = 0 To cfg.f("numBaseFactors").Value - 1
+            For i As Integer = 0 To cfg("numBaseFactors").Value - 1
                 ' 100 is only the initial capacity; the stack grows as needed.
                 Dim stackFactorStrengths As New Stack(100)
                 ' ReDim takes an upper bound, so the length is runs × factors + 1. That is at
                 ' least the most values a factor can collect, since each converged run pushes at
                 ' most once per boot factor.
-                ReDim workingArrayOfDoubles((cfg.f("numBootRuns").Value * cfg.f("numBaseFactors").Value))
+                ReDim workingArrayOfDoubles((cfg("numBootRuns").Value * cfg("numBaseFactors").Value))
 
                 'iterate across boot runs
-                For j As Integer = 0 To cfg.f("numBootRuns").Value - 1
+                For j As Integer = 0 To cfg("numBootRuns").Value - 1
                     If boot(j).converged = True Then
-                        For z As Integer = 0 To cfg.f("numBaseFactors").Value - 1
+                        For z As Integer = 0 To cfg("numBaseFactors").Value - 1
                             ' Each converged run contributes one value per boot factor mapped to
                             ' base factor i.
                             If boot(j).baseFactorMatch(z) = i Then
@@ -461,7 +461,7 @@ Partial Module Module1
 
                 ' This always holds right after the ReDim above, so the array is trimmed to the
                 ' popped values. With none popped, ReDim to -1 leaves it empty.
-                If workingArrayOfDoubles.Length = cfg.f("numBootRuns").Value * cfg.f("numBaseFactors").Value + 1 Then
+                If workingArrayOfDoubles.Length = cfg("numBootRuns").Value * cfg("numBaseFactors").Value + 1 Then
                     ReDim Preserve workingArrayOfDoubles(stackCtr - 1)
                 End If
 
@@ -489,7 +489,7 @@ Partial Module Module1
             bootSheet.Cell(rowCtr, 0).Value = "Variability in concentration of species:"
             rowCtr += 1
 
-            For z As Integer = 0 To cfg.f("numBaseFactors").Value - 1
+            For z As Integer = 0 To cfg("numBaseFactors").Value - 1
                 bootSheet.Cell(rowCtr, 1).Value = dtFactorNames.Rows(selectedBootBaseRun - 1)(z)
 
                 rowCtr += 1
@@ -512,12 +512,12 @@ Partial Module Module1
 
                 For i As Integer = 0 To numModSpecies - 1
                     Dim stackFactorStrengths As New Stack(100)
-                    ReDim workingArrayOfDoubles((cfg.f("numBootRuns").Value * cfg.f("numBaseFactors").Value))
+                    ReDim workingArrayOfDoubles((cfg("numBootRuns").Value * cfg("numBaseFactors").Value))
 
                     'iterate across boot runs
-                    For j As Integer = 0 To cfg.f("numBootRuns").Value - 1
+                    For j As Integer = 0 To cfg("numBootRuns").Value - 1
                         If boot(j).converged = True Then
-                            For k As Integer = 0 To cfg.f("numBaseFactors").Value - 1
+                            For k As Integer = 0 To cfg("numBaseFactors").Value - 1
                                 If boot(j).baseFactorMatch(k) = z Then
                                     ' k is the boot factor mapped to base factor z, so the value
                                     ' goes under z's heading.
@@ -580,7 +580,7 @@ Partial Module Module1
             bootSheet.Cell(rowCtr, 0).Value = "Variability in percentage of species:"
             rowCtr += 1
 
-            For z As Integer = 0 To cfg.f("numBaseFactors").Value - 1
+            For z As Integer = 0 To cfg("numBaseFactors").Value - 1
                 bootSheet.Cell(rowCtr, 1).Value = dtFactorNames.Rows(selectedBootBaseRun - 1)(z)
 
                 rowCtr += 1
@@ -604,19 +604,19 @@ Partial Module Module1
                     Dim stackFactorStrengths As New Stack(100)
 
                     Dim sumFac As Double = 0
-                    ReDim workingArrayOfDoubles((cfg.f("numBootRuns").Value * cfg.f("numBaseFactors").Value))
+                    ReDim workingArrayOfDoubles((cfg("numBootRuns").Value * cfg("numBaseFactors").Value))
 
                     'iterate across boot runs
-                    For j As Integer = 0 To cfg.f("numBootRuns").Value - 1
+                    For j As Integer = 0 To cfg("numBootRuns").Value - 1
                         If boot(j).converged = True Then
-                            For k As Integer = 0 To cfg.f("numBaseFactors").Value - 1
+                            For k As Integer = 0 To cfg("numBaseFactors").Value - 1
                                 If boot(j).baseFactorMatch(k) = z Then
                                     ' The total is recomputed for every matched factor, over all
                                     ' factors of that run.
                                     sumFac = 0
 
                                     'calc sum of fac across factors
-                                    For m As Integer = 0 To cfg.f("numBaseFactors").Value - 1
+                                    For m As Integer = 0 To cfg("numBaseFactors").Value - 1
                                         ' This is species i's share in factor k as a percentage of
                                         ' its total across factors. For example, contributions of
                                         ' 2, 6 and 12 sum to 20, so 6 gives 30. A non-positive
@@ -644,7 +644,7 @@ Partial Module Module1
 
                     'get sum of factor species value from base run -- used to calc species percentage
                     sumFac = 0
-                    For k As Integer = 0 To cfg.f("numBaseFactors").Value - 1
+                    For k As Integer = 0 To cfg("numBaseFactors").Value - 1
                         sumFac += base(currentRun - 1).speciesFactors(i, k)
                     Next k
 
@@ -683,21 +683,21 @@ Partial Module Module1
             ' factor.
             bootSheet.Cell(rowCtr, 0).Value = "(* = uncalculatable; + = greater than 999.9)"
             rowCtr += 1
-            For i As Integer = 1 To cfg.f("numBaseFactors").Value
+            For i As Integer = 1 To cfg("numBaseFactors").Value
                 ' Each factor name sits above the 90th column of its pair, at 2 + 2 × factor
                 ' index.
                 bootSheet.Cell(rowCtr, 2 + ((i - 1) * 2)).Value = dtFactorNames.Rows(selectedBootBaseRun - 1)(i - 1)
             Next i
             rowCtr += 1
             bootSheet.Cell(rowCtr, 1).Value = "Species"
-            For i As Integer = 1 To cfg.f("numBaseFactors").Value
+            For i As Integer = 1 To cfg("numBaseFactors").Value
                 bootSheet.Cell(rowCtr, 2 + ((i - 1) * 2)).Value = "90th"
                 bootSheet.Cell(rowCtr, 3 + ((i - 1) * 2)).Value = "95th"
             Next i
             rowCtr += 1
             For i As Integer = 0 To numModSpecies - 1
                 bootSheet.Cell(rowCtr, 1).Value = modSpeciesNames(i)
-                For j As Integer = 0 To cfg.f("numBaseFactors").Value - 1
+                For j As Integer = 0 To cfg("numBaseFactors").Value - 1
                     'need to convert to pct
                     If species(i).ddp90th(j) = -999 Then
                         bootSheet.Cell(rowCtr, 2 + (j * 2)).Value = "*"
@@ -734,7 +734,7 @@ Partial Module Module1
             bootSheet.Cell(rowCtr, colCtr).Value = runStatt
             rowCtr += 2
             colCtr += 2
-            For k As Integer = 0 To cfg.f("numBaseFactors").Value - 1
+            For k As Integer = 0 To cfg("numBaseFactors").Value - 1
 
                 bootSheet.Cell(rowCtr, colCtr).Value = dtFactorNames.Rows(selectedBootBaseRun - 1)(k)
                 colCtr += 1
@@ -747,7 +747,7 @@ Partial Module Module1
                 bootSheet.Cell(rowCtr, colCtr).Value = selectedBootBaseRun
                 colCtr += 1
                 bootSheet.Cell(rowCtr, colCtr).Value = modSpeciesNames(i)
-                For k As Integer = 0 To cfg.f("numBaseFactors").Value - 1
+                For k As Integer = 0 To cfg("numBaseFactors").Value - 1
                     colCtr += 1
                     bootSheet.Cell(rowCtr, colCtr).Value = CDbl(base(selectedBootBaseRun - 1).speciesFactors(i, k))
                 Next k
@@ -757,13 +757,13 @@ Partial Module Module1
         End If
 
         'Save as XLS file and free resources
-        If File.Exists(cfg.f("outFolder").Value & "\" & cfg.f("outFileQual").Value & _
+        If File.Exists(cfg("outFolder").Value & "\" & cfg("outFileQual").Value & _
                 "_diagnostics." & outputFileType.ToString.ToLower) Then
             ' This loops until the delete succeeds or the user picks Cancel. Both paths reach Exit
             ' While, and SaveAs below runs in either case.
             While True
                 Try
-                    File.Delete(cfg.f("outFolder").Value & "\" & cfg.f("outFileQual").Value & _
+                    File.Delete(cfg("outFolder").Value & "\" & cfg("outFileQual").Value & _
                             "_diagnostics." & outputFileType.ToString.ToLower)
                 Catch ex As Exception
                     Select Case MsgBox(ex.Message & vbNewLine & vbNewLine & "Please close all output files.", _
@@ -780,7 +780,7 @@ Partial Module Module1
         ' The path is outFolder\outFileQual_diagnostics.ext, with the extension being the
         ' lower-cased output type name. For example, qualifier run1 with type Xls gives
         ' run1_diagnostics.xls.
-        diagSpreadsheet.SaveAs(cfg.f("outFolder").Value & "\" & cfg.f("outFileQual").Value & _
+        diagSpreadsheet.SaveAs(cfg("outFolder").Value & "\" & cfg("outFileQual").Value & _
             "_diagnostics." & outputFileType.ToString.ToLower.ToLower)
 
         ' Close releases the spreadsheet object after saving.

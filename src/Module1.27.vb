@@ -186,7 +186,7 @@ Partial Module Module1
     ''' Formats value and right-aligns it to length, e.g. format "F2", length 8, value 3.14159 gives
     ''' "    3.14". Longer results are not truncated.
     ''' </summary>
-    Public Function RightFormat(ByVal formatString As String, ByVal length As Integer, ByVal value) As String
+    Public Function RightFormat(ByVal formatString As String, ByVal length As Integer, ByVal value As Object) As String
         Return String.Format("{0:" & formatString & "}", value).PadLeft(length)
     End Function
 

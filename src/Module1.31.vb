@@ -282,11 +282,11 @@ Partial Module Module1
         title &= " - " & dtFactorNames.Rows(currentRun - 1)(j - 1)
         If saveGraph Then
             If lastRightClick = "EESIntervalRatio_Factor" Then
-                bm = Graphs.DrawEESummaryGraph(title, "Species", "Ratio", modSpeciesNames, bs, bsDisp, disp, j - 1, Main.pbxEESIntervalRatio.Width, Main.pbxEESIntervalRatio.Height, False)
+                bm = Graphs.DrawEESummaryGraph(title, "Species", "Ratio", modSpeciesNames, bs, bsDisp, disp, j - 1, Main.pbxEESRatio.Width, Main.pbxEESRatio.Height, False)
             End If
             Exit Sub
         End If
-        Main.pbxEESIntervalRatio.Image = Graphs.DrawEESummaryGraph(title, "Species", "Ratio", modSpeciesNames, bs, bsDisp, disp, j - 1, Main.pbxEESIntervalRatio.Width, Main.pbxEESIntervalRatio.Height, False)
+        Main.pbxEESRatio.Image = Graphs.DrawEESummaryGraph(title, "Species", "Ratio", modSpeciesNames, bs, bsDisp, disp, j - 1, Main.pbxEESRatio.Width, Main.pbxEESRatio.Height, False)
 
     End Sub
 
@@ -340,11 +340,11 @@ Partial Module Module1
         title &= " - " & dtFactorNames.Rows(currentRun - 1)(j - 1)
         If saveGraph Then
             If lastRightClick = "CEESIntervalRatio_Factor" Then
-                bm = Graphs.DrawEESummaryGraph(title, "Species", "Ratio", modSpeciesNames, constrainedBS, constrainedBSDisp, constrainedDISP, j - 1, Main.pbxCEESIntervalRatio.Width, Main.pbxCEESIntervalRatio.Height, False)
+                bm = Graphs.DrawEESummaryGraph(title, "Species", "Ratio", modSpeciesNames, constrainedBS, constrainedBSDisp, constrainedDISP, j - 1, Main.pbxCEESRatio.Width, Main.pbxCEESRatio.Height, False)
             End If
             Exit Sub
         End If
-        Main.pbxCEESIntervalRatio.Image = Graphs.DrawEESummaryGraph(title, "Species", "Ratio", modSpeciesNames, constrainedBS, constrainedBSDisp, constrainedDISP, j - 1, Main.pbxCEESIntervalRatio.Width, Main.pbxCEESIntervalRatio.Height, False)
+        Main.pbxCEESRatio.Image = Graphs.DrawEESummaryGraph(title, "Species", "Ratio", modSpeciesNames, constrainedBS, constrainedBSDisp, constrainedDISP, j - 1, Main.pbxCEESRatio.Width, Main.pbxCEESRatio.Height, False)
 
     End Sub
 

@@ -24,6 +24,8 @@ Partial Module Module1
         ConstrainedBoot
         ConstrainedBSDISP
         ConstrainedDISP
+        constrainedBase = Constrained
+        bootstrapRun = Boot
     End Enum
     Public Enum FileType As Integer
         TXT = 0
@@ -31,6 +33,35 @@ Partial Module Module1
         XLS = 2
         XLSX = 3
     End Enum
+    Public Enum speciesCategory As Byte
+        Strong = 0
+        Weak = 1
+        Bad = 2
+    End Enum
+    Public Structure speciesType
+        Public name As String
+        Public category As Byte
+        Public units As String
+        Public nm As Integer
+        Public n As Integer
+        Public snRatio As Double
+        Public conMin, conMax As Double
+        Public con25th, con50th, con75th As Double
+        Public uncMin, uncMax As Double
+        Public ddp90th() As Double
+        Public ddp95th() As Double
+        Public baseDisplacement As Boolean
+        Public constrainedDisplacement As Boolean
+    End Structure
+    Public Structure structCurrentGraph
+        Public x, y As Single
+        Public xValue, yValue As Double
+        Public dateTime As Date
+        Public sampleID As String
+        Public sampleDT As Date
+        Public dataIndex As Integer
+        Public xSpecies, ySpecies As Integer
+    End Structure
     Public Structure baseResultsType
         'Mass concentration of the j-th species
         'for the i-th sample.

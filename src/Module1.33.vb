@@ -1,0 +1,73 @@
+Partial Module Module1
+
+#Region "CUScatterPlot"
+    ''' <summary>
+    ''' Draws the uncertainty of one species against its concentration over the modelled,
+    ''' non-missing samples. With saveGraph the image goes to bm; otherwise to the picture box.
+    ''' </summary>
+    Public Sub UpdateCUScatterPlot(ByVal speciesIndex As Integer, Optional ByVal saveGraph As Boolean = False, Optional ByRef bm As Bitmap = Nothing)
+        Dim names(0) As String
+        Dim xar(), yar(), zar() As Single
+        Dim xMin, xMax, yMin, yMax As Single
+        Dim xStr, yStr As String
+        Dim i, modCnt As Integer
+
+        If speciesIndex < 0 Or species Is Nothing OrElse speciesIndex > species.Length - 1 Then Exit Sub
+        If unc Is Nothing OrElse unc.GetLength(1) <> con.GetLength(1) Then Exit Sub
+
+        names(0) = species(speciesIndex).name
+        ReDim xar(con.GetLength(0) - 1)
+        ReDim yar(con.GetLength(0) - 1)
+        ReDim zar(con.GetLength(0) - 1)
+        ReDim currentGraphData(xar.Length - 1)
+
+        modCnt = 0
+        For i = 0 To xar.Length - 1
+            If modSample(i) = False Then Continue For
+            If mvSample(i) = True Then Continue For
+            xar(modCnt) = con(i, speciesIndex)
+            yar(modCnt) = unc(i, speciesIndex)
+            currentGraphData(modCnt).xSpecies = speciesIndex
+            currentGraphData(modCnt).ySpecies = speciesIndex
+            currentGraphData(modCnt).xValue = xar(modCnt)
+            currentGraphData(modCnt).yValue = yar(modCnt)
+            currentGraphData(modCnt).dateTime = allTimes(i)
+            currentGraphData(modCnt).sampleID = sampleID(i)
+            modCnt += 1
+        Next
+        ReDim Preserve xar(modCnt - 1)
+        ReDim Preserve yar(modCnt - 1)
+        ReDim Preserve zar(modCnt - 1)
+        ReDim Preserve currentGraphData(modCnt - 1)
+
+        xMin = 0.0 : xMax = 0.0 : yMin = 0.0 : yMax = 0.0
+        For i = 0 To modCnt - 1
+            xMin = Math.Min(xMin, xar(i)) : xMax = Math.Max(xMax, xar(i))
+            yMin = Math.Min(yMin, yar(i)) : yMax = Math.Max(yMax, yar(i))
+        Next
+        ' A species with no positive values gives no plot.
+        If xMax <= 0.0 Or yMax <= 0.0 Then
+            bm = Nothing
+            Main.pbxCUScatterPlot.Image = Nothing
+            Exit Sub
+        End If
+        xMin -= Math.Abs(0.02F * xMin) : xMax += 0.02F * xMax
+        yMin -= Math.Abs(0.02F * yMin) : yMax += 0.02F * yMax
+
+        xStr = "Concentration"
+        yStr = "Uncertainty"
+        If haveUnits = True Then
+            xStr &= " (" & species(speciesIndex).units & ")"
+            yStr &= " (" & species(speciesIndex).units & ")"
+        End If
+
+        If saveGraph = True Then
+            bm = Graphs.DrawScatterPlotGraph(names, xStr, xar, xMin, xMax, yStr, yar, yMin, yMax, "z", zar, 0, 0, Main.pbxCUScatterPlot.Width, Main.pbxCUScatterPlot.Height, False)
+        Else
+            Main.pbxCUScatterPlot.Image = Graphs.DrawScatterPlotGraph(names, xStr, xar, xMin, xMax, yStr, yar, yMin, yMax, "z", zar, 0, 0, Main.pbxCUScatterPlot.Width, Main.pbxCUScatterPlot.Height, False)
+            pointBox = False
+        End If
+    End Sub
+#End Region
+
+End Module
