@@ -62,82 +62,7 @@ Partial Public Class Main
         btnStopRuns.Focus()
         pgbRuns.Value = 5
 
-        modelRunning = True
-        System.Windows.Forms.Application.DoEvents()
-
-        Dim modelProcess As New Process()
-
-        modelProcess.StartInfo.FileName = me2exeName
-
-        ' arguments are the script name and nothing else
-
-        modelProcess.StartInfo.Arguments = scriptName
-
-        ' make sure all data file names are full paths to file locations because hardwired to work on files in same folder as the executable, and working directory otherwise shifts to temp folder
-        modelProcess.StartInfo.WorkingDirectory = Application.StartupPath & "\"
-
-        ' this sets the option to not show the DOs console window
-        modelProcess.StartInfo.WindowStyle = ProcessWindowStyle.Minimized
-        modelProcess.Start()
-
-        ' first set to machine core 0 (of possible multiple cores), then within PMF make sure to spawn threads to put pfer iterations on that core, only.  rest of the cores go for DISP runs
-
-        modelProcess.ProcessorAffinity = CType(1, IntPtr) ' machien core 0 in hex.
-        modelProcess.PriorityClass = System.Diagnostics.ProcessPriorityClass.Idle ' idle priority for new instance
-
-        Dim timeCheck As DateTime = Now()
-        ' This loop polls instead of waiting so the form stays responsive. DoEvents lets the Stop
-        ' button click set stopButtonPressed while the model is running.
-        While (Not modelProcess.HasExited)
-
-            Dim ss As String
-            ' Seconds is the seconds part of the span, not the total. Because the loop checks
-            ' continuously, it trips as soon as one second has passed, so the status file is
-            ' polled about once per second.
-            If (Now() - timeCheck).Seconds >= 1 Then
-                timeCheck = Now()
-                ' should have colleted base runs by now.
-
-                Try
-                    ' have to use these file constructors to allow readiing of active runstatus file by more than one process at a time, in case two Main processes are running
-
-                    Dim statusFileStream As System.IO.Stream = System.IO.File.Open(statusFileName, IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
-                    Dim statusFileStreamReader As System.IO.StreamReader = New StreamReader(statusFileStream)
-                    ss = statusFileStreamReader.ReadToEnd()
-                    statusFileStreamReader.Close()
-                    statusFileStream.Close()
-
-                    ' The run count is read from the fixed columns 14 to 21 of the status file. If
-                    ' the file is missing, still short or not yet numeric, the exception is
-                    ' swallowed and the bar keeps its last value until the next poll. The -1 drops
-                    ' the final tally run from the count.
-                    Dim i2 As Integer = CInt(ss.Substring(14, 8)) - 1 'the  -1 is to eliminate the last run (which is the base run tally run)
-                    If i2 = 0 Then i2 = 1
-                    ' Only 90 % of the bar is spent on model runs. For example, with j = 20 runs
-                    ' and i2 = 10, the value is 10 / 20 * 100 * 0.9 = 45. The remaining 10 %
-                    ' covers reading and writing results.
-                    pgbRuns.Value = CInt(CDbl(i2) / j * 100.0 * 0.9) ' make the last 10 % of the progress occur during bootstrap analysis
-                Catch
-                End Try
-
-
-
-            End If
-
-            Application.DoEvents()
-
-            If stopButtonPressed Then
-                ' Killing the model lets HasExited end the loop. The stop branch below then skips
-                ' all result processing.
-                If Not modelProcess.HasExited Then modelProcess.Kill()
-            End If
-
-
-
-        End While
-
-        pgbRuns.Style = ProgressBarStyle.Blocks
-        modelRunning = False
+        RunModel(j, pgbRuns)
         ' A run that fails CheckRunStatus is handled the same way as a user stop. The flag is
         ' reset so the next run is not killed at once.
         If stopButtonPressed = True OrElse CheckRunStatus() = False Then
@@ -248,8 +173,6 @@ EndRunQuitProcessing:
 
         Me.Cursor = Windows.Forms.Cursors.Default
         System.Windows.Forms.Application.DoEvents()
-        ' This releases the process handle on both the normal path and the stopped path.
-        modelProcess.Close()
         btnStopRuns.Enabled = False
         runInProgress = False
         CheckStatus()
@@ -387,6 +310,92 @@ EndRunQuitProcessing:
         dgvBaseRuns.Rows.Clear()
         CheckStatus()
 
+    End Sub
+
+    ''' <summary>
+    ''' Starts the model in the startup folder and polls its status file until it exits, moving
+    ''' bar for j runs. Every run handler goes through here; Stop kills the model.
+    ''' </summary>
+    Public Sub RunModel(ByVal j As Integer, ByVal bar As ProgressBar)
+        Dim statusFileName As String = Application.StartupPath & "\pmfstatus.txt"
+        modelRunning = True
+        System.Windows.Forms.Application.DoEvents()
+
+        Dim modelProcess As New Process()
+
+        modelProcess.StartInfo.FileName = me2exeName
+
+        ' arguments are the script name and nothing else
+
+        modelProcess.StartInfo.Arguments = scriptName
+
+        ' make sure all data file names are full paths to file locations because hardwired to work on files in same folder as the executable, and working directory otherwise shifts to temp folder
+        modelProcess.StartInfo.WorkingDirectory = Application.StartupPath
+
+        ' this sets the option to not show the DOs console window
+        modelProcess.StartInfo.WindowStyle = ProcessWindowStyle.Minimized
+        modelProcess.Start()
+
+        ' first set to machine core 0 (of possible multiple cores), then within PMF make sure to spawn threads to put pfer iterations on that core, only.  rest of the cores go for DISP runs
+
+        modelProcess.ProcessorAffinity = CType(1, IntPtr) ' machien core 0 in hex.
+        modelProcess.PriorityClass = System.Diagnostics.ProcessPriorityClass.Idle ' idle priority for new instance
+
+        Dim timeCheck As DateTime = Now()
+        ' This loop polls instead of waiting so the form stays responsive. DoEvents lets the Stop
+        ' button click set stopButtonPressed while the model is running.
+        While (Not modelProcess.HasExited)
+
+            Dim ss As String
+            ' Seconds is the seconds part of the span, not the total. Because the loop checks
+            ' continuously, it trips as soon as one second has passed, so the status file is
+            ' polled about once per second.
+            If (Now() - timeCheck).Seconds >= 1 Then
+                timeCheck = Now()
+                ' should have colleted base runs by now.
+
+                Try
+                    ' have to use these file constructors to allow readiing of active runstatus file by more than one process at a time, in case two Main processes are running
+
+                    Dim statusFileStream As System.IO.Stream = System.IO.File.Open(statusFileName, IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
+                    Dim statusFileStreamReader As System.IO.StreamReader = New StreamReader(statusFileStream)
+                    ss = statusFileStreamReader.ReadToEnd()
+                    statusFileStreamReader.Close()
+                    statusFileStream.Close()
+
+                    ' The run count is read from the fixed columns 14 to 21 of the status file. If
+                    ' the file is missing, still short or not yet numeric, the exception is
+                    ' swallowed and the bar keeps its last value until the next poll. The -1 drops
+                    ' the final tally run from the count.
+                    Dim i2 As Integer = CInt(ss.Substring(14, 8)) - 1 'the  -1 is to eliminate the last run (which is the base run tally run)
+                    If i2 = 0 Then i2 = 1
+                    ' Only 90 % of the bar is spent on model runs. For example, with j = 20 runs
+                    ' and i2 = 10, the value is 10 / 20 * 100 * 0.9 = 45. The remaining 10 %
+                    ' covers reading and writing results.
+                    bar.Value = CInt(CDbl(i2) / j * 100.0 * 0.9) ' make the last 10 % of the progress occur during bootstrap analysis
+                Catch
+                End Try
+
+
+
+            End If
+
+            Application.DoEvents()
+
+            If stopButtonPressed Then
+                ' Killing the model lets HasExited end the loop. The stop branch below then skips
+                ' all result processing.
+                If Not modelProcess.HasExited Then modelProcess.Kill()
+            End If
+
+
+
+        End While
+
+        bar.Style = ProgressBarStyle.Blocks
+        modelRunning = False
+        ' This releases the process handle on both the normal path and the stopped path.
+        modelProcess.Close()
     End Sub
 
     Private Sub btnStopRuns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStopRuns.Click
