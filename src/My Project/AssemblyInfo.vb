@@ -10,3 +10,4 @@ Imports System.Runtime.InteropServices
 <Assembly: ComVisible(False)>
 <Assembly: AssemblyVersion("2.0.0.0")>
 <Assembly: AssemblyFileVersion("2.0.0.0")>
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("DORRINIX.Tests")>

@@ -1,0 +1,15 @@
+<Collection("MainForm")>
+Public Class StartTests
+    <Fact>
+    Public Sub LoadShowsDataFilesTabAndRemovesResultTabs()
+        OnUI(Sub()
+                 Dim f = MainForm
+                 Assert.True(CBool(Field("loaded")))
+                 Assert.Same(f.tpgInputData, f.tcMain.SelectedTab)
+                 Assert.Same(f.tpgDataFiles, f.tcInputData.SelectedTab)
+                 Assert.False(f.tcMain.TabPages.Contains(f.tpgModelExecution))
+                 Assert.False(f.tcMain.TabPages.Contains(f.tpgBaseModelResults))
+                 Assert.NotNull(DORRINIX.Module1.cfg("configFile"))
+             End Sub)
+    End Sub
+End Class
