@@ -120,20 +120,21 @@ Partial Module Module1
                 strength = valFpeak(currentFpeakRun)
                 root = "PMF_ab_Fpeak" & currentFpeakRun
             Case rnType.FpeakBoot
-                ' Bootstraps the Fpeak run currently selected.
+                ' Bootstraps the Fpeak run currently selected. The Fpeak and constrained
+                ' bootstrap seeds are not always in cfg; their boxes hold them then.
                 numRuns = 2 * CInt(cfg("txtNumFpeakBootRuns").Value) + 1
                 startRun = selectedFpeakBaseRun
                 contrun = bootContrun
                 resort = 1
                 strength = valFpeak(currentFpeak)
-                seed = CfgOrText("txtFpeakBootRandomSeed", Main.txtFpeakBootRandomSeed)
+                seed = If(IsNothing(cfg("txtFpeakBootRandomSeed")), Main.txtFpeakBootRandomSeed.Text, cfg("txtFpeakBootRandomSeed").Value)
             Case rnType.Constrained
                 startRun = constrainedBaseRun
             Case rnType.ConstrainedBoot, rnType.ConstrainedBSDISP
                 numRuns = 2 * CInt(cfg("txtNumConstrainedBootRuns").Value) + 1
                 startRun = constrainedBaseRun
                 contrun = bootContrun
-                seed = CfgOrText("txtConstrainedBootRandomSeed", Main.txtConstrainedBootRandomSeed)
+                seed = If(IsNothing(cfg("txtConstrainedBootRandomSeed")), Main.txtConstrainedBootRandomSeed.Text, cfg("txtConstrainedBootRandomSeed").Value)
             Case rnType.DISP
                 startRun = CInt(Val(Main.txtSelectedDISPBaseRun.Text))
             Case rnType.ConstrainedDISP
@@ -261,12 +262,6 @@ Partial Module Module1
             Return New Random().Next()
         End If
         Return CInt(seed)
-    End Function
-
-    ' The constrained and Fpeak bootstrap seeds are not always in cfg; their boxes hold them then.
-    Private Function CfgOrText(ByVal key As String, ByVal box As TextBox) As String
-        If IsNothing(cfg(key)) Then Return box.Text
-        Return cfg(key).Value
     End Function
 
 #End Region
