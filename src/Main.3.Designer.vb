@@ -993,7 +993,7 @@ Partial Class Main
         'dgvcDISP
         '
         Me.dgvcDISP.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        Me.dgvcDISP.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.dgvcDISP.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.dgvcDISP.HeaderText = "Displacement"
         Me.dgvcDISP.Name = "dgvcDISP"
         Me.dgvcDISP.Width = 77

@@ -149,7 +149,7 @@ Partial Class Main
         'dgvcDISP3
         '
         Me.dgvcDISP3.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
-        Me.dgvcDISP3.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.dgvcDISP3.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.dgvcDISP3.HeaderText = "Displacement"
         Me.dgvcDISP3.Name = "dgvcDISP3"
         Me.dgvcDISP3.Width = 77

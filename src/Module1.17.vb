@@ -318,8 +318,8 @@ Partial Module Module1
                 My.Forms.Main.tscbBBSFactors.Items.Add(dtFactorNames.Rows(selectedBootBaseRun - 1).Item(i - 1))
             End If
         Next i
-        ' SelectedIndex is zero-based, so currentFactor 0 selects the first factor name.
-        My.Forms.Main.tscbBBSFactors.SelectedIndex = currentFactor
+        ' SelectedIndex is zero-based, so currentFactor 1 selects the first factor name.
+        My.Forms.Main.tscbBBSFactors.SelectedIndex = currentFactor - 1
 
     End Sub
 

@@ -389,8 +389,7 @@ Partial Module Module1
             End If
         Next
 
-        ' Unlike the dispersion tab, currentFactor is used as the index without shifting.
-        Main.tscbCBSFactors.SelectedIndex = currentFactor
+        Main.tscbCBSFactors.SelectedIndex = currentFactor - 1
     End Sub
     Sub UpdateConstrainedBootBoxPlotGraphs(ByVal i As Integer, ByVal j As Integer, Optional ByVal saveGraph As Boolean = False, Optional ByRef bm As Bitmap = Nothing)
         Dim totalAmount As Double

@@ -19,7 +19,7 @@ Partial Module Module1
         Dim streamMoreParams As New StreamWriter(Application.StartupPath & "\moreparams.txt")
         streamMoreParams.WriteLine("/numgpulls numfpulls  gkeyinput  fkeyinput  numconstweights")
         Dim dvMoreparams As New DataView(constraints)
-        dvMoreparams.RowFilter = "SpeciesIndex > 0 AND (Type = 'Pull Down Maximally' OR " & _
+        dvMoreparams.RowFilter = "SpeciesIndex >= 0 AND (Type = 'Pull Down Maximally' OR " & _
                                  "Type = 'Pull Up Maximally' OR " & _
                                  "Type = 'Pull to Value')"
 
@@ -27,7 +27,7 @@ Partial Module Module1
         ' index are G (contribution) pulls.
         numFpulls = dvMoreparams.Count
 
-        dvMoreparams.RowFilter = "SpeciesIndex > 0 AND NOT (Type = 'Pull Down Maximally' OR " & _
+        dvMoreparams.RowFilter = "SpeciesIndex >= 0 AND NOT (Type = 'Pull Down Maximally' OR " & _
                                 "Type = 'Pull Up Maximally' OR " & _
                                 "Type = 'Pull to Value')"
 
@@ -35,13 +35,13 @@ Partial Module Module1
         ' matrices are written.
         fkey = CInt(IIf(dvMoreparams.Count > 0, 1, 0))
 
-        dvMoreparams.RowFilter = "ModTimeIndex > 0 AND (Type = 'Pull Down Maximally' OR " & _
+        dvMoreparams.RowFilter = "ModTimeIndex >= 0 AND (Type = 'Pull Down Maximally' OR " & _
                                       "Type = 'Pull Up Maximally' OR " & _
                                       "Type = 'Pull to Value')"
 
         numGpulls = dvMoreparams.Count
 
-        dvMoreparams.RowFilter = "ModTimeIndex > 0 AND NOT (Type = 'Pull Down Maximally' OR " & _
+        dvMoreparams.RowFilter = "ModTimeIndex >= 0 AND NOT (Type = 'Pull Down Maximally' OR " & _
                                  "Type = 'Pull Up Maximally' OR " & _
                                  "Type = 'Pull to Value')"
 
@@ -49,11 +49,11 @@ Partial Module Module1
         ' matrices are written.
         gkey = CInt(IIf(dvMoreparams.Count > 0, 1, 0))
 
-        ' Rows with an expression count as G pulls when their contribution cell is set and as F
+        ' Rows with an expression count as G pulls when their contribution cell holds True and as F
         ' pulls otherwise. Rows with no expression are not counted.
         For Each rowExpressions As DataGridViewRow In Main.dgvExpressions.Rows
             If Not IsNothing(rowExpressions.Cells("dgvcExpression").Value) Then
-                If Not IsNothing(rowExpressions.Cells("dgvcContribution").Value) Then
+                If Not IsNothing(rowExpressions.Cells("dgvcContribution").Value) AndAlso Not rowExpressions.Cells("dgvcContribution").Value = "" AndAlso CBool(rowExpressions.Cells("dgvcContribution").Value) Then
                     numGpulls += 1
                 Else
                     numFpulls += 1
@@ -303,6 +303,7 @@ Partial Module Module1
                     ' factor count.
                     If iSp = cfg("numBaseFactors").Value Then
                         MsgBox("Factor not found.  Please insure that all factors belong to this run.")
+                        streamMoreParams.Close()
                         Exit Function
                     End If
 
@@ -314,6 +315,7 @@ Partial Module Module1
 
                     If i = numModSpecies Then
                         MsgBox("Species name not found while writing MoreParams file.")
+                        streamMoreParams.Close()
                         Exit Function
                     End If
 

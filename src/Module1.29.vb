@@ -233,8 +233,8 @@ Partial Module Module1
             If i = 0 Then Continue For
             Main.tscbFBSFactors.Items.Add(dtFactorNames.Rows(selectedFpeakBaseRun - 1)(i - 1))
         Next
-        ' currentFactor is a zero-based index into this list and must be below numBaseFactors.
-        Main.tscbFBSFactors.SelectedIndex = currentFactor
+        ' currentFactor is one-based, as in UpdateCurrentFactor.
+        Main.tscbFBSFactors.SelectedIndex = currentFactor - 1
     End Sub
 
     ''' <summary>

@@ -281,7 +281,7 @@ Partial Module Module1
         Dim title As String = "Error Estimation Interval Ratio Summary - Run " & currentRun.ToString
         title &= " - " & dtFactorNames.Rows(currentRun - 1)(j - 1)
         If saveGraph Then
-            If lastRightClick = "EESIntervalRatio_Factor" Then
+            If lastRightClick = "EESRatio_Factor" Then
                 bm = Graphs.DrawEESummaryGraph(title, "Species", "Ratio", modSpeciesNames, bs, bsDisp, disp, j - 1, Main.pbxEESRatio.Width, Main.pbxEESRatio.Height, False)
             End If
             Exit Sub

@@ -479,6 +479,8 @@ Partial Module Module1
         Dim s As String
         Dim n As Integer
 
+        If IsNothing(cfg("categories")) Then Exit Sub
+
         ' The string's length sets the size of savedCategories. An empty string gives an empty
         ' array.
         s = cfg("categories").Value

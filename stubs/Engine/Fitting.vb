@@ -4,7 +4,8 @@
 ' F, as a small bounded least-squares problem. In robust mode a scaled residual e beyond alpha
 ' counts as 2*alpha*|e| - alpha^2 instead of e^2 (Q(robust)); the weights are renewed each sweep.
 ' Penalties (Fpeak and constraints) add mu * ((sum c*v - target) / scale)^2 terms (Q(aux)).
-' After each G step the G columns are scaled to mean 1 and F carries the units.
+' After each G step the G columns are scaled to mean 1 and F carries the units; a factor's
+' strength is the product of the scale factors applied to it.
 
 ''' <summary>One factor solution: G (samples x factors), F (factors x species) and its Q values.</summary>
 Public Class Solution
@@ -171,6 +172,7 @@ Public Class Model
             For j = 0 To S - 1
                 Accumulate(a, b, ft(j), wi(j), xi(j))
             Next
+            Mirror(a)
             AddPenalties(gPenalties(i), True, i, sol, a, b)
             Solve(a, b, sol.G(i), GLo(i), GHi(i))
         Next
@@ -183,6 +185,7 @@ Public Class Model
             For i = 0 To T - 1
                 Accumulate(a, b, sol.G(i), W(i)(j) * Counts(i), X(i)(j))
             Next
+            Mirror(a)
             AddPenalties(fPenalties(j), False, j, sol, a, b)
             For n = 0 To NF - 1 : column(n) = sol.F(n)(j) : Next
             Solve(a, b, column, FLo(j), FHi(j))
@@ -190,13 +193,19 @@ Public Class Model
         Next
     End Sub
 
-    ''' <summary>Adds w * (x - v.y)^2 to the quadratic y'Ay - 2b'y.</summary>
+    ''' <summary>Adds w * (x - v.y)^2 to the quadratic y'Ay - 2b'y (lower triangle of A only).</summary>
     Private Sub Accumulate(a As Double()(), b As Double(), v As Double(), w As Double, x As Double)
         If w = 0 Then Return
         For k = 0 To NF - 1
             Dim wv = w * v(k), ak = a(k)
             b(k) += wv * x
-            For l = 0 To NF - 1 : ak(l) += wv * v(l) : Next
+            For l = 0 To k : ak(l) += wv * v(l) : Next
+        Next
+    End Sub
+
+    Private Sub Mirror(a As Double()())
+        For k = 0 To NF - 1
+            For l = k + 1 To NF - 1 : a(k)(l) = a(l)(k) : Next
         Next
     End Sub
 
@@ -219,7 +228,7 @@ Public Class Model
 
     ''' <summary>Minimises y'Ay - 2b'y within [lo, hi] by coordinate descent, starting from y.</summary>
     Private Shared Sub Solve(a As Double()(), b As Double(), y As Double(), lo As Double(), hi As Double())
-        For pass = 1 To 50
+        For pass = 1 To 10
             Dim change = 0.0, size = 0.0
             For k = 0 To y.Length - 1
                 Dim value = y(k)
@@ -234,7 +243,7 @@ Public Class Model
                 change = Max(change, Abs(value - y(k))) : size = Max(size, Abs(value))
                 y(k) = value
             Next
-            If change <= 0.000000001 * size Then Exit For
+            If change <= 0.000001 * size Then Exit For
         Next
     End Sub
 

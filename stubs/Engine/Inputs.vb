@@ -72,15 +72,15 @@ Public Class Settings
     ''' <summary>The run kind when / runtype is absent: from the output root, then the flags.</summary>
     Private Function KindFromNames(contrun As Double()) As String
         Dim name = Root.ToLowerInvariant()
-        Dim constrained = name.Contains("constrained") OrElse File.Exists("moreparams.txt")
-        Dim prefix = If(constrained, "Constrained", "")
+        Dim prefix = If(name.Contains("constrained") OrElse File.Exists("moreparams.txt"), "Constrained", "")
         If name.Contains("bsdisp") Then Return prefix & "BSDISP"
         If name.Contains("disp") Then Return prefix & "DISP"
         If name.Contains("fpeak") Then Return If(name.Contains("boot"), "FpeakBoot", "Fpeak")
+        If name.Contains("constrained") Then Return If(name.Contains("boot"), "ConstrainedBoot", "Constrained")
+        If name.Contains("boot") Then Return "Boot"
         If name.EndsWith("base") OrElse contrun(0) = 0 Then Return "Base"
-        If name.Contains("boot") OrElse (contrun.Length > 1 AndAlso contrun(1) = 1) Then Return prefix & "Boot"
-        If FpeakStrength <> 0 Then Return "Fpeak"
-        Return "Constrained"
+        If contrun.Length > 1 AndAlso contrun(1) = 1 Then Return prefix & "Boot"
+        Return If(FpeakStrength <> 0, "Fpeak", "Constrained")
     End Function
 
     Private Function Need(key As String) As String

@@ -82,7 +82,7 @@ Module Runs
             Case "DISP"
                 If family = "Base" Then model.Fit(start, MaxSweeps, Tolerance)
                 Dim flags = If(ini.DispSpecies, Enumerable.Repeat(True, ini.S).ToArray())
-                Dim d = Displace(model, start, flags, ini.DispDQ, 6, True)
+                Dim d = Displace(model, start, flags, ini.DispDQ, 5, True)
                 Log(String.Format(Inv, "DISP: largest decrease in Q {0:F4}, swaps {1}", d.Decrease, String.Join(" ", d.Swaps)))
                 WriteDisp(d, ini.DispDQ)
             Case "BSDISP"
@@ -260,7 +260,7 @@ Module Runs
         Dim trial = sol.Copy()
         trial.F(n)(j) = v
         model.FLo(j)(n) = v : model.FHi(j)(n) = v
-        model.Fit(trial, 100, 0.00001)
+        model.Fit(trial, 60, 0.00001)
         model.FLo(j)(n) = lo : model.FHi(j)(n) = hi
         Dim dQ = trial.QAux - d.Q0
         d.Decrease = Min(d.Decrease, dQ)
