@@ -20,9 +20,15 @@ Partial Public Class Main
     End Sub
 
     Private Sub btnNewConfig_Click(sender As Object, e As EventArgs) Handles btnNewConfig.Click
-        ' An empty cfg makes RestoreFromCfg reset the form to its defaults.
+        ' An empty cfg makes RestoreFromCfg reset the form to its defaults. It repaints first, and
+        ' CheckStatus would then add a key; with loaded cleared it changes nothing.
+        loaded = False
         cfg.Clear()
         RestoreFromCfg(e)
+        ' A file that is not there leaves cfg with the defaults ReadConfig adds, as at a start
+        ' without DORRINIX.cfg; later handlers read those keys.
+        ReadConfig(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".cfg"))
+        loaded = True
         CheckStatus()
     End Sub
 
@@ -41,7 +47,6 @@ Partial Public Class Main
 
         txtConfigFile.Text = SaveFileDialog1.FileName
         btnSaveConfig_Click(sender, e)
-        CheckStatus()
     End Sub
 
     Private Sub btnEditConfig_Click(sender As Object, e As EventArgs) Handles btnEditConfig.Click
@@ -114,11 +119,15 @@ Partial Public Class Main
         UpdateConcentrationTimeSeries(False, Nothing)
     End Sub
 
+    Private Sub clbSpecies_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles clbSpecies.ItemCheck
+        ' The check changes after this event, so the time series is redrawn by the page's Paint.
+        tpgConcentrationTimeSeries.Invalidate()
+    End Sub
+
     Private Sub btnClearSelections_Click(sender As Object, e As EventArgs) Handles btnClearSelections.Click
         For i As Integer = 0 To clbSpecies.Items.Count - 1
             clbSpecies.SetItemChecked(i, False)
         Next
-        UpdateConcentrationTimeSeries(False, Nothing)
     End Sub
 
     ''' <summary>

@@ -82,8 +82,9 @@ Partial Public Class Main
         haveBaseBSDISPResults = False
         bsDisp = Nothing
 
-        Dim j As Integer = CInt(cfg("numBootRuns").Value)
-        ' The resamples are drawn as for the bootstrap runs, with the same block size and seed.
+        ' One case per bootstrap run made; its resamples are drawn as for the bootstrap runs, with
+        ' the same block size and seed (a numbered seed gives the same resamples).
+        Dim j As Integer = boot.Length
         WriteBSCounts3(CInt(cfg("bootBlockSize").Value), j, cfg("bootRandomSeed").Value)
 
         runInProgress = True
@@ -157,10 +158,10 @@ Partial Public Class Main
 
     ''' <summary>
     ''' Rows of dgvBaseBSDISP are species by name; the Displacement column picks the species that
-    ''' BS-DISP displaces.
+    ''' BS-DISP displaces. While a row is being added its name cell may still be empty.
     ''' </summary>
     Private Sub dgvBaseBSDISP_CellValueChanged(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvBaseBSDISP.CellValueChanged
-        If e.RowIndex < 0 OrElse e.ColumnIndex <> dgvcDISP.Index Then Exit Sub
+        If e.RowIndex < 0 OrElse e.ColumnIndex <> dgvcDISP.Index OrElse IsNothing(dgvBaseBSDISP(1, e.RowIndex).Value) Then Exit Sub
         Dim s As Integer = LookupSpeciesName(CStr(dgvBaseBSDISP(1, e.RowIndex).Value))
         If s >= 0 Then species(s).baseDisplacement = CBool(dgvBaseBSDISP(e.ColumnIndex, e.RowIndex).Value)
     End Sub
@@ -266,10 +267,10 @@ Partial Public Class Main
     End Sub
 
     ' As the other tab-page Paint handlers: the page becomes the current sub-tab and the status
-    ' labels are hidden.
+    ' labels are hidden. CheckStatus is not called: under Mono its removing of tab pages repaints
+    ' the page, so it would repaint without end.
     Private Sub ShowErrorEstimationPage(ByVal page As TabPage)
         currentSubTab = page.Name
-        CheckStatus()
         tssl1.Visible = False
         tssl2.Visible = False
         tssl3.Visible = False

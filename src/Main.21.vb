@@ -422,9 +422,10 @@ Partial Public Class Main
         End If
     End Sub
 
+    ' CheckStatus is left to the actions on the page: its removing and re-inserting of tab pages
+    ' repaints this page under Mono, so calling it here would repaint without end.
     Private Sub tpgConstrainedRun_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgConstrainedRun.Paint
         currentSubTab = tpgConstrainedRun.Name
-        CheckStatus()
         If btnShowHide.Text = "Hide" Then optCustom_CheckedChanged(sender, e)
         tssl1.Visible = False
         tssl2.Visible = False

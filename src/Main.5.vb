@@ -150,11 +150,11 @@ Partial Public Class Main
         Else
             ' The input tab pages and the model execution page are removed together, matching the
             ' pages inserted above.
-            tcInputData.TabPages.Remove(tpgConcentrationUncertainty)
-            tcInputData.TabPages.Remove(tpgConcentrationScatterPlot)
-            tcInputData.TabPages.Remove(tpgConcentrationTimeSeries)
-            tcInputData.TabPages.Remove(tpgDataExceptions)
-            tcMain.TabPages.Remove(tpgModelExecution)
+            If tcInputData.TabPages.Contains(tpgConcentrationUncertainty) Then tcInputData.TabPages.Remove(tpgConcentrationUncertainty)
+            If tcInputData.TabPages.Contains(tpgConcentrationScatterPlot) Then tcInputData.TabPages.Remove(tpgConcentrationScatterPlot)
+            If tcInputData.TabPages.Contains(tpgConcentrationTimeSeries) Then tcInputData.TabPages.Remove(tpgConcentrationTimeSeries)
+            If tcInputData.TabPages.Contains(tpgDataExceptions) Then tcInputData.TabPages.Remove(tpgDataExceptions)
+            If tcMain.TabPages.Contains(tpgModelExecution) Then tcMain.TabPages.Remove(tpgModelExecution)
             Me.optReplaceMVPoints.Enabled = False
             Me.optExcludeMVSamples.Enabled = False
         End If
@@ -165,9 +165,9 @@ Partial Public Class Main
             ' Insert(2, ...) needs at least two pages already in tcMain.
             If Not tcMain.TabPages.Contains(tpgRotationalTools) Then tcMain.TabPages.Insert(2, hdntpgRotationalTools)
         Else
-            tcModelExecution.TabPages.Remove(tpgBaseModelResults)
+            If tcModelExecution.TabPages.Contains(tpgBaseModelResults) Then tcModelExecution.TabPages.Remove(tpgBaseModelResults)
 
-            tcMain.TabPages.Remove(tpgRotationalTools)
+            If tcMain.TabPages.Contains(tpgRotationalTools) Then tcMain.TabPages.Remove(tpgRotationalTools)
         End If
 
         If haveBootResults Then
@@ -175,31 +175,31 @@ Partial Public Class Main
             ' On the base runs sub-tab, the EE summary page is removed and then appended again at
             ' Count. This moves it behind any result page just added, so it stays the last tab.
             ' The same pair of lines repeats in each of the three result blocks for this reason.
-            If currentSubTab = "tpgBaseModelRuns" Then tcModelExecution.TabPages.Remove(tpgBaseEESummary)
+            If currentSubTab = "tpgBaseModelRuns" Then If tcModelExecution.TabPages.Contains(tpgBaseEESummary) Then tcModelExecution.TabPages.Remove(tpgBaseEESummary)
             If Not tcModelExecution.TabPages.Contains(tpgBaseEESummary) Then tcModelExecution.TabPages.Insert(tcModelExecution.TabPages.Count, hdntpgBaseEESummary)
         Else
-            tcModelExecution.TabPages.Remove(tpgBaseModelBootstrapResults)
+            If tcModelExecution.TabPages.Contains(tpgBaseModelBootstrapResults) Then tcModelExecution.TabPages.Remove(tpgBaseModelBootstrapResults)
         End If
 
         If haveBaseBSDISPResults Then
             If Not tcModelExecution.TabPages.Contains(tpgBaseModelBSDISPResults) Then tcModelExecution.TabPages.Insert(tcModelExecution.TabPages.Count, hdntpgBaseBSDISPResults)
-            If currentSubTab = "tpgBaseModelRuns" Then tcModelExecution.TabPages.Remove(tpgBaseEESummary)
+            If currentSubTab = "tpgBaseModelRuns" Then If tcModelExecution.TabPages.Contains(tpgBaseEESummary) Then tcModelExecution.TabPages.Remove(tpgBaseEESummary)
             If Not tcModelExecution.TabPages.Contains(tpgBaseEESummary) Then tcModelExecution.TabPages.Insert(tcModelExecution.TabPages.Count, hdntpgBaseEESummary)
         Else
-            tcModelExecution.TabPages.Remove(tpgBaseModelBSDISPResults)
+            If tcModelExecution.TabPages.Contains(tpgBaseModelBSDISPResults) Then tcModelExecution.TabPages.Remove(tpgBaseModelBSDISPResults)
         End If
 
         If haveBaseDISPResults Then
             If Not tcModelExecution.TabPages.Contains(tpgBaseModelDISPResults) Then tcModelExecution.TabPages.Insert(tcModelExecution.TabPages.Count, tpgBaseModelDISPResults)
-            If currentSubTab = "tpgBaseModelRuns" Then tcModelExecution.TabPages.Remove(tpgBaseEESummary)
+            If currentSubTab = "tpgBaseModelRuns" Then If tcModelExecution.TabPages.Contains(tpgBaseEESummary) Then tcModelExecution.TabPages.Remove(tpgBaseEESummary)
             If Not tcModelExecution.TabPages.Contains(tpgBaseEESummary) Then tcModelExecution.TabPages.Insert(tcModelExecution.TabPages.Count, hdntpgBaseEESummary)
         Else
-            tcModelExecution.TabPages.Remove(tpgBaseModelDISPResults)
+            If tcModelExecution.TabPages.Contains(tpgBaseModelDISPResults) Then tcModelExecution.TabPages.Remove(tpgBaseModelDISPResults)
         End If
 
         ' The EE summary is shown while at least one of bootstrap, BS-DISP or DISP results exists.
         ' It is removed only when all three are absent.
-        If Not haveBootResults And Not haveBaseBSDISPResults And Not haveBaseDISPResults Then tcModelExecution.TabPages.Remove(tpgBaseEESummary)
+        If Not haveBootResults And Not haveBaseBSDISPResults And Not haveBaseDISPResults Then If tcModelExecution.TabPages.Contains(tpgBaseEESummary) Then tcModelExecution.TabPages.Remove(tpgBaseEESummary)
 
 
         If haveFpeakResults Then
@@ -213,11 +213,11 @@ Partial Public Class Main
             If Not tcFpeakRotation.TabPages.Contains(tpgFpeakDiag) Then tcFpeakRotation.TabPages.Insert(5, hdntpgFpeakDiagnostics)
 
         Else
-            tcFpeakRotation.TabPages.Remove(tpgFpeakProfilesContribs)
-            tcFpeakRotation.TabPages.Remove(tpgFpeakFactorFingerprints)
-            tcFpeakRotation.TabPages.Remove(tpgFpeakGSpace)
-            tcFpeakRotation.TabPages.Remove(tpgFpeakFactorContributions)
-            tcFpeakRotation.TabPages.Remove(tpgFpeakDiag)
+            If tcFpeakRotation.TabPages.Contains(tpgFpeakProfilesContribs) Then tcFpeakRotation.TabPages.Remove(tpgFpeakProfilesContribs)
+            If tcFpeakRotation.TabPages.Contains(tpgFpeakFactorFingerprints) Then tcFpeakRotation.TabPages.Remove(tpgFpeakFactorFingerprints)
+            If tcFpeakRotation.TabPages.Contains(tpgFpeakGSpace) Then tcFpeakRotation.TabPages.Remove(tpgFpeakGSpace)
+            If tcFpeakRotation.TabPages.Contains(tpgFpeakFactorContributions) Then tcFpeakRotation.TabPages.Remove(tpgFpeakFactorContributions)
+            If tcFpeakRotation.TabPages.Contains(tpgFpeakDiag) Then tcFpeakRotation.TabPages.Remove(tpgFpeakDiag)
 
         End If
 
@@ -228,8 +228,8 @@ Partial Public Class Main
             If Not tcFpeakRotation.TabPages.Contains(hdntpgFpeakBootstrapBoxPlots) Then tcFpeakRotation.TabPages.Insert(6, hdntpgFpeakBootstrapBoxPlots)
             If Not tcFpeakRotation.TabPages.Contains(hdntpgFpeakBootstrapSummary) Then tcFpeakRotation.TabPages.Insert(7, hdntpgFpeakBootstrapSummary)
         Else
-            tcFpeakRotation.TabPages.Remove(hdntpgFpeakBootstrapBoxPlots)
-            tcFpeakRotation.TabPages.Remove(hdntpgFpeakBootstrapSummary)
+            If tcFpeakRotation.TabPages.Contains(hdntpgFpeakBootstrapBoxPlots) Then tcFpeakRotation.TabPages.Remove(hdntpgFpeakBootstrapBoxPlots)
+            If tcFpeakRotation.TabPages.Contains(hdntpgFpeakBootstrapSummary) Then tcFpeakRotation.TabPages.Remove(hdntpgFpeakBootstrapSummary)
         End If
 
         If haveConstrainedResults Then
@@ -240,11 +240,11 @@ Partial Public Class Main
             If Not tcConstraints.TabPages.Contains(tpgConstrainedDiagnostics) Then tcConstraints.TabPages.Insert(5, hdntpgConstrainedDiagnostics)
 
         Else
-            tcConstraints.TabPages.Remove(tpgConstrainedProfilesContributions)
-            tcConstraints.TabPages.Remove(tpgConstrainedFactorFingerprints)
-            tcConstraints.TabPages.Remove(tpgConstrainedGSpacePlot)
-            tcConstraints.TabPages.Remove(tpgConstrainedFactorContributions)
-            tcConstraints.TabPages.Remove(tpgConstrainedDiagnostics)
+            If tcConstraints.TabPages.Contains(tpgConstrainedProfilesContributions) Then tcConstraints.TabPages.Remove(tpgConstrainedProfilesContributions)
+            If tcConstraints.TabPages.Contains(tpgConstrainedFactorFingerprints) Then tcConstraints.TabPages.Remove(tpgConstrainedFactorFingerprints)
+            If tcConstraints.TabPages.Contains(tpgConstrainedGSpacePlot) Then tcConstraints.TabPages.Remove(tpgConstrainedGSpacePlot)
+            If tcConstraints.TabPages.Contains(tpgConstrainedFactorContributions) Then tcConstraints.TabPages.Remove(tpgConstrainedFactorContributions)
+            If tcConstraints.TabPages.Contains(tpgConstrainedDiagnostics) Then tcConstraints.TabPages.Remove(tpgConstrainedDiagnostics)
 
         End If
 
@@ -256,32 +256,32 @@ Partial Public Class Main
 
             ' This keeps the constrained EE summary the last tab on tcConstraints, in the same way
             ' as the base EE summary on tcModelExecution.
-            If currentSubTab = "tpgConstrainedRun" Then tcConstraints.TabPages.Remove(tpgConstrainedEESummary)
+            If currentSubTab = "tpgConstrainedRun" Then If tcConstraints.TabPages.Contains(tpgConstrainedEESummary) Then tcConstraints.TabPages.Remove(tpgConstrainedEESummary)
             If Not tcConstraints.TabPages.Contains(tpgConstrainedEESummary) Then tcConstraints.TabPages.Insert(tcConstraints.TabPages.Count, hdntpgConstrainedEESummary)
         Else
-            tcConstraints.TabPages.Remove(tpgConstrainedBootstrapBoxPlots)
-            tcConstraints.TabPages.Remove(tpgConstrainedBootstrapSummary)
+            If tcConstraints.TabPages.Contains(tpgConstrainedBootstrapBoxPlots) Then tcConstraints.TabPages.Remove(tpgConstrainedBootstrapBoxPlots)
+            If tcConstraints.TabPages.Contains(tpgConstrainedBootstrapSummary) Then tcConstraints.TabPages.Remove(tpgConstrainedBootstrapSummary)
         End If
 
         If haveConstrainedBSDISPResults Then
             If Not tcConstraints.TabPages.Contains(tpgConstrainedBSDISPSummary) Then tcConstraints.TabPages.Insert(tcConstraints.TabPages.Count, hdntpgConstrainedBSDISPSummary)
-            If currentSubTab = "tpgConstrainedRun" Then tcConstraints.TabPages.Remove(tpgConstrainedEESummary)
+            If currentSubTab = "tpgConstrainedRun" Then If tcConstraints.TabPages.Contains(tpgConstrainedEESummary) Then tcConstraints.TabPages.Remove(tpgConstrainedEESummary)
             If Not tcConstraints.TabPages.Contains(tpgConstrainedEESummary) Then tcConstraints.TabPages.Insert(tcConstraints.TabPages.Count, hdntpgConstrainedEESummary)
         Else
-            tcConstraints.TabPages.Remove(tpgConstrainedBSDISPSummary)
+            If tcConstraints.TabPages.Contains(tpgConstrainedBSDISPSummary) Then tcConstraints.TabPages.Remove(tpgConstrainedBSDISPSummary)
         End If
 
         If haveConstrainedDISPResults Then
             If Not tcConstraints.TabPages.Contains(tpgConstrainedDISPSummary) Then tcConstraints.TabPages.Insert(tcConstraints.TabPages.Count, hdntpgConstrainedDISPSummary)
-            If currentSubTab = "tpgConstrainedRun" Then tcConstraints.TabPages.Remove(tpgConstrainedEESummary)
+            If currentSubTab = "tpgConstrainedRun" Then If tcConstraints.TabPages.Contains(tpgConstrainedEESummary) Then tcConstraints.TabPages.Remove(tpgConstrainedEESummary)
             If Not tcConstraints.TabPages.Contains(tpgConstrainedEESummary) Then tcConstraints.TabPages.Insert(tcConstraints.TabPages.Count, hdntpgConstrainedEESummary)
         Else
-            tcConstraints.TabPages.Remove(tpgConstrainedDISPSummary)
+            If tcConstraints.TabPages.Contains(tpgConstrainedDISPSummary) Then tcConstraints.TabPages.Remove(tpgConstrainedDISPSummary)
         End If
 
         ' The constrained EE summary is removed only when none of the three constrained result
         ' sets exists.
-        If Not haveConstrainedBootResults And Not haveConstrainedBSDISPResults And Not haveConstrainedDISPResults Then tcConstraints.TabPages.Remove(tpgConstrainedEESummary)
+        If Not haveConstrainedBootResults And Not haveConstrainedBSDISPResults And Not haveConstrainedDISPResults Then If tcConstraints.TabPages.Contains(tpgConstrainedEESummary) Then tcConstraints.TabPages.Remove(tpgConstrainedEESummary)
 
         ' The Fpeak runs grid is cleared together with the base results it depends on.
         If Not haveBaseResults Then

@@ -10,7 +10,7 @@ Partial Public Class Main
 #Region "Menu handlers"
 
 
-    Private Sub SaveAsTIFFToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveAsTIFFToolStripMenuItem.Click
+    Private Sub SaveAsTIFFToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveAsTIFFToolStripMenuItem.Click, SaveAsGIFToolStripMenuItem.Click, SaveAsBMPToolStripMenuItem.Click, SaveAsPNGToolStripMenuItem.Click
         If IsNothing(lastRightClick) Then
             Exit Sub
         End If
@@ -34,9 +34,9 @@ Partial Public Class Main
                 UpdateOPScatterPlot(currentRun, numFactors, True, image)
                 If Not IsNothing(image) Then
                     fileName = ""
-                    fileName = cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & "OPScatterPlot_" & modSpeciesNames(numFactors) & ".tiff"
+                    fileName = cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & "OPScatterPlot_" & modSpeciesNames(numFactors) & SaveExtension(sender)
                     imageFile = System.IO.File.Open(fileName, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
-                    image.Save(imageFile, System.Drawing.Imaging.ImageFormat.Tiff)
+                    image.Save(imageFile, SaveFormat(sender))
                     imageFile.Close()
                 End If
             Next
@@ -56,9 +56,9 @@ Partial Public Class Main
                 UpdateOPTimeSeries(currentRun, numSpecies, True, image)
                 If Not IsNothing(image) Then
                     fileName = ""
-                    fileName = cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & "OPTimeSeries_" & modSpeciesNames(numSpecies) & ".tiff"
+                    fileName = cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & "OPTimeSeries_" & modSpeciesNames(numSpecies) & SaveExtension(sender)
                     imageFile = System.IO.File.Open(fileName, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
-                    image.Save(imageFile, System.Drawing.Imaging.ImageFormat.Tiff)
+                    image.Save(imageFile, SaveFormat(sender))
                     imageFile.Close()
                 End If
             Next
@@ -91,7 +91,7 @@ Partial Public Class Main
                 If lastRightClick.EndsWith("Factor") Then
                     curFactor = currentFactor.ToString
                 End If
-                imageFileName = InputBox("File name to save TIFF to?", "DORRINIX", cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & lastRightClick & curFactor & ".tiff") 'default file name
+                imageFileName = InputBox("File name to save " & SaveFormat(sender).ToString.ToUpper & " to?", "DORRINIX", cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & lastRightClick & curFactor & SaveExtension(sender)) 'default file name
                 ' An empty result is treated as Cancel, so a blank typed name also aborts without
                 ' saving.
                 If imageFileName.Trim = "" Then
@@ -100,7 +100,7 @@ Partial Public Class Main
                 Me.Cursor = Cursors.WaitCursor
 
                 imageFile = System.IO.File.Open(imageFileName, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
-                image.Save(imageFile, System.Drawing.Imaging.ImageFormat.Tiff)
+                image.Save(imageFile, SaveFormat(sender))
                 imageFile.Close()
 
                 Me.Cursor = Cursors.Default
@@ -187,13 +187,13 @@ Partial Public Class Main
                             If numFactors > 0 Then
                                 ' For example, with key "BSPercentage_Factor" and factor 3, the
                                 ' file ends in "_BSPercentage_Factor3.tiff".
-                                fileName = cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & lastRightClick & numFactors & ".tiff"
+                                fileName = cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & lastRightClick & numFactors & SaveExtension(sender)
                             Else
-                                fileName = cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & lastRightClick & "U" & ".tiff"
+                                fileName = cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & lastRightClick & "U" & SaveExtension(sender)
                             End If
                             Dim imageFile As System.IO.Stream
                             imageFile = System.IO.File.Open(fileName, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
-                            image.Save(imageFile, System.Drawing.Imaging.ImageFormat.Tiff)
+                            image.Save(imageFile, SaveFormat(sender))
                             imageFile.Close()
                         End If
                     Next
@@ -207,7 +207,7 @@ Partial Public Class Main
                     If lastRightClick.EndsWith("Factor") Then
                         curFactor = currentFactor.ToString
                     End If
-                    imageFileName = InputBox("File name to save TIFF to?", "DORRINIX", cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & lastRightClick & curFactor & ".tif")
+                    imageFileName = InputBox("File name to save " & SaveFormat(sender).ToString.ToUpper & " to?", "DORRINIX", cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & lastRightClick & curFactor & SaveExtension(sender))
                     If imageFileName.Trim = "" Then
                         Exit Sub 'cancel was pressed
                     End If
@@ -215,7 +215,7 @@ Partial Public Class Main
                     pbx = cmsGraph.SourceControl
                     image = pbx.Image
                     imageFile = System.IO.File.Open(imageFileName, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
-                    image.Save(imageFile, System.Drawing.Imaging.ImageFormat.Tiff)
+                    image.Save(imageFile, SaveFormat(sender))
                     imageFile.Close()
                 End If
 

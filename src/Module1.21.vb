@@ -525,7 +525,7 @@ exitCalc:
             If xData(j) > xMax Then xMax = xData(j)
 
             ' z marks selected samples as 1 and others as -1.
-            If selTimes(j) Then
+            If selSample(j) Then
                 zData(j) = 1
             Else
                 zData(j) = -1

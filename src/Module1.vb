@@ -241,7 +241,7 @@ Partial Module Module1
         cfg.Remove("numBootRuns")
         cfg.Add("numBootRuns", 20)
 
-        Main.tcMain.SelectedTab = Main.tcMain.TabPages("Input Data")
+        Main.tcMain.SelectedTab = Main.tcMain.TabPages("tpgInputData")
 
         ' Archive current ME2 log file (if it exists)
 

@@ -2,6 +2,10 @@ Imports DORRINIX.Module1
 
 <Collection("MainForm")>
 Public Class BaseRunTests
+    Private Shared Sub PressEnter(handlerName As String)
+        GetType(DORRINIX.Main).GetMethod(handlerName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(MainForm, {MainForm, New KeyEventArgs(Keys.Enter)})
+    End Sub
+
     ''' <summary>
     ''' Five base runs of three factors on data made from three known factors (data\base), started
     ''' with the Run button; then a run picked on a result tab becomes the current run everywhere.
@@ -13,9 +17,9 @@ Public Class BaseRunTests
         OnUI(Sub()
                  Dim f = MainForm
                  f.txtConcData.Text = Path.Combine(dataFolder, "conc.csv")
-                 f.OpenConFile()
+                 PressEnter("txtConcData_KeyUp")
                  f.txtUncData.Text = Path.Combine(dataFolder, "unc.csv")
-                 f.OpenUncFile()
+                 PressEnter("txtUncData_KeyUp")
                  f.txtOutputFolder.Text = outFolder
                  f.txtOutputFileQualifier.Text = "base"
                  f.txtNumBaseRuns.Text = "5"

@@ -7,11 +7,13 @@ Imports System.Threading
 Public Module FormHost
     Private uiThread As Thread
     Private ReadOnly started As New ManualResetEvent(False)
+    Private runningForm As DORRINIX.Main
 
+    ''' <summary>The running main form. Default instances are kept per thread, so it is taken on the UI thread.</summary>
     Public ReadOnly Property MainForm As DORRINIX.Main
         Get
             Start()
-            Return DORRINIX.My.MyProject.Forms.Main
+            Return runningForm
         End Get
     End Property
 
@@ -19,9 +21,19 @@ Public Module FormHost
         SyncLock started
             If uiThread IsNot Nothing Then Return
             ' The engine is found in the current folder, so tests run from the program's own folder.
-            Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+            Dim programFolder As String = AppDomain.CurrentDomain.BaseDirectory
+            Environment.CurrentDirectory = programFolder
+            ' Under the test host the program's startup folder is the host's, so the files the
+            ' program keeps beside itself are put there, and the settings saved last are dropped.
+            For Each name In {"iniParamsDefault.txt", "UserGuide.txt"}
+                If File.Exists(Path.Combine(programFolder, name)) Then File.Copy(Path.Combine(programFolder, name), Path.Combine(Application.StartupPath, name), True)
+            Next
+            File.Delete(Path.Combine(Application.StartupPath, "DORRINIX.cfg"))
             uiThread = New Thread(Sub()
-                                      AddHandler Application.Idle, Sub() started.Set()
+                                      AddHandler Application.Idle, Sub()
+                                                                       runningForm = DORRINIX.My.MyProject.Forms.Main
+                                                                       started.Set()
+                                                                   End Sub
                                       Dim app As New DORRINIX.My.MyApplication()
                                       app.Run(New String() {})
                                   End Sub)
@@ -33,7 +45,7 @@ Public Module FormHost
     End Sub
 
     ''' <summary>Runs action on the UI thread; a dialog left open fails the test instead of hanging it.</summary>
-    Public Sub OnUI(action As Action, Optional timeoutSeconds As Integer = 300)
+    Public Sub OnUI(action As Action, Optional timeoutSeconds As Integer = 120)
         Dim form = MainForm
         Dim failure As Exception = Nothing
         Dim done As New ManualResetEvent(False)

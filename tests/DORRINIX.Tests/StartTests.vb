@@ -5,8 +5,8 @@ Public Class StartTests
         OnUI(Sub()
                  Dim f = MainForm
                  Assert.True(CBool(Field("loaded")))
-                 Assert.Same(f.tpgInputData, f.tcMain.SelectedTab)
-                 Assert.Same(f.tpgDataFiles, f.tcInputData.SelectedTab)
+                 Assert.Equal("tpgInputData", f.tcMain.SelectedTab.Name)
+                 Assert.Equal("tpgDataFiles", f.tcInputData.SelectedTab.Name)
                  Assert.False(f.tcMain.TabPages.Contains(f.tpgModelExecution))
                  Assert.False(f.tcMain.TabPages.Contains(f.tpgBaseModelResults))
                  Assert.NotNull(DORRINIX.Module1.cfg("configFile"))

@@ -1,0 +1,89 @@
+Imports DORRINIX.Module1
+
+<Collection("MainForm")>
+Public Class ConstrainedTests
+    Private ReadOnly dataFolder As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "data", "base"))
+
+    ''' <summary>
+    ''' After base runs on data made from three known factors (data\base), the first species of
+    ''' factor 1 is pulled down with "Toggle Constraints" on the profile of the constrained base
+    ''' run, and the Run button of the Constraints tab refits that run: the run table shows dQ
+    ''' against the base run and the constrained profile holds less of the species.
+    ''' </summary>
+    <Fact>
+    Public Sub PullDownOnProfileLowersSpeciesInConstrainedRun()
+        OnUI(Sub()
+                 Dim f = MainForm
+                 RunBaseRuns(f)
+                 f.btnAddConstraints.PerformClick()
+                 currentFactor = 1
+                 selectedSpeciesIndex.Clear()
+                 selectedSpeciesIndex.Add(CShort(1))
+                 f.cmsGraph.Show(f.pbxSpeciesProfile, New Drawing.Point(10, 10))
+                 f.tsmiEnableConstraint.PerformClick()
+                 f.cmsGraph.Close()
+                 Assert.Equal(1, f.dgvConstraints.Rows.Count)
+
+                 ShowConstraintsTab(f)
+                 f.btnStartConstrainedRuns.PerformClick()
+
+                 Assert.True(haveConstrainedResults)
+                 Dim baseRun As baseResultsType = base(constrainedBaseRun - 1)
+                 Assert.Equal(1, f.dgvConstrainedRuns.Rows.Count)
+                 Assert.Equal(constrained(0).qRobust - baseRun.qRobust, CDbl(f.dgvConstrainedRuns(0, 0).Value), 0)
+                 Assert.True(constrained(0).speciesFactors(0, 0) < baseRun.speciesFactors(0, 0))
+             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A ratio made in the expression builder is a profile expression. The configuration keeps its
+    ''' contribution flag as "False"; moreparams.txt must still count it as an F pull (the engine
+    ''' reads the first numgpulls lines as G lines).
+    ''' </summary>
+    <Fact>
+    Public Sub RatioExpressionCountsAsProfilePullAfterConfigurationRoundTrip()
+        OnUI(Sub()
+                 Dim f = MainForm
+                 If Not haveBaseResults Then RunBaseRuns(f)
+                 constraints.Clear()
+                 f.dgvExpressions.Rows.Clear()
+                 ShowConstraintsTab(f)
+                 f.optRatio.Checked = True
+                 f.lstRatioFactor.SelectedIndex = 0
+                 f.lstRatioSpecies1.SelectedIndex = 0
+                 f.lstRatioSpecies2.SelectedIndex = 1
+                 f.txtRatioValue.Text = "2"
+                 f.btnRatioAddExpression.PerformClick()
+                 StoreExpressions()
+                 GetExpressions()
+
+                 f.btnStartConstrainedRuns.PerformClick()
+
+                 Assert.Equal("[" & f.lstRatioFactor.Text & "|" & modSpeciesNames(0) & "]-2*[" & f.lstRatioFactor.Text & "|" & modSpeciesNames(1) & "]=0", f.dgvExpressions(0, 0).Value)
+                 Dim counts As String() = File.ReadAllLines(Path.Combine(Application.StartupPath, "moreparams.txt"))(1).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
+                 Assert.Equal({"0", "1"}, counts.Take(2))
+             End Sub)
+    End Sub
+
+    Private Sub RunBaseRuns(f As DORRINIX.Main)
+        f.txtConcData.Text = Path.Combine(dataFolder, "conc.csv")
+        f.OpenConFile()
+        f.txtUncData.Text = Path.Combine(dataFolder, "unc.csv")
+        f.OpenUncFile()
+        f.txtOutputFolder.Text = Path.Combine(Path.GetTempPath(), "constrained" & Guid.NewGuid().ToString("N"))
+        f.txtOutputFileQualifier.Text = "constrained"
+        f.txtNumBaseRuns.Text = "3"
+        f.txtNumBaseFactors.Text = "3"
+        f.tcMain.SelectedTab = f.tpgModelExecution
+        f.tcModelExecution.SelectedTab = f.tpgBaseModelRuns
+        f.btnStartBaseRuns.PerformClick()
+        Assert.True(haveBaseResults)
+    End Sub
+
+    ' Buttons click only while their tab page is shown.
+    Private Sub ShowConstraintsTab(f As DORRINIX.Main)
+        f.tcMain.SelectedTab = f.tpgRotationalTools
+        f.tcRotationalTools.SelectedTab = f.tpgGControls
+        f.tcConstraints.SelectedTab = f.tpgConstrainedRun
+    End Sub
+End Class
