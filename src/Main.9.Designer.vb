@@ -800,6 +800,7 @@ Partial Class Main
         Me.ssMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsslHelp, Me.tsslWidth, Me.tssl1, Me.tssl2, Me.tssl3, Me.tssl4, Me.tssl5, Me.tssl6})
         Me.ssMain.Location = New System.Drawing.Point(0, 702)
         Me.ssMain.Name = "ssMain"
+        Me.ssMain.AutoSize = False
         Me.ssMain.RenderMode = System.Windows.Forms.ToolStripRenderMode.ManagerRenderMode
         Me.ssMain.Size = New System.Drawing.Size(1004, 26)
         Me.ssMain.TabIndex = 0

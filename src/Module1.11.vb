@@ -359,7 +359,7 @@ Partial Module Module1
 
         ' A blank or all-space name returns -1 without searching. Matching is exact and
         ' case-sensitive, and the first duplicate wins.
-        If speciesName.Trim.Length > 0 Then
+        If Trim(speciesName).Length > 0 Then
             For sp As Integer = 0 To species.Length - 1
                 If speciesName = species(sp).name Then
                     Return sp
