@@ -60,6 +60,7 @@ Partial Public Class Main
             CalcBaseStats(base)
             CalcBaseRunStats()
             CalcBaseQQexp()
+            AnalyzeScaledResiduals()
             ReadLogFile()
             pgbRuns.Value = 93
             Application.DoEvents()
@@ -81,8 +82,8 @@ Partial Public Class Main
 
             UpdateCurrentRun()
             UpdateResidualsAnalysisTab()
-            UpdateOPScatterPlotTab()
             UpdateOPTimeSeriesTab()
+            UpdateOPScatterPlotTab()
             UpdateAllTabs()
             pgbRuns.Value = 100
         End If

@@ -70,11 +70,13 @@ Partial Public Class Main
     End Sub
 
     ''' <summary>
-    ''' Draws the graphs of the base result sub-tab shown for currentRun and currentFactor. The
-    ''' residual analysis is redrawn by UpdateCurrentRun.
+    ''' Draws the graphs of the base result sub-tab shown for currentRun and currentFactor.
     ''' </summary>
     Private Sub RedrawBaseResultsPage()
         Select Case tcBaseModelResults.SelectedTab.Name
+            Case tpgResidualAnalysis.Name
+                UpdateScaledResidualsHistogram()
+                UpdateScaledResidualsGrid()
             Case tpgObservedPredictedSP.Name
                 UpdateOPScatterPlot(currentRun, currentModSpecies, False, Nothing)
             Case tpgObservedPredictedTS.Name

@@ -25,7 +25,7 @@ Public Module FormHost
             Environment.CurrentDirectory = programFolder
             ' Under the test host the program's startup folder is the host's, so the files the
             ' program keeps beside itself are put there, and the settings saved last are dropped.
-            For Each name In {"iniParamsDefault.txt", "UserGuide.txt"}
+            For Each name In {"iniParamsDefault.txt", "UserGuide.txt", "me2gfP4_1345c4.exe"}
                 If File.Exists(Path.Combine(programFolder, name)) Then File.Copy(Path.Combine(programFolder, name), Path.Combine(Application.StartupPath, name), True)
             Next
             File.Delete(Path.Combine(Application.StartupPath, "DORRINIX.cfg"))
