@@ -71,6 +71,7 @@ Partial Public Class Main
             WriteContribTxt()
             WriteResidTxt()
             WriteStrengthTxt()
+            WriteRunComparisonTxt()
             WriteDiagTxt()
             rtbBaseDiag.LoadFile(cfg("outFolder").Value & "\" & cfg("outFileQual").Value & "_diagnostics.txt", RichTextBoxStreamType.PlainText)
             rtbBaseDiag.SelectAll()

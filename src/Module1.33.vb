@@ -1,3 +1,5 @@
+Imports System.IO
+
 Partial Module Module1
 
 #Region "CUScatterPlot"
@@ -69,5 +71,30 @@ Partial Module Module1
         End If
     End Sub
 #End Region
+
+    ''' <summary>
+    ''' Writes the spread of each species' factor value across the base runs, as CalcBaseRunStats
+    ''' leaves it: concentration, percent of species sum and percent of the total variable.
+    ''' </summary>
+    Public Sub WriteRunComparisonTxt()
+        If outputFileType = FileType.XLS Or outputFileType = FileType.XLSX Then Exit Sub
+        Dim d As String = If(outputFileType = FileType.CSV, ",", vbTab)
+        Dim tables()(,) As runStatsType = {baseRunStatsConc, baseRunStatsPSS, baseRunStatsPTV}
+        Dim titles() As String = {"Concentration", "Percent of Species Sum", "Percent of Total Variable"}
+        Using sw As New StreamWriter(cfg("outFolder").Value & "\" & cfg("outFileQual").Value & "_run_comparison." & If(d = ",", "csv", "txt"))
+            For t As Integer = 0 To 2
+                For f As Integer = 0 To tables(t).GetLength(1) - 1
+                    sw.WriteLine(titles(t) & " of Factor " & (f + 1) & " across " & cfg("numBaseRuns").Value & " Base Runs")
+                    sw.WriteLine(Join({"Species", "Lowest Q Run", "Min", "25th", "Median", "75th", "Max", "Mean", "Std Dev", "RSD (Mean)", "RSD (Lowest Q Run)"}, d))
+                    For s As Integer = 0 To numModSpecies - 1
+                        With tables(t)(s, f)
+                            sw.WriteLine(modSpeciesNames(s) & d & Join((New Double() {.lowestQ, .min, .p25th, .p50th, .p75th, .max, .mean, .stdDev, .rsdPctMean, .rsdPctLowestQ}).Select(Function(v) Format(v, "E")).ToArray, d))
+                        End With
+                    Next
+                    sw.WriteLine()
+                Next
+            Next
+        End Using
+    End Sub
 
 End Module

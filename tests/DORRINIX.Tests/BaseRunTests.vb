@@ -33,6 +33,9 @@ Public Class BaseRunTests
                  Dim lowestQ As Double = f.dgvBaseRuns.Rows.Cast(Of DataGridViewRow)().Where(Function(r) CStr(r.Cells(3).Value) = "Yes").Min(Function(r) CDbl(r.Cells(1).Value))
                  Assert.Equal(lowestQ, base(currentRun - 1).qRobust, 1)
                  Assert.Equal(currentRun, minQrobustRun)
+                 For Each name In {"diagnostics", "profiles", "contributions", "residuals", "run_comparison"}
+                     Assert.True(File.Exists(Path.Combine(outFolder, "base_" & name & ".txt")), name)
+                 Next
 
                  f.tcModelExecution.SelectedTab = f.tpgBaseModelResults
                  f.tcBaseModelResults.SelectedTab = f.tpgProfilesContributions
