@@ -237,7 +237,7 @@ Partial Class Main
         Me.dgvFpeakRuns.Name = "dgvFpeakRuns"
         Me.dgvFpeakRuns.ReadOnly = True
         Me.dgvFpeakRuns.RowHeadersVisible = False
-        Me.dgvFpeakRuns.RowTemplate.Height = 16
+        Me.dgvFpeakRuns.RowTemplate.Height = 18
         Me.dgvFpeakRuns.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
         Me.dgvFpeakRuns.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.dgvFpeakRuns.ShowEditingIcon = False

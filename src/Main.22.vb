@@ -35,6 +35,14 @@ Partial Public Class Main
         txtNotes.AppendText(note & vbCrLf)
     End Sub
 
+    ''' <summary>
+    ''' Mono's text boxes show their own Cut/Copy/Paste menu instead of their ContextMenuStrip until
+    ''' ContextMenu is set, even to Nothing (on .NET this changes nothing), so the data exceptions get cmsText.
+    ''' </summary>
+    Private Sub UseTextMenu(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        txtDataExceptions.ContextMenu = Nothing
+    End Sub
+
     ''' <summary>Saves the text box that opened the text menu (the data exceptions) to a file.</summary>
     Private Sub SaveToAFileToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SaveToAFileToolStripMenuItem.Click
         Dim txt As Control = cmsText.SourceControl

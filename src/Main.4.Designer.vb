@@ -495,7 +495,7 @@ Partial Class Main
         DataGridViewCellStyle15.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
         Me.dgvBaseRuns.RowHeadersDefaultCellStyle = DataGridViewCellStyle15
         Me.dgvBaseRuns.RowHeadersVisible = False
-        Me.dgvBaseRuns.RowTemplate.Height = 16
+        Me.dgvBaseRuns.RowTemplate.Height = 18
         Me.dgvBaseRuns.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
         Me.dgvBaseRuns.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.dgvBaseRuns.ShowEditingIcon = False

@@ -456,7 +456,7 @@ Partial Class Main
         Me.dgvConstrainedRuns.Name = "dgvConstrainedRuns"
         Me.dgvConstrainedRuns.ReadOnly = True
         Me.dgvConstrainedRuns.RowHeadersVisible = False
-        Me.dgvConstrainedRuns.RowTemplate.Height = 16
+        Me.dgvConstrainedRuns.RowTemplate.Height = 18
         Me.dgvConstrainedRuns.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
         Me.dgvConstrainedRuns.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.dgvConstrainedRuns.ShowEditingIcon = False
