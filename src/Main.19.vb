@@ -267,10 +267,10 @@ Partial Public Class Main
     End Sub
 
     ' As the other tab-page Paint handlers: the page becomes the current sub-tab and the status
-    ' labels are hidden. CheckStatus is not called: under Mono its removing of tab pages repaints
-    ' the page, so it would repaint without end.
+    ' labels are hidden.
     Private Sub ShowErrorEstimationPage(ByVal page As TabPage)
         currentSubTab = page.Name
+        CheckStatus()
         tssl1.Visible = False
         tssl2.Visible = False
         tssl3.Visible = False

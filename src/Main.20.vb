@@ -68,6 +68,8 @@ Partial Public Class Main
         Else
             ReadPMFFpeakData()
             ReadPMFFpeakResiduals()
+            ' The regression diagnostics of each Fpeak run go into the Fpeak diagnostics.
+            CalcBaseStats(fpeak)
             haveFpeakResults = True
             pgbFpeakRun.Value = 93
             Application.DoEvents()
@@ -78,9 +80,7 @@ Partial Public Class Main
             pgbFpeakRun.Value = 97
             Application.DoEvents()
 
-            ' The grid row of the chosen run becomes the current row, so that entering the grid
-            ' later does not switch to another run.
-            dgvFpeakRuns.CurrentCell = dgvFpeakRuns(0, currentFpeak - 1)
+            ShowCurrentFpeakRow()
             UpdateFpeakProfileContributionsTab()
             UpdateFpeakGSScatterPlotTab()
             UpdateFpPieChartTab()
@@ -250,6 +250,16 @@ Partial Public Class Main
     End Sub
 
     ''' <summary>
+    ''' The row of currentFpeak becomes the grid's current row (RowEnter then has nothing to do),
+    ''' so that clicking another run in the grid always chooses it.
+    ''' </summary>
+    Private Sub ShowCurrentFpeakRow()
+        For Each row As DataGridViewRow In dgvFpeakRuns.Rows
+            If CInt(row.Cells(0).Value) = currentFpeak Then dgvFpeakRuns.CurrentCell = row.Cells(0)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' The Fpeak grid holds decimal and negative numbers, so cells compare as numbers; a cell that
     ''' is not a number (Converged) leaves the grid's own comparison.
     ''' </summary>
@@ -285,6 +295,7 @@ Partial Public Class Main
         Else
             UpdateFpGSScatterPlot(currentFpeak, lstFpGSSPYAxis.SelectedIndex, lstFpGSSPXAxis.SelectedIndex)
         End If
+        ShowCurrentFpeakRow()
         UpdateCurrentFpeak()
     End Sub
 

@@ -135,10 +135,13 @@ Partial Public Class Main
     End Sub
 
     ' The steps before the model of every constrained kind; False when the output files must not
-    ' be overwritten.
+    ' be overwritten or an expression cannot be written.
     Private Function BeginConstrainedRun(ByVal inputBox As GroupBox) As Boolean
         If OverwriteCheckFail() Then Return False
         SaveConstrainedRunInput()
+        ' An expression that names an unknown factor or species stops here, before any result
+        ' is cleared (WriteMoreParams says which).
+        If Not WriteMoreParams() Then Return False
         If haveConData And haveUncData Then ApplyMissingValues()
         inputBox.Enabled = False
         Application.DoEvents()
@@ -172,9 +175,8 @@ Partial Public Class Main
     End Sub
 
     ''' <summary>
-    ''' Writes the model input files, moreparams.txt included, and runs the model for j runs. False
-    ''' when moreparams.txt could not be written (WriteMoreParams has said why) or when the run was
-    ''' stopped or failed.
+    ''' Writes the other model input files (moreparams.txt is written by BeginConstrainedRun) and
+    ''' runs the model for j runs. False when the run was stopped or failed.
     ''' </summary>
     Private Function RunConstrainedModel(ByVal j As Integer, ByVal kind As String) As Boolean
         runInProgress = True
@@ -187,7 +189,6 @@ Partial Public Class Main
             If File.Exists(Application.StartupPath & "\pmfstatus.txt") Then File.Delete(Application.StartupPath & "\pmfstatus.txt")
         Catch
         End Try
-        If Not WriteMoreParams() Then Return False
 
         btnStopConstrainedRuns.Enabled = True
         btnStopConstrainedRuns.Focus()
@@ -366,13 +367,12 @@ Partial Public Class Main
 
     Private Sub btnFactorElement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFactorElement.Click
         If lstExpFactor.SelectedIndex < 0 OrElse lstExpElement.SelectedIndex < 0 Then Exit Sub
-        txtExpression.SelectedText = "[" & lstExpFactor.Text & "|" & lstExpElement.Text & "]"
+        txtExpression.AppendText("[" & lstExpFactor.Text & "|" & lstExpElement.Text & "]")
     End Sub
 
-    ' + - x / = insert their symbol at the caret; "x" is written as "*".
+    ' + - x / = append their symbol; "x" is written as "*".
     Private Sub btnPlus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPlus.Click, btnMinus.Click, btnTimes.Click, btnDivide.Click, Button1.Click
-        txtExpression.SelectedText = If(sender Is btnTimes, "*", CType(sender, Button).Text)
-        txtExpression.Focus()
+        txtExpression.AppendText(If(sender Is btnTimes, "*", CType(sender, Button).Text))
     End Sub
 
     Private Sub btnExpClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExpClear.Click
@@ -422,10 +422,21 @@ Partial Public Class Main
         End If
     End Sub
 
+    ' The constrained run needs base results and at least one constraint or expression; the
+    ' remove buttons need rows.
+    Private Sub dgvConstraints_RowsChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dgvConstraints.RowsAdded, dgvConstraints.RowsRemoved, dgvExpressions.RowsAdded, dgvExpressions.RowsRemoved
+        btnStartConstrainedRuns.Enabled = haveBaseResults AndAlso (constraints.Rows.Count > 0 OrElse dgvExpressions.Rows.Count > 0)
+        btnRemoveSelectedConstraints.Enabled = constraints.Rows.Count > 0
+        btnRemoveAllConstraints.Enabled = constraints.Rows.Count > 0
+        btnRemoveSelectedExpressions.Enabled = dgvExpressions.Rows.Count > 0
+        btnRemoveAllExpressions.Enabled = dgvExpressions.Rows.Count > 0
+    End Sub
+
     ' CheckStatus is left to the actions on the page: its removing and re-inserting of tab pages
     ' repaints this page under Mono, so calling it here would repaint without end.
     Private Sub tpgConstrainedRun_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles tpgConstrainedRun.Paint
         currentSubTab = tpgConstrainedRun.Name
+        dgvConstraints_RowsChanged(sender, e)
         If btnShowHide.Text = "Hide" Then optCustom_CheckedChanged(sender, e)
         tssl1.Visible = False
         tssl2.Visible = False

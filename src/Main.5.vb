@@ -173,9 +173,10 @@ Partial Public Class Main
         If haveBootResults Then
             If Not tcModelExecution.TabPages.Contains(tpgBaseModelBootstrapResults) Then tcModelExecution.TabPages.Insert(tcModelExecution.TabPages.Count, hdntpgBaseBootstrapResults)
             ' On the base runs sub-tab, the EE summary page is removed and then appended again at
-            ' Count. This moves it behind any result page just added, so it stays the last tab.
+            ' Count when it is not the last tab. This moves it behind any result page just added, so
+            ' it stays the last tab; moving it on every call would repaint the page without end.
             ' The same pair of lines repeats in each of the three result blocks for this reason.
-            If currentSubTab = "tpgBaseModelRuns" Then If tcModelExecution.TabPages.Contains(tpgBaseEESummary) Then tcModelExecution.TabPages.Remove(tpgBaseEESummary)
+            If currentSubTab = "tpgBaseModelRuns" Then If tcModelExecution.TabPages.IndexOf(tpgBaseEESummary) >= 0 AndAlso tcModelExecution.TabPages.IndexOf(tpgBaseEESummary) < tcModelExecution.TabPages.Count - 1 Then tcModelExecution.TabPages.Remove(tpgBaseEESummary)
             If Not tcModelExecution.TabPages.Contains(tpgBaseEESummary) Then tcModelExecution.TabPages.Insert(tcModelExecution.TabPages.Count, hdntpgBaseEESummary)
         Else
             If tcModelExecution.TabPages.Contains(tpgBaseModelBootstrapResults) Then tcModelExecution.TabPages.Remove(tpgBaseModelBootstrapResults)
@@ -183,7 +184,7 @@ Partial Public Class Main
 
         If haveBaseBSDISPResults Then
             If Not tcModelExecution.TabPages.Contains(tpgBaseModelBSDISPResults) Then tcModelExecution.TabPages.Insert(tcModelExecution.TabPages.Count, hdntpgBaseBSDISPResults)
-            If currentSubTab = "tpgBaseModelRuns" Then If tcModelExecution.TabPages.Contains(tpgBaseEESummary) Then tcModelExecution.TabPages.Remove(tpgBaseEESummary)
+            If currentSubTab = "tpgBaseModelRuns" Then If tcModelExecution.TabPages.IndexOf(tpgBaseEESummary) >= 0 AndAlso tcModelExecution.TabPages.IndexOf(tpgBaseEESummary) < tcModelExecution.TabPages.Count - 1 Then tcModelExecution.TabPages.Remove(tpgBaseEESummary)
             If Not tcModelExecution.TabPages.Contains(tpgBaseEESummary) Then tcModelExecution.TabPages.Insert(tcModelExecution.TabPages.Count, hdntpgBaseEESummary)
         Else
             If tcModelExecution.TabPages.Contains(tpgBaseModelBSDISPResults) Then tcModelExecution.TabPages.Remove(tpgBaseModelBSDISPResults)
@@ -191,7 +192,7 @@ Partial Public Class Main
 
         If haveBaseDISPResults Then
             If Not tcModelExecution.TabPages.Contains(tpgBaseModelDISPResults) Then tcModelExecution.TabPages.Insert(tcModelExecution.TabPages.Count, tpgBaseModelDISPResults)
-            If currentSubTab = "tpgBaseModelRuns" Then If tcModelExecution.TabPages.Contains(tpgBaseEESummary) Then tcModelExecution.TabPages.Remove(tpgBaseEESummary)
+            If currentSubTab = "tpgBaseModelRuns" Then If tcModelExecution.TabPages.IndexOf(tpgBaseEESummary) >= 0 AndAlso tcModelExecution.TabPages.IndexOf(tpgBaseEESummary) < tcModelExecution.TabPages.Count - 1 Then tcModelExecution.TabPages.Remove(tpgBaseEESummary)
             If Not tcModelExecution.TabPages.Contains(tpgBaseEESummary) Then tcModelExecution.TabPages.Insert(tcModelExecution.TabPages.Count, hdntpgBaseEESummary)
         Else
             If tcModelExecution.TabPages.Contains(tpgBaseModelDISPResults) Then tcModelExecution.TabPages.Remove(tpgBaseModelDISPResults)

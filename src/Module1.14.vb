@@ -152,7 +152,7 @@ Partial Module Module1
                 Next
             Else
                 For i = 0 To cfg("numBaseFactors").Value - 1
-                    myStreamWriter.Write("Base Factor " & i.ToString & de)
+                    myStreamWriter.Write("Base Factor " & (i + 1).ToString & de)
                 Next
             End If
             myStreamWriter.WriteLine("Unmapped")

@@ -292,8 +292,8 @@ Partial Module Module1
             bootSheet.Cell(2, 0).Value = "Number of bootstrap runs:"
             bootSheet.Cell(2, 1).Value = Val(cfg("numBootRuns").Value)
             bootSheet.Cell(3, 0).Value = "Bootstrap random seed:"
-            bootSheet.Cell(3, 1).Value = IIf(IsNumeric(cfg("bootRandomSeed").Value), _
-                Math.Abs(Convert.ToInt32(Val(cfg("bootRandomSeed").Value))), Math.Abs(Convert.ToInt32(cfg("bootRandomSeed").Value)))
+            bootSheet.Cell(3, 1).Value = If(IsNumeric(cfg("bootRandomSeed").Value), _
+                Math.Abs(Convert.ToInt32(Val(cfg("bootRandomSeed").Value))), cfg("bootRandomSeed").Value)
 
 
             bootSheet.Cell(4, 0).Value = "Min. Correlation R-Value:"

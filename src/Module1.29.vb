@@ -226,6 +226,7 @@ Partial Module Module1
         Main.tspFpeakBootBoxPlots.BringToFront()
         Main.tscbFBSRuns.Items.Clear()
         Main.tscbFBSRuns.Items.Add("Run " & selectedFpeakBaseRun.ToString)
+        Main.tscbFBSRuns.SelectedIndex = 0
         Main.tscbFBSRuns.Enabled = False
         Main.tscbFBSFactors.Items.Clear()
         ' Starting at 0 and skipping it adds exactly factors 1..n.

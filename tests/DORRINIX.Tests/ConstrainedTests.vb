@@ -14,12 +14,14 @@ Public Class ConstrainedTests
     Public Sub PullDownOnProfileLowersSpeciesInConstrainedRun()
         OnUI(Sub()
                  Dim f = MainForm
-                 RunBaseRuns(f)
+                 If Not haveBaseResults Then RunBaseRuns(f)
+                 constraints.Clear()
+                 f.dgvExpressions.Rows.Clear()
                  f.btnAddConstraints.PerformClick()
                  currentFactor = 1
                  selectedSpeciesIndex.Clear()
                  selectedSpeciesIndex.Add(CShort(1))
-                 f.cmsGraph.Show(f.pbxSpeciesProfile, New Drawing.Point(10, 10))
+                 RightClick(f.pbxSpeciesProfile)
                  f.tsmiEnableConstraint.PerformClick()
                  f.cmsGraph.Close()
                  Assert.Equal(1, f.dgvConstraints.Rows.Count)
@@ -53,13 +55,14 @@ Public Class ConstrainedTests
                  f.lstRatioSpecies1.SelectedIndex = 0
                  f.lstRatioSpecies2.SelectedIndex = 1
                  f.txtRatioValue.Text = "2"
+                 Dim factorName As String = f.lstRatioFactor.Text
                  f.btnRatioAddExpression.PerformClick()
                  StoreExpressions()
                  GetExpressions()
 
                  f.btnStartConstrainedRuns.PerformClick()
 
-                 Assert.Equal("[" & f.lstRatioFactor.Text & "|" & modSpeciesNames(0) & "]-2*[" & f.lstRatioFactor.Text & "|" & modSpeciesNames(1) & "]=0", f.dgvExpressions(0, 0).Value)
+                 Assert.Equal("[" & factorName & "|" & modSpeciesNames(0) & "]-2*[" & factorName & "|" & modSpeciesNames(1) & "]=0", f.dgvExpressions(0, 0).Value)
                  Dim counts As String() = File.ReadAllLines(Path.Combine(Application.StartupPath, "moreparams.txt"))(1).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
                  Assert.Equal({"0", "1"}, counts.Take(2))
              End Sub)
@@ -67,9 +70,9 @@ Public Class ConstrainedTests
 
     Private Sub RunBaseRuns(f As DORRINIX.Main)
         f.txtConcData.Text = Path.Combine(dataFolder, "conc.csv")
-        f.OpenConFile()
+        PressEnter("txtConcData_KeyUp")
         f.txtUncData.Text = Path.Combine(dataFolder, "unc.csv")
-        f.OpenUncFile()
+        PressEnter("txtUncData_KeyUp")
         f.txtOutputFolder.Text = Path.Combine(Path.GetTempPath(), "constrained" & Guid.NewGuid().ToString("N"))
         f.txtOutputFileQualifier.Text = "constrained"
         f.txtNumBaseRuns.Text = "3"
@@ -78,6 +81,17 @@ Public Class ConstrainedTests
         f.tcModelExecution.SelectedTab = f.tpgBaseModelRuns
         f.btnStartBaseRuns.PerformClick()
         Assert.True(haveBaseResults)
+    End Sub
+
+    Private Shared Sub PressEnter(handlerName As String)
+        GetType(DORRINIX.Main).GetMethod(handlerName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(MainForm, {MainForm, New KeyEventArgs(Keys.Enter)})
+    End Sub
+
+    ' A right click sends the control WM_CONTEXTMENU, which opens its menu with the control as source.
+    Private Shared Sub RightClick(c As Control)
+        Dim wndProc = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim pt As Drawing.Point = c.PointToScreen(New Drawing.Point(10, 10))
+        wndProc.Invoke(c, {Message.Create(c.Handle, &H7B, c.Handle, New IntPtr(pt.X Or (pt.Y << 16)))})
     End Sub
 
     ' Buttons click only while their tab page is shown.

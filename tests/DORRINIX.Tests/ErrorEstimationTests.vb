@@ -2,6 +2,10 @@ Imports DORRINIX.Module1
 
 <Collection("MainForm")>
 Public Class ErrorEstimationTests
+    Private Shared Sub PressEnter(handlerName As String)
+        GetType(DORRINIX.Main).GetMethod(handlerName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(MainForm, {MainForm, New KeyEventArgs(Keys.Enter)})
+    End Sub
+
     ''' <summary>
     ''' After base runs on data\base, 20 bootstrap runs with the suggested block size fill the
     ''' bootstrap summary; then DISP runs and BS-DISP runs of the two species ticked in the BS-DISP
@@ -13,10 +17,12 @@ Public Class ErrorEstimationTests
         Dim outFolder As String = Path.Combine(Path.GetTempPath(), "ee" & Guid.NewGuid().ToString("N"))
         OnUI(Sub()
                  Dim f = MainForm
+                 ' Under Mono a page re-inserted while it was selected stays hidden until another is picked.
+                 f.tcMain.SelectedTab = f.tpgInputData
                  f.txtConcData.Text = Path.Combine(dataFolder, "conc.csv")
-                 f.OpenConFile()
+                 PressEnter("txtConcData_KeyUp")
                  f.txtUncData.Text = Path.Combine(dataFolder, "unc.csv")
-                 f.OpenUncFile()
+                 PressEnter("txtUncData_KeyUp")
                  f.txtOutputFolder.Text = outFolder
                  f.txtOutputFileQualifier.Text = "ee"
                  f.chkOverwriteWarning.Checked = False

@@ -1,17 +1,24 @@
 <Collection("MainForm")>
 Public Class FpeakTests
+    Private Shared Sub PressEnter(handlerName As String)
+        GetType(DORRINIX.Main).GetMethod(handlerName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(MainForm, {MainForm, New KeyEventArgs(Keys.Enter)})
+    End Sub
 
+    ''' <summary>
+    ''' After base runs on the data of the base-run test (three known factors), one Fpeak strength
+    ''' is run with the Run button of the Fpeak tab: the runs grid shows it with dQ above the base
+    ''' run, and the Fpeak result tabs appear.
+    ''' </summary>
     <Fact>
     Public Sub FpeakRunAfterBaseRunsFillsRunsGrid()
-        ' The data of the base-run test (three known factors).
         Dim dataFolder As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "data", "base"))
         Dim outFolder As String = Path.Combine(Path.GetTempPath(), "fpeak" & Guid.NewGuid().ToString("N"))
         OnUI(Sub()
                  Dim f = MainForm
                  f.txtConcData.Text = Path.Combine(dataFolder, "conc.csv")
-                 f.OpenConFile()
+                 PressEnter("txtConcData_KeyUp")
                  f.txtUncData.Text = Path.Combine(dataFolder, "unc.csv")
-                 f.OpenUncFile()
+                 PressEnter("txtUncData_KeyUp")
                  f.txtOutputFolder.Text = outFolder
                  f.txtNumBaseRuns.Text = "2"
                  f.txtNumBaseFactors.Text = "3"
