@@ -28,6 +28,11 @@ Partial Public Class Main
 
         Dim j As Integer = CInt(cfg("numBaseRuns").Value)
         ReDim base(j - 1)
+        ' The factor names table holds one row per run and one column per factor of these runs.
+        If dtFactorNames.Rows.Count <> j Or dtFactorNames.Columns.Count <> CInt(cfg("numBaseFactors").Value) Then
+            RebuildFactorNames()
+            UpdateFactorNamesGrid()
+        End If
 
         runInProgress = True
         CheckStatus()
