@@ -39,11 +39,6 @@ Partial Public Class Main
         WritePmfData()
         WriteIniParam()
 
-        Dim statusFileName As String = Application.StartupPath & "\pmfstatus.txt"
-        Try
-            If File.Exists(statusFileName) Then File.Delete(statusFileName)
-        Catch
-        End Try
         If File.Exists(Application.StartupPath & "\moreparams.txt") Then File.Delete(Application.StartupPath & "\moreparams.txt")
 
         btnStopRuns.Enabled = True

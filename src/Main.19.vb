@@ -131,10 +131,6 @@ Partial Public Class Main
 
     ' The model rewrites the status file; a left-over moreparams.txt would constrain the run.
     Private Sub DeleteRunStatusFiles()
-        Try
-            If File.Exists(Application.StartupPath & "\pmfstatus.txt") Then File.Delete(Application.StartupPath & "\pmfstatus.txt")
-        Catch
-        End Try
         If File.Exists(Application.StartupPath & "\moreparams.txt") Then File.Delete(Application.StartupPath & "\moreparams.txt")
     End Sub
 

@@ -36,7 +36,6 @@ Partial Public Class Main
         ' One G-space selection flag per modeled sample.
         ReDim selFpeak(numModeledTimes - 1)
 
-        Dim statusFileName As String = Application.StartupPath & "\pmfstatus.txt"
         If File.Exists(Application.StartupPath & "\moreparams.txt") Then File.Delete(Application.StartupPath & "\moreparams.txt")
 
         btnStopFpeakRuns.Enabled = True
@@ -47,10 +46,6 @@ Partial Public Class Main
         Dim completed As Boolean = True
         For currentFpeakRun = 1 To numFpeakRuns
             WriteIniParam()
-            Try
-                If File.Exists(statusFileName) Then File.Delete(statusFileName)
-            Catch
-            End Try
             RunModel(numFpeakRuns, pgbFpeakRun)
             If stopButtonPressed = True OrElse CheckRunStatus() = False Then
                 completed = False
@@ -123,11 +118,6 @@ Partial Public Class Main
         WritePmfData()
         WriteIniParam()
 
-        Dim statusFileName As String = Application.StartupPath & "\pmfstatus.txt"
-        Try
-            If File.Exists(statusFileName) Then File.Delete(statusFileName)
-        Catch
-        End Try
         If File.Exists(Application.StartupPath & "\moreparams.txt") Then File.Delete(Application.StartupPath & "\moreparams.txt")
 
         btnStopFpeakRuns.Enabled = True

@@ -185,10 +185,6 @@ Partial Public Class Main
         ' The constrained G-space plot marks samples in selFpeak.
         If IsNothing(selFpeak) OrElse selFpeak.Length <> numModeledTimes Then ReDim selFpeak(numModeledTimes - 1)
         WriteIniParam()
-        Try
-            If File.Exists(Application.StartupPath & "\pmfstatus.txt") Then File.Delete(Application.StartupPath & "\pmfstatus.txt")
-        Catch
-        End Try
 
         btnStopConstrainedRuns.Enabled = True
         btnStopConstrainedRuns.Focus()
@@ -302,21 +298,29 @@ Partial Public Class Main
             constraints.Rows.Add(newRow)
         Next
         If onProfile Then UpdateFactorProfileGraph(currentRun, currentFactor) Else UpdateFactorContributionsGraph(currentRun, currentFactor, False, Nothing)
+        dgvConstraints_RowsChanged(sender, e)
         CheckStatus()
     End Sub
 
+    ' The grids select cells, so a row counts as selected when any of its cells is.
+    Private Function SelectedGridRows(ByVal grid As DataGridView) As List(Of DataGridViewRow)
+        Return grid.SelectedCells.Cast(Of DataGridViewCell)().Select(Function(c) c.OwningRow).Distinct().ToList()
+    End Function
+
     Private Sub btnRemoveSelectedConstraints_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveSelectedConstraints.Click
-        For Each row As DataGridViewRow In dgvConstraints.SelectedRows
+        For Each row As DataGridViewRow In SelectedGridRows(dgvConstraints)
             constraints.Rows.Remove(CType(row.DataBoundItem, DataRowView).Row)
         Next
+        dgvConstraints_RowsChanged(sender, e)
     End Sub
 
     Private Sub btnRemoveAllConstraints_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveAllConstraints.Click
         constraints.Clear()
+        dgvConstraints_RowsChanged(sender, e)
     End Sub
 
     Private Sub btnRemoveSelectedExpressions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveSelectedExpressions.Click
-        For Each row As DataGridViewRow In dgvExpressions.SelectedRows
+        For Each row As DataGridViewRow In SelectedGridRows(dgvExpressions)
             dgvExpressions.Rows.Remove(row)
         Next
     End Sub
@@ -420,10 +424,12 @@ Partial Public Class Main
         If haveBaseResults AndAlso selectedConstrainedBaseRun >= 1 AndAlso selectedConstrainedBaseRun <= base.Length Then
             dgvExpressions.Rows(r).Cells("dgvcPercentdQ").Value = Format(10 / base(selectedConstrainedBaseRun - 1).qRobust * 100, "0.00")
         End If
+        dgvConstraints_RowsChanged(Me, EventArgs.Empty)
     End Sub
 
     ' The constrained run needs base results and at least one constraint or expression; the
-    ' remove buttons need rows.
+    ' remove buttons need rows. A grid on a hidden page may not raise these events under Mono, so
+    ' the code that adds rows calls this too.
     Private Sub dgvConstraints_RowsChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dgvConstraints.RowsAdded, dgvConstraints.RowsRemoved, dgvExpressions.RowsAdded, dgvExpressions.RowsRemoved
         btnStartConstrainedRuns.Enabled = haveBaseResults AndAlso (constraints.Rows.Count > 0 OrElse dgvExpressions.Rows.Count > 0)
         btnRemoveSelectedConstraints.Enabled = constraints.Rows.Count > 0

@@ -318,6 +318,11 @@ EndRunQuitProcessing:
     ''' </summary>
     Public Sub RunModel(ByVal j As Integer, ByVal bar As ProgressBar)
         Dim statusFileName As String = Application.StartupPath & "\pmfstatus.txt"
+        ' A status file left from an earlier run would read as this run's.
+        Try
+            If System.IO.File.Exists(statusFileName) Then System.IO.File.Delete(statusFileName)
+        Catch
+        End Try
         modelRunning = True
         System.Windows.Forms.Application.DoEvents()
 

@@ -2,31 +2,15 @@ Imports DORRINIX.Module1
 
 <Collection("MainForm")>
 Public Class BaseRunTests
-    Private Shared Sub PressEnter(handlerName As String)
-        GetType(DORRINIX.Main).GetMethod(handlerName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(MainForm, {MainForm, New KeyEventArgs(Keys.Enter)})
-    End Sub
-
     ''' <summary>
     ''' Five base runs of three factors on data made from three known factors (data\base), started
     ''' with the Run button; then a run picked on a result tab becomes the current run everywhere.
     ''' </summary>
     <Fact>
     Public Sub BaseRunsFillRunsGridAndFollowRunPicker()
-        Dim dataFolder As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "data", "base"))
-        Dim outFolder As String = Path.Combine(Path.GetTempPath(), "base" & Guid.NewGuid().ToString("N"))
         OnUI(Sub()
                  Dim f = MainForm
-                 f.txtConcData.Text = Path.Combine(dataFolder, "conc.csv")
-                 PressEnter("txtConcData_KeyUp")
-                 f.txtUncData.Text = Path.Combine(dataFolder, "unc.csv")
-                 PressEnter("txtUncData_KeyUp")
-                 f.txtOutputFolder.Text = outFolder
-                 f.txtOutputFileQualifier.Text = "base"
-                 f.txtNumBaseRuns.Text = "5"
-                 f.txtNumBaseFactors.Text = "3"
-                 f.tcMain.SelectedTab = f.tpgModelExecution
-                 f.tcModelExecution.SelectedTab = f.tpgBaseModelRuns
-                 f.btnStartBaseRuns.PerformClick()
+                 Dim outFolder As String = RunBaseRuns(5, "base")
 
                  Assert.True(haveBaseResults)
                  Assert.Equal(5, f.dgvBaseRuns.Rows.Count)

@@ -2,8 +2,6 @@ Imports DORRINIX.Module1
 
 <Collection("MainForm")>
 Public Class ConstrainedTests
-    Private ReadOnly dataFolder As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "data", "base"))
-
     ''' <summary>
     ''' After base runs on data made from three known factors (data\base), the first species of
     ''' factor 1 is pulled down with "Toggle Constraints" on the profile of the constrained base
@@ -14,10 +12,10 @@ Public Class ConstrainedTests
     Public Sub PullDownOnProfileLowersSpeciesInConstrainedRun()
         OnUI(Sub()
                  Dim f = MainForm
-                 If Not haveBaseResults Then RunBaseRuns(f)
+                 If Not haveBaseResults Then RunBaseRuns(3, "constrained")
                  constraints.Clear()
                  f.dgvExpressions.Rows.Clear()
-                 f.btnAddConstraints.PerformClick()
+                 Click(f.btnAddConstraints)
                  currentFactor = 1
                  selectedSpeciesIndex.Clear()
                  selectedSpeciesIndex.Add(CShort(1))
@@ -27,7 +25,7 @@ Public Class ConstrainedTests
                  Assert.Equal(1, f.dgvConstraints.Rows.Count)
 
                  ShowConstraintsTab(f)
-                 f.btnStartConstrainedRuns.PerformClick()
+                 Click(f.btnStartConstrainedRuns)
 
                  Assert.True(haveConstrainedResults)
                  Dim baseRun As baseResultsType = base(constrainedBaseRun - 1)
@@ -46,7 +44,7 @@ Public Class ConstrainedTests
     Public Sub RatioExpressionCountsAsProfilePullAfterConfigurationRoundTrip()
         OnUI(Sub()
                  Dim f = MainForm
-                 If Not haveBaseResults Then RunBaseRuns(f)
+                 If Not haveBaseResults Then RunBaseRuns(3, "constrained")
                  constraints.Clear()
                  f.dgvExpressions.Rows.Clear()
                  ShowConstraintsTab(f)
@@ -56,35 +54,16 @@ Public Class ConstrainedTests
                  f.lstRatioSpecies2.SelectedIndex = 1
                  f.txtRatioValue.Text = "2"
                  Dim factorName As String = f.lstRatioFactor.Text
-                 f.btnRatioAddExpression.PerformClick()
+                 Click(f.btnRatioAddExpression)
                  StoreExpressions()
                  GetExpressions()
 
-                 f.btnStartConstrainedRuns.PerformClick()
+                 Click(f.btnStartConstrainedRuns)
 
                  Assert.Equal("[" & factorName & "|" & modSpeciesNames(0) & "]-2*[" & factorName & "|" & modSpeciesNames(1) & "]=0", f.dgvExpressions(0, 0).Value)
                  Dim counts As String() = File.ReadAllLines(Path.Combine(Application.StartupPath, "moreparams.txt"))(1).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
                  Assert.Equal({"0", "1"}, counts.Take(2))
              End Sub)
-    End Sub
-
-    Private Sub RunBaseRuns(f As DORRINIX.Main)
-        f.txtConcData.Text = Path.Combine(dataFolder, "conc.csv")
-        PressEnter("txtConcData_KeyUp")
-        f.txtUncData.Text = Path.Combine(dataFolder, "unc.csv")
-        PressEnter("txtUncData_KeyUp")
-        f.txtOutputFolder.Text = Path.Combine(Path.GetTempPath(), "constrained" & Guid.NewGuid().ToString("N"))
-        f.txtOutputFileQualifier.Text = "constrained"
-        f.txtNumBaseRuns.Text = "3"
-        f.txtNumBaseFactors.Text = "3"
-        f.tcMain.SelectedTab = f.tpgModelExecution
-        f.tcModelExecution.SelectedTab = f.tpgBaseModelRuns
-        f.btnStartBaseRuns.PerformClick()
-        Assert.True(haveBaseResults)
-    End Sub
-
-    Private Shared Sub PressEnter(handlerName As String)
-        GetType(DORRINIX.Main).GetMethod(handlerName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(MainForm, {MainForm, New KeyEventArgs(Keys.Enter)})
     End Sub
 
     ' A right click sends the control WM_CONTEXTMENU, which opens its menu with the control as source.

@@ -65,4 +65,45 @@ Public Module FormHost
     Public Function Field(name As String) As Object
         Return GetType(DORRINIX.Main).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(MainForm)
     End Function
+
+    ''' <summary>Presses Enter in a text box, as the user does after typing a path.</summary>
+    Public Sub PressEnter(handlerName As String)
+        GetType(DORRINIX.Main).GetMethod(handlerName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(MainForm, {MainForm, New KeyEventArgs(Keys.Enter)})
+    End Sub
+
+    ''' <summary>
+    ''' Raises a button's Click as a mouse click does. PerformClick does nothing under Mono once the
+    ''' button's tab page was removed and inserted again, as an earlier test's data load does.
+    ''' </summary>
+    Public Sub Click(button As Button)
+        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>The data of three known factors (data\base).</summary>
+    Public ReadOnly BaseData As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "data", "base"))
+
+    ''' <summary>
+    ''' Loads data\base with the Enter key and makes base runs of three factors with the Run button,
+    ''' writing into a new output folder, which it returns. Runs on the UI thread.
+    ''' </summary>
+    Public Function RunBaseRuns(runs As Integer, qualifier As String) As String
+        Dim f = MainForm
+        Dim outFolder As String = Path.Combine(Path.GetTempPath(), qualifier & Guid.NewGuid().ToString("N"))
+        f.tcMain.SelectedTab = f.tpgInputData
+        f.txtConcData.Text = Path.Combine(BaseData, "conc.csv")
+        PressEnter("txtConcData_KeyUp")
+        f.txtUncData.Text = Path.Combine(BaseData, "unc.csv")
+        PressEnter("txtUncData_KeyUp")
+        f.txtOutputFolder.Text = outFolder
+        f.txtOutputFileQualifier.Text = qualifier
+        ' Later runs of a test write into the same new folder; no overwrite question may stop them.
+        f.chkOverwriteWarning.Checked = False
+        f.txtNumBaseRuns.Text = runs.ToString
+        f.txtNumBaseFactors.Text = "3"
+        f.tcMain.SelectedTab = f.tpgModelExecution
+        f.tcModelExecution.SelectedTab = f.tpgBaseModelRuns
+        Click(f.btnStartBaseRuns)
+        Assert.True(DORRINIX.Module1.haveBaseResults)
+        Return outFolder
+    End Function
 End Module
