@@ -66,7 +66,10 @@ Partial Public Class Main
             Application.DoEvents()
 
             CheckForOutputFolder()
-            If outputFileType = FileType.XLS Or outputFileType = FileType.XLSX Then WriteDiagXls()
+            If outputFileType = FileType.XLS Or outputFileType = FileType.XLSX Then
+                WriteDiagXls()
+                WriteBaseXls()
+            End If
             WriteProfileTxt()
             WriteContribTxt()
             WriteResidTxt()

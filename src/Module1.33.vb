@@ -97,4 +97,23 @@ Partial Module Module1
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Workbook output of the base runs: the profiles, contributions, residuals and run comparison
+    ''' that the text writers write, one sheet each, in outFolder\outFileQual_base.
+    ''' </summary>
+    Public Sub WriteBaseXls()
+        Dim savedType As FileType = outputFileType
+        outputFileType = FileType.TXT
+        Try
+            WriteProfileTxt()
+            WriteContribTxt()
+            WriteResidTxt()
+            WriteRunComparisonTxt()
+        Finally
+            outputFileType = savedType
+        End Try
+        Dim stem As String = cfg("outFolder").Value & "\" & cfg("outFileQual").Value
+        CopyTextToXls({stem & "_profiles.txt", stem & "_contributions.txt", stem & "_residuals.txt", stem & "_run_comparison.txt"}, {"Profiles", "Contributions", "Residuals", "Run Comparison"}, "_base")
+    End Sub
+
 End Module

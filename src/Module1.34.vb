@@ -428,7 +428,7 @@ Partial Module Module1
     Public Sub WriteBootXls()
         ' For XLS and XLSX output WriteProfileBootTxt writes tab-separated _profile_boot.txt.
         WriteProfileBootTxt()
-        CopyTextToXls(cfg("outFolder").Value & "\" & cfg("outFileQual").Value & "_profile_boot.txt", "Bootstrap", "_boot")
+        CopyTextToXls({cfg("outFolder").Value & "\" & cfg("outFileQual").Value & "_profile_boot.txt"}, {"Bootstrap"}, "_boot")
     End Sub
 
     ''' <summary>
@@ -444,21 +444,22 @@ Partial Module Module1
         Finally
             outputFileType = savedType
         End Try
-        CopyTextToXls(cfg("outFolder").Value & "\" & cfg("outFileQual").Value & "_BaseErrorEstimationSummary.txt", "Error Estimation Summary", "_BaseErrorEstimationSummary")
+        CopyTextToXls({cfg("outFolder").Value & "\" & cfg("outFileQual").Value & "_BaseErrorEstimationSummary.txt"}, {"Error Estimation Summary"}, "_BaseErrorEstimationSummary")
     End Sub
 
     ''' <summary>
-    ''' Copies a tab-separated output text file cell by cell into a one-sheet workbook saved as
+    ''' Copies tab-separated output text files cell by cell into a workbook, one sheet each, saved as
     ''' outFolder\outFileQual &amp; xlsSuffix with the output type as extension, then deletes the
-    ''' text file, which was only an intermediate. Numbers become numeric cells.
+    ''' text files, which were only intermediates. Numbers become numeric cells.
     ''' </summary>
-    Private Sub CopyTextToXls(ByVal textFile As String, ByVal sheetName As String, ByVal xlsSuffix As String)
-        If Not File.Exists(textFile) Then Exit Sub
-
+    Private Sub CopyTextToXls(ByVal textFiles() As String, ByVal sheetNames() As String, ByVal xlsSuffix As String)
         Dim book As New Spreadsheet
         book.RegistrationName = "licensee@example.com"
         book.RegistrationKey = "XXXX-XXXX-XXXX-XXXX-XXX"
-        Dim sheet As Bytescout.Spreadsheet.Worksheet = book.Workbook.Worksheets.Add(sheetName)
+        For f As Integer = 0 To textFiles.Length - 1
+        Dim textFile As String = textFiles(f)
+        If Not File.Exists(textFile) Then Continue For
+        Dim sheet As Bytescout.Spreadsheet.Worksheet = book.Workbook.Worksheets.Add(sheetNames(f))
         sheet.Columns(0).Width = 240
 
         Dim row As Integer = 0
@@ -479,6 +480,8 @@ Partial Module Module1
             row += 1
         Next
         File.Delete(textFile)
+        Next f
+        If book.Workbook.Worksheets.Count = 0 Then Exit Sub
 
         Dim fileName As String = cfg("outFolder").Value & "\" & cfg("outFileQual").Value & xlsSuffix & "." & outputFileType.ToString
         ' As in WriteDiagXls, a locked old file is retried until deleted or the user cancels.

@@ -30,4 +30,26 @@ Public Class BaseRunTests
                  Assert.Equal(other.ToString, f.txtSelectedBootstrapBaseRun.Text)
              End Sub)
     End Sub
+
+    ''' <summary>
+    ''' With workbook output the base runs write the _base workbook (profiles, contributions,
+    ''' residuals, run comparison) beside the _diagnostics workbook.
+    ''' </summary>
+    <Fact>
+    Public Sub WorkbookOutputWritesBaseAndDiagnosticsWorkbooks()
+        OnUI(Sub()
+                 Dim f = MainForm
+                 f.optExcelXLSX.Checked = True
+                 Try
+                     Dim outFolder As String = RunBaseRuns(2, "book")
+                     Dim book As New Bytescout.Spreadsheet.Spreadsheet()
+                     book.LoadFromFile(Path.Combine(outFolder, "book_base.XLSX"))
+                     Assert.Equal({"Profiles", "Contributions", "Residuals", "Run Comparison"}, Enumerable.Range(0, book.Workbook.Worksheets.Count).Select(Function(i) book.Workbook.Worksheets(i).Name))
+                     Assert.Contains("book_diagnostics.xlsx", Directory.GetFiles(outFolder).Select(Function(p) Path.GetFileName(p).ToLower))
+                     Assert.False(File.Exists(Path.Combine(outFolder, "book_profiles.txt")))
+                 Finally
+                     f.optTabDelimited.Checked = True
+                 End Try
+             End Sub)
+    End Sub
 End Class
