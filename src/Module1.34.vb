@@ -280,46 +280,58 @@ Partial Module Module1
     End Sub
 
     ''' <summary>
-    ''' Writes the bootstrap summary in fixed-width columns separated by de (empty for the
-    ''' summary tab). Unmapped counts converged runs, as in WriteDiagXls.
+    ''' The settings, run table and factor mapping of the base bootstrap, in fixed-width columns
+    ''' separated by de (empty for the summary tab).
     ''' </summary>
     Private Sub WriteBootSummary(ByVal tw As TextWriter, ByVal de As String)
         Dim numFactors As Integer = CInt(cfg("numBaseFactors").Value)
         Dim bootSeed As String = cfg("bootRandomSeed").Value
+        Dim heads(numFactors - 1) As String
+        For f As Integer = 0 To numFactors - 1
+            heads(f) = If(userFactorNames, CStr(dtFactorNames.Rows(selectedBootBaseRun - 1)(f)), "Base Factor " & (f + 1))
+        Next f
+        WriteBootSummary(tw, de, "**** Bootstrap Summary of Base Run #" & selectedBootBaseRun & " ****", "bootstrap", cfg("numBootRuns").Value, _
+                         cfg("bootBlockSize").Value, If(IsNumeric(bootSeed), CStr(Math.Abs(Val(bootSeed))), bootSeed), cfg("minCorr").Value, _
+                         boot, numBootRunsConverged, heads, bootBaseFactorMatrix)
+    End Sub
 
-        tw.WriteLine("**** Bootstrap Summary of Base Run #" & selectedBootBaseRun & " ****")
+    ''' <summary>
+    ''' Writes a bootstrap summary (base, Fpeak or constrained): settings, the run table and the
+    ''' mapping of bootstrap factors to the factors heads names. Unmapped counts converged runs,
+    ''' as in WriteDiagXls.
+    ''' </summary>
+    Public Sub WriteBootSummary(ByVal tw As TextWriter, ByVal de As String, ByVal title As String, ByVal kind As String, _
+                                ByVal numRuns As String, ByVal blockSize As String, ByVal seed As String, ByVal minCorr As String, _
+                                ByVal runs() As bootResultsType, ByVal numConverged As Integer, ByVal heads() As String, ByVal factorMatrix(,) As Integer)
+        tw.WriteLine(title)
         tw.WriteLine()
-        tw.WriteLine("Number of bootstrap runs:".PadRight(32) & de & cfg("numBootRuns").Value)
-        tw.WriteLine("Number of converged runs:".PadRight(32) & de & numBootRunsConverged)
-        tw.WriteLine("Block size:".PadRight(32) & de & cfg("bootBlockSize").Value)
-        tw.WriteLine("Bootstrap random seed:".PadRight(32) & de & If(IsNumeric(bootSeed), CStr(Math.Abs(Val(bootSeed))), bootSeed))
-        tw.WriteLine("Min. Correlation R-Value:".PadRight(32) & de & cfg("minCorr").Value)
+        tw.WriteLine("Number of bootstrap runs:".PadRight(32) & de & numRuns)
+        tw.WriteLine("Number of converged runs:".PadRight(32) & de & numConverged)
+        tw.WriteLine("Block size:".PadRight(32) & de & blockSize)
+        tw.WriteLine("Bootstrap random seed:".PadRight(32) & de & seed)
+        tw.WriteLine("Min. Correlation R-Value:".PadRight(32) & de & minCorr)
         tw.WriteLine()
         tw.WriteLine("Bootstrap run summary table:")
         tw.WriteLine("Run #".PadLeft(12) & de & "Q(Robust)".PadLeft(12) & de & "Q(True)".PadLeft(12) & de & "Converged".PadLeft(12) & de & "# Steps".PadLeft(12))
-        For b As Integer = 0 To boot.Length - 1
-            tw.WriteLine(CStr(b + 1).PadLeft(12) & de & String.Format("{0,12:F1}", boot(b).qRobust) & de & String.Format("{0,12:F1}", boot(b).qTrue) & de & _
-                         If(boot(b).converged, "Yes", "No").PadLeft(12) & de & CStr(boot(b).numSteps).PadLeft(12))
+        For b As Integer = 0 To runs.Length - 1
+            tw.WriteLine(CStr(b + 1).PadLeft(12) & de & String.Format("{0,12:F1}", runs(b).qRobust) & de & String.Format("{0,12:F1}", runs(b).qTrue) & de & _
+                         If(runs(b).converged, "Yes", "No").PadLeft(12) & de & CStr(runs(b).numSteps).PadLeft(12))
         Next b
         tw.WriteLine()
-        tw.WriteLine("Mapping of bootstrap factors to base factors (converged runs only):")
+        tw.WriteLine("Mapping of " & kind & " factors to base factors (converged runs only):")
         tw.Write("".PadRight(16))
-        For f As Integer = 0 To numFactors - 1
-            If userFactorNames Then
-                tw.Write(de & CStr(dtFactorNames.Rows(selectedBootBaseRun - 1)(f)).PadLeft(14))
-            Else
-                tw.Write(de & ("Base Factor " & (f + 1)).PadLeft(14))
-            End If
+        For f As Integer = 0 To heads.Length - 1
+            tw.Write(de & heads(f).PadLeft(14))
         Next f
         tw.WriteLine(de & "Unmapped".PadLeft(14))
-        For bf As Integer = 0 To numFactors - 1
+        For bf As Integer = 0 To heads.Length - 1
             Dim mapSum As Integer = 0
             tw.Write(("Boot Factor " & (bf + 1)).PadRight(16))
-            For f As Integer = 0 To numFactors - 1
-                tw.Write(de & CStr(bootBaseFactorMatrix(bf, f)).PadLeft(14))
-                mapSum += bootBaseFactorMatrix(bf, f)
+            For f As Integer = 0 To heads.Length - 1
+                tw.Write(de & CStr(factorMatrix(bf, f)).PadLeft(14))
+                mapSum += factorMatrix(bf, f)
             Next f
-            tw.WriteLine(de & CStr(numBootRunsConverged - mapSum).PadLeft(14))
+            tw.WriteLine(de & CStr(numConverged - mapSum).PadLeft(14))
         Next bf
     End Sub
 

@@ -71,39 +71,10 @@ Partial Module Module1
     ''' the mapping of bootstrap factors to the factors of the constrained base run.
     ''' </summary>
     Public Sub UpdateConstrainedBootSummaryTab()
-        Dim numFactors As Integer = CInt(cfg("numBaseFactors").Value)
         Dim tw As New StringWriter
-
-        tw.WriteLine("**** Bootstrap Summary of the Constrained Run (Base Run #" & constrainedBaseRun & ") ****")
-        tw.WriteLine()
-        tw.WriteLine("Number of bootstrap runs:".PadRight(32) & cfg("txtNumConstrainedBootRuns").Value)
-        tw.WriteLine("Number of converged runs:".PadRight(32) & numConstrainedBootRunsConverged)
-        tw.WriteLine("Block size:".PadRight(32) & cfg("txtConstrainedBootBlockSize").Value)
-        tw.WriteLine("Bootstrap random seed:".PadRight(32) & cfg("txtConstrainedBootRandomSeed").Value)
-        tw.WriteLine("Min. Correlation R-Value:".PadRight(32) & cfg("txtConstrainedMinCorr").Value)
-        tw.WriteLine()
-        tw.WriteLine("Bootstrap run summary table:")
-        tw.WriteLine("Run #".PadLeft(12) & "Q(Robust)".PadLeft(12) & "Q(True)".PadLeft(12) & "Converged".PadLeft(12) & "# Steps".PadLeft(12))
-        For b As Integer = 0 To constrainedBoot.Length - 1
-            tw.WriteLine(CStr(b + 1).PadLeft(12) & String.Format("{0,12:F1}{1,12:F1}", constrainedBoot(b).qRobust, constrainedBoot(b).qTrue) & _
-                         If(constrainedBoot(b).converged, "Yes", "No").PadLeft(12) & CStr(constrainedBoot(b).numSteps).PadLeft(12))
-        Next b
-        tw.WriteLine()
-        tw.WriteLine("Mapping of bootstrap factors to base factors (converged runs only):")
-        tw.Write("".PadRight(16))
-        For f As Integer = 0 To numFactors - 1
-            tw.Write(dtFactorNames.Rows(constrainedBaseRun - 1)(f).ToString.PadLeft(14))
-        Next f
-        tw.WriteLine("Unmapped".PadLeft(14))
-        For bf As Integer = 0 To numFactors - 1
-            Dim mapSum As Integer = 0
-            tw.Write(("Boot Factor " & (bf + 1)).PadRight(16))
-            For f As Integer = 0 To numFactors - 1
-                tw.Write(CStr(ConstrainedBootBaseFactorMatrix(bf, f)).PadLeft(14))
-                mapSum += ConstrainedBootBaseFactorMatrix(bf, f)
-            Next f
-            tw.WriteLine(CStr(numConstrainedBootRunsConverged - mapSum).PadLeft(14))
-        Next bf
+        WriteBootSummary(tw, "", "**** Bootstrap Summary of the Constrained Run (Base Run #" & constrainedBaseRun & ") ****", "bootstrap", _
+                         cfg("txtNumConstrainedBootRuns").Value, cfg("txtConstrainedBootBlockSize").Value, cfg("txtConstrainedBootRandomSeed").Value, _
+                         cfg("txtConstrainedMinCorr").Value, constrainedBoot, numConstrainedBootRunsConverged, Enumerable.Range(0, CInt(cfg("numBaseFactors").Value)).Select(Function(f) CStr(dtFactorNames.Rows(constrainedBaseRun - 1)(f))).ToArray, ConstrainedBootBaseFactorMatrix)
         Main.txtConstrainedBSSummary.Text = tw.ToString
     End Sub
 
