@@ -96,7 +96,7 @@ Partial Public Class Main
     ''' </summary>
     Private Sub btnStartFpeakBootRuns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartFpeakBootRuns.Click
         runType = rnType.FpeakBoot
-        If Not ValidateFpeakBootRunInput() Then Exit Sub
+        If Not ValidateFpeakBootRunInput(haveFpeakResults, "Fpeak", txtNumFpeakBootRuns, txtFpeakMinCorr, txtFpeakBootBlockSize, txtFpeakBootRandomSeed) Then Exit Sub
         If OverwriteCheckFail() Then Exit Sub
 
         SaveFpeakBootInput()
@@ -161,28 +161,29 @@ Partial Public Class Main
     End Sub
 
     ''' <summary>
-    ''' Returns True only if Fpeak results exist, the number of bootstraps is a positive whole
-    ''' number, the minimum correlation is 0 to 1, the block size is a whole number from 1 to the
-    ''' number of modeled samples, and the seed is "Random" or a whole number.
+    ''' Returns True only if the kind's (Fpeak or constrained) results exist, the number of
+    ''' bootstraps is a positive whole number, the minimum correlation is 0 to 1, the block size is
+    ''' a whole number from 1 to the number of modeled samples, and the seed is "Random" or a whole
+    ''' number; the kind's own boxes are given.
     ''' </summary>
-    Private Function ValidateFpeakBootRunInput() As Boolean
+    Private Function ValidateFpeakBootRunInput(ByVal haveKindResults As Boolean, ByVal kind As String, ByVal numRuns As TextBox, ByVal minCorr As TextBox, ByVal blockSize As TextBox, ByVal randomSeed As TextBox) As Boolean
         ValidateFpeakBootRunInput = False
-        Dim seed As String = txtFpeakBootRandomSeed.Text
+        Dim seed As String = randomSeed.Text
 
-        If Not haveFpeakResults Then
-            MessageBox.Show("Fpeak runs must be completed before Fpeak bootstrap runs")
-        ElseIf Not IsWholeNumberIn(txtNumFpeakBootRuns.Text, 1, Integer.MaxValue) Then
+        If Not haveKindResults Then
+            MessageBox.Show(kind & " runs must be completed before " & kind & " bootstrap runs")
+        ElseIf Not IsWholeNumberIn(numRuns.Text, 1, Integer.MaxValue) Then
             MessageBox.Show("Number of bootstraps must be a positive integer")
-            txtNumFpeakBootRuns.Focus()
-        ElseIf Not IsNumeric(txtFpeakMinCorr.Text) OrElse Val(txtFpeakMinCorr.Text) < 0 OrElse Val(txtFpeakMinCorr.Text) > 1 Then
+            numRuns.Focus()
+        ElseIf Not IsNumeric(minCorr.Text) OrElse Val(minCorr.Text) < 0 OrElse Val(minCorr.Text) > 1 Then
             MessageBox.Show("Min. Correlation R-Value must be a number between 0 and 1")
-            txtFpeakMinCorr.Focus()
-        ElseIf Not IsWholeNumberIn(txtFpeakBootBlockSize.Text, 1, numModeledTimes) Then
+            minCorr.Focus()
+        ElseIf Not IsWholeNumberIn(blockSize.Text, 1, numModeledTimes) Then
             MessageBox.Show("Block size must be an integer between 1 and the number of modeled samples (" & numModeledTimes & ")")
-            txtFpeakBootBlockSize.Focus()
+            blockSize.Focus()
         ElseIf Not (seed.ToLower = "rand" Or seed.ToLower = "random" Or IsWholeNumberIn(seed, -Integer.MaxValue, Integer.MaxValue)) Then
             MessageBox.Show("Bootstrap random seed must be Random or an integer")
-            txtFpeakBootRandomSeed.Focus()
+            randomSeed.Focus()
         Else
             ValidateFpeakBootRunInput = True
         End If

@@ -49,6 +49,7 @@ Partial Public Class Main
 
     Private Sub btnStartConstrainedBootRuns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartConstrainedBootRuns.Click
         runType = rnType.ConstrainedBoot
+        If Not ValidateFpeakBootRunInput(haveConstrainedResults, "Constrained", txtNumConstrainedBootRuns, txtConstrainedMinCorr, txtConstrainedBootBlockSize, txtConstrainedBootRandomSeed) Then Exit Sub
         If Not BeginConstrainedRun(gbxConstrainedBootstrapping) Then Exit Sub
 
         haveConstrainedBootResults = False

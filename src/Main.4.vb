@@ -388,9 +388,11 @@ EndRunQuitProcessing:
             Application.DoEvents()
 
             If stopButtonPressed Then
-                ' Killing the model lets HasExited end the loop. The stop branch below then skips
-                ' all result processing.
+                ' The model is killed once and waited for; the loop then ends, and the stop branch
+                ' of the caller skips all result processing.
                 If Not modelProcess.HasExited Then modelProcess.Kill()
+                modelProcess.WaitForExit()
+                Exit While
             End If
 
 

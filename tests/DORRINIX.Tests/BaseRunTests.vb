@@ -52,4 +52,24 @@ Public Class BaseRunTests
                  End Try
              End Sub)
     End Sub
+
+    ''' <summary>
+    ''' Stop pressed during 200 base runs of four factors ends the engine: the program says the runs
+    ''' were terminated, the run boxes are enabled again, and the next base runs complete.
+    ''' </summary>
+    <Fact>
+    Public Sub StopDuringBaseRunsLeavesProgramReadyForNextRuns()
+        OnUI(Sub()
+                 Dim f = MainForm
+                 PrepareBaseRuns(200, "stop")
+                 f.txtNumBaseFactors.Text = "4"
+                 Dim messages = WithMessages(Sub() Click(f.btnStartBaseRuns), Sub() If modelRunning Then Click(f.btnStopRuns))
+
+                 Assert.Equal({"Base runs terminated before completion."}, messages)
+                 Assert.False(haveBaseResults OrElse runInProgress OrElse modelRunning)
+                 Assert.True(f.gbxBaseRuns.Enabled)
+                 RunBaseRuns(3, "stop")
+                 Assert.Equal(3, f.dgvBaseRuns.Rows.Count)
+             End Sub)
+    End Sub
 End Class

@@ -66,6 +66,30 @@ Public Class ConstrainedTests
              End Sub)
     End Sub
 
+    ''' <summary>
+    ''' A number of constrained bootstrap runs that is not a number is refused with the program's
+    ''' message before anything starts, and the bootstrap group stays enabled.
+    ''' </summary>
+    <Fact>
+    Public Sub ConstrainedBootstrapRefusesRunCountThatIsNotANumber()
+        OnUI(Sub()
+                 Dim f = MainForm
+                 If Not haveBaseResults Then RunBaseRuns(3, "constrained")
+                 ShowConstraintsTab(f)
+                 If Not haveConstrainedResults Then Click(f.btnStartConstrainedRuns)
+                 f.txtNumConstrainedBootRuns.Text = "abc"
+                 Try
+                     Dim messages = WithMessages(Sub() Click(f.btnStartConstrainedBootRuns))
+
+                     Assert.Equal({"Number of bootstraps must be a positive integer"}, messages)
+                     Assert.False(runInProgress)
+                     Assert.True(f.gbxConstrainedBootstrapping.Enabled)
+                 Finally
+                     f.txtNumConstrainedBootRuns.Text = "20"
+                 End Try
+             End Sub)
+    End Sub
+
     ' A right click sends the control WM_CONTEXTMENU, which opens its menu with the control as source.
     Private Shared Sub RightClick(c As Control)
         Dim wndProc = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)

@@ -79,6 +79,29 @@ Public Module FormHost
         GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>
+    ''' Runs action while a timer, which ticks in the program's own message loops, calls onTick and
+    ''' closes every message box that opens; returns the texts of the messages shown.
+    ''' </summary>
+    Public Function WithMessages(action As Action, Optional onTick As Action = Nothing) As List(Of String)
+        Dim messages As New List(Of String)
+        Dim ticker As New Windows.Forms.Timer With {.Interval = 1000}
+        AddHandler ticker.Tick, Sub()
+                                    If onTick IsNot Nothing Then onTick()
+                                    For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(o) o.GetType().Name = "MessageBoxForm").ToList()
+                                        messages.Add(CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)))
+                                        box.Close()
+                                    Next
+                                End Sub
+        ticker.Start()
+        Try
+            action()
+        Finally
+            ticker.Stop()
+        End Try
+        Return messages
+    End Function
+
     ''' <summary>The data of three known factors (data\base).</summary>
     Public ReadOnly BaseData As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "data", "base"))
 
@@ -87,6 +110,14 @@ Public Module FormHost
     ''' writing into a new output folder, which it returns. Runs on the UI thread.
     ''' </summary>
     Public Function RunBaseRuns(runs As Integer, qualifier As String) As String
+        Dim outFolder As String = PrepareBaseRuns(runs, qualifier)
+        Click(MainForm.btnStartBaseRuns)
+        Assert.True(DORRINIX.Module1.haveBaseResults)
+        Return outFolder
+    End Function
+
+    ''' <summary>Loads data\base and fills the base-run boxes as RunBaseRuns does, without pressing Run.</summary>
+    Public Function PrepareBaseRuns(runs As Integer, qualifier As String) As String
         Dim f = MainForm
         Dim outFolder As String = Path.Combine(Path.GetTempPath(), qualifier & Guid.NewGuid().ToString("N"))
         f.tcMain.SelectedTab = f.tpgInputData
@@ -102,8 +133,6 @@ Public Module FormHost
         f.txtNumBaseFactors.Text = "3"
         f.tcMain.SelectedTab = f.tpgModelExecution
         f.tcModelExecution.SelectedTab = f.tpgBaseModelRuns
-        Click(f.btnStartBaseRuns)
-        Assert.True(DORRINIX.Module1.haveBaseResults)
         Return outFolder
     End Function
 End Module
