@@ -553,6 +553,8 @@ Partial Public Class Main
 
         CheckStatus()
 
+        UpdateAggregateContribGraph(currentRun, currentFactor)
+
         tssl1.Visible = False
         tssl2.Visible = False
         tssl3.Visible = False

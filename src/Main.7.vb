@@ -431,6 +431,22 @@ Partial Public Class Main
         End If
     End Sub
 
+    Private Sub dgvFpPieChart_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgvFpPieChart.SelectionChanged
+        If neverMind Then Exit Sub
+        If dgvFpPieChart.SelectedRows.Count > 0 Then
+            currentSpeciesName = dgvFpPieChart.SelectedRows(0).Cells(0).Value
+            UpdateCurrentSpecies()
+        End If
+    End Sub
+
+    Private Sub dgvCPieChart_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgvCPieChart.SelectionChanged
+        If neverMind Then Exit Sub
+        If dgvCPieChart.SelectedRows.Count > 0 Then
+            currentSpeciesName = dgvCPieChart.SelectedRows(0).Cells(0).Value
+            UpdateCurrentSpecies()
+        End If
+    End Sub
+
 #End Region
 
 #Region " Base Run Composite Factor Profile "

@@ -52,4 +52,26 @@ Public Class BaseRunTests
                  End Try
              End Sub)
     End Sub
+
+    ''' <summary>
+    ''' After base runs, the Aggregate Contributions sub-tab draws its yearly, seasonal and
+    ''' weekday graphs of the current factor when it is first shown, before a factor is picked.
+    ''' </summary>
+    <Fact>
+    Public Sub AggregateContributionsDrawnWhenShown()
+        OnUI(Sub()
+                 Dim f = MainForm
+                 If Not haveBaseResults Then RunBaseRuns(3, "aggregate")
+                 f.tcBaseModelResults.SelectedTab = f.tpgProfilesContributions
+                 f.tcModelExecution.SelectedTab = f.tpgBaseModelResults
+                 Dim before = {f.pbxBP0.Image, f.pbxBP1.Image, f.pbxBP2.Image}
+                 f.tcBaseModelResults.SelectedTab = f.tpgAggregateContributions
+                 Application.DoEvents()
+
+                 For Each graph In {f.pbxBP0, f.pbxBP1, f.pbxBP2}
+                     Assert.NotNull(graph.Image)
+                     Assert.DoesNotContain(graph.Image, before)
+                 Next
+             End Sub)
+    End Sub
 End Class

@@ -30,4 +30,23 @@ Public Class FpeakTests
              End Sub)
     End Sub
 
+    ''' <summary>
+    ''' After the Fpeak run above, clicking another species row of the Fpeak Factor Contributions
+    ''' grid makes it the current species and redraws the Fpeak pie.
+    ''' </summary>
+    <Fact>
+    Public Sub FpeakPieGridRowRedrawsPie()
+        FpeakRunAfterBaseRunsFillsRunsGrid()
+        OnUI(Sub()
+                 Dim f = MainForm
+                 f.tcFpeakRotation.SelectedTab = f.tpgFpeakFactorContributions
+                 Dim row = f.dgvFpPieChart.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) <> DORRINIX.Module1.currentSpeciesName)
+                 Dim before = f.pbxFpPieChart.Image
+                 f.dgvFpPieChart.CurrentCell = row.Cells(0)
+
+                 Assert.Equal(CStr(row.Cells(0).Value), DORRINIX.Module1.currentSpeciesName)
+                 Assert.NotNull(f.pbxFpPieChart.Image)
+                 Assert.NotSame(before, f.pbxFpPieChart.Image)
+             End Sub)
+    End Sub
 End Class
