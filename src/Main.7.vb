@@ -431,6 +431,16 @@ Partial Public Class Main
         End If
     End Sub
 
+    ' The Fpeak and constrained twins of dgvFPieChart_SelectionChanged.
+    Private Sub dgvFpCPieChart_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgvFpPieChart.SelectionChanged, dgvCPieChart.SelectionChanged
+        If neverMind Then Exit Sub
+        Dim grid As DataGridView = CType(sender, DataGridView)
+        If grid.SelectedRows.Count > 0 Then
+            currentSpeciesName = grid.SelectedRows(0).Cells(0).Value
+            UpdateCurrentSpecies()
+        End If
+    End Sub
+
 #End Region
 
 #Region " Base Run Composite Factor Profile "
