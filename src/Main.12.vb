@@ -470,7 +470,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles SiteListAll.CheckedChanged
+    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles SiteListAll.Click
 
         ' for submission
         lblDirtyConfig.Visible = True

@@ -65,7 +65,7 @@ Partial Public Class Main
     Private Sub txtOutputFolder_Leave(sender As Object, e As EventArgs) Handles txtOutputFolder.Leave
         ' A bare folder name is taken as relative to the default output folder, as in
         ' btnBrowseOutput_Click.
-        If txtOutputFolder.Text.Trim.Length <> 0 AndAlso Not txtOutputFolder.Text.Contains("\") Then
+        If txtOutputFolder.Text.Trim.Length <> 0 AndAlso Not txtOutputFolder.Text.Contains("\") AndAlso Not Path.IsPathRooted(txtOutputFolder.Text.Trim) Then
             txtOutputFolder.Text = Environment.GetFolderPath(System.Environment.SpecialFolder.Personal) & "\IXDEZO PMF\Output\" & txtOutputFolder.Text.Trim
         End If
     End Sub

@@ -268,6 +268,7 @@ Partial Public Class Main
             If Not IsNothing(cfg("beginTime")) Then
                 beginTime = CBool(cfg("beginTime").Value)
                 optBeginTime.Checked = beginTime
+                optEndTime.Checked = Not beginTime
             Else
                 beginTime = True
                 optBeginTime.Checked = beginTime

@@ -2,8 +2,9 @@ Imports DORRINIX.Module1
 
 ''' <summary>
 ''' The Data Files tab: input files typed and loaded with Load, a configuration saved, reset and
-''' loaded back, and the species category buttons. Data: data\datafiles (four species, six days,
-''' a missing Fe value on the fourth day).
+''' loaded back, the species category buttons, notes, the output folder, the site list, and
+''' samples excluded on the time series. Data: data\datafiles (four species, six days, a missing
+''' Fe value on the fourth day).
 ''' </summary>
 <Collection("MainForm")>
 Public Class DataFilesTests
@@ -49,6 +50,8 @@ Public Class DataFilesTests
                  Assert.Equal("", f.txtConcData.Text)
                  Assert.False(haveConData)
                  f.txtNumBaseRuns.Text = "4"
+                 ' As at a new start, only Begin Time is checked.
+                 f.optEndTime.Checked = False
 
                  f.txtConfigFile.Text = cfgFile
                  f.btnLoadConfig.PerformClick()
@@ -58,6 +61,107 @@ Public Class DataFilesTests
                  Assert.Equal(Path.GetTempPath(), f.txtOutputFolder.Text)
                  Assert.False(f.chkOutputLowestQ.Checked)
                  Assert.False(beginTime)
+                 Assert.True(f.optEndTime.Checked)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SavedNotesComeBackWhenTheConfigurationIsLoaded()
+        Dim cfgFile As String = Path.Combine(Path.GetTempPath(), "notes" & Guid.NewGuid().ToString("N") & ".cfg")
+        OnUI(Sub()
+                 Dim f = MainForm
+                 LoadFiles(f, "csv")
+                 f.txtOutputFolder.Text = Path.GetTempPath()
+                 f.txtOutputFileQualifier.Text = "notes" & Guid.NewGuid().ToString("N")
+                 f.txtNotes.Text = "Factor 2 looks like road dust."
+                 Click(f.btnSaveNotes)
+                 SaveConfig(cfgFile)
+
+                 f.txtNotes.Text = ""
+                 f.txtConfigFile.Text = cfgFile
+                 Click(f.btnLoadConfig)
+                 Assert.Equal("Factor 2 looks like road dust.", f.txtNotes.Text)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OutputFolderKeepsAFullPathAndPutsABareNameUnderTheDefault()
+        OnUI(Sub()
+                 Dim f = MainForm
+                 Dim leave = Sub() GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.txtOutputFolder, {EventArgs.Empty})
+                 Dim fullPath As String = Path.Combine(Path.GetTempPath(), "pmf-out")
+                 f.txtOutputFolder.Text = fullPath
+                 leave()
+                 Assert.Equal(fullPath, f.txtOutputFolder.Text)
+
+                 f.txtOutputFolder.Text = "pmfout"
+                 leave()
+                 Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\IXDEZO PMF\Output\pmfout", f.txtOutputFolder.Text)
+             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' data\sites: 80 samples, alternately of SiteA and SiteB. Unchecking SiteB leaves SiteA; the
+    ''' Unselect/Select All box acts on its own click only.
+    ''' </summary>
+    <Fact>
+    Public Sub UncheckingOneSiteKeepsTheOtherAndSelectAllActsOnItsClick()
+        Dim sites As String = Path.Combine(Path.GetDirectoryName(dataFolder), "sites")
+        OnUI(Sub()
+                 Dim f = MainForm
+                 ' The other tests' uncertainty file has no site column, so it is cleared first and last.
+                 f.txtUncData.Text = ""
+                 f.tcMain.SelectedTab = f.tpgInputData
+                 f.tcInputData.SelectedTab = f.tpgDataFiles
+                 f.txtConcData.Text = Path.Combine(sites, "conc.csv")
+                 f.btnLoadConc.PerformClick()
+                 f.txtUncData.Text = Path.Combine(sites, "unc.csv")
+                 f.btnLoadUnc.PerformClick()
+                 Assert.Equal({"SiteA", "SiteB"}, f.SelectedSiteListBox.Items.Cast(Of String)())
+                 Assert.Equal(80, numModTimes)
+
+                 ' A click on SiteB unchecks and selects it.
+                 f.SelectedSiteListBox.SetItemChecked(1, False)
+                 f.SelectedSiteListBox.SelectedIndex = 1
+                 Assert.Equal({"SiteA"}, f.SelectedSiteListBox.CheckedItems.Cast(Of String)())
+                 Assert.Equal(40, numModTimes)
+                 Assert.False(f.SiteListAll.Checked)
+
+                 Click(f.SiteListAll)
+                 Assert.Equal(2, f.SelectedSiteListBox.CheckedItems.Count)
+                 Assert.Equal(80, numModTimes)
+                 Click(f.SiteListAll)
+                 Assert.Equal(0, f.SelectedSiteListBox.CheckedItems.Count)
+                 Click(f.SiteListAll)
+                 Assert.Equal(2, f.SelectedSiteListBox.CheckedItems.Count)
+                 f.txtUncData.Text = ""
+             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A click on a point of the concentration time series selects its sample; Exclude takes it out
+    ''' of the modeled samples and Restore puts it back.
+    ''' </summary>
+    <Fact>
+    Public Sub ExcludedSampleLeavesTheModelAndComesBackWithRestore()
+        OnUI(Sub()
+                 Dim f = MainForm
+                 LoadFiles(f, "csv")
+                 f.tcInputData.SelectedTab = f.tpgConcentrationTimeSeries
+                 f.clbSpecies.SetItemChecked(0, True)
+                 f.tpgConcentrationTimeSeries.Refresh()
+                 Dim point = currentGraphData(2)
+                 GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.pbxCTimeSeries, {New MouseEventArgs(MouseButtons.Left, 1, CInt(point.x), CInt(point.y), 0)})
+                 Dim modeled = Function() Enumerable.Range(0, modSample.Length).Count(Function(i) modSample(i) AndAlso Not mvSample(i))
+                 Assert.Equal(5, modeled())
+
+                 Click(f.btnRemoveSamples)
+                 Assert.False(modSample(point.dataIndex))
+                 Assert.Equal(4, modeled())
+                 Click(f.btnIncludeSamples)
+                 Assert.Equal(5, modeled())
+                 f.clbSpecies.SetItemChecked(0, False)
+                 f.tcInputData.SelectedTab = f.tpgDataFiles
              End Sub)
     End Sub
 

@@ -75,8 +75,8 @@ Public Module FormHost
     ''' Raises a button's Click as a mouse click does. PerformClick does nothing under Mono once the
     ''' button's tab page was removed and inserted again, as an earlier test's data load does.
     ''' </summary>
-    Public Sub Click(button As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+    Public Sub Click(button As ButtonBase)
+        GetType(ButtonBase).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
     End Sub
 
     ''' <summary>The data of three known factors (data\base).</summary>
