@@ -10,13 +10,14 @@ Imports DORRINIX.Module1
 Public Class DataFilesTests
     Private Shared ReadOnly dataFolder As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "data", "datafiles"))
 
-    ''' <summary>Types each path and presses its Load button, as the user does.</summary>
-    Private Shared Sub LoadFiles(f As DORRINIX.Main, extension As String)
+    ''' <summary>Types each path (of data\datafiles unless another folder is given) and presses its Load button, as the user does.</summary>
+    Private Shared Sub LoadFiles(f As DORRINIX.Main, extension As String, Optional folder As String = Nothing)
+        If folder Is Nothing Then folder = dataFolder
         f.tcMain.SelectedTab = f.tpgInputData
         f.tcInputData.SelectedTab = f.tpgDataFiles
-        f.txtConcData.Text = Path.Combine(dataFolder, "conc." & extension)
+        f.txtConcData.Text = Path.Combine(folder, "conc." & extension)
         f.btnLoadConc.PerformClick()
-        f.txtUncData.Text = Path.Combine(dataFolder, "unc." & extension)
+        f.txtUncData.Text = Path.Combine(folder, "unc." & extension)
         f.btnLoadUnc.PerformClick()
     End Sub
 
@@ -111,12 +112,7 @@ Public Class DataFilesTests
                  Dim f = MainForm
                  ' The other tests' uncertainty file has no site column, so it is cleared first and last.
                  f.txtUncData.Text = ""
-                 f.tcMain.SelectedTab = f.tpgInputData
-                 f.tcInputData.SelectedTab = f.tpgDataFiles
-                 f.txtConcData.Text = Path.Combine(sites, "conc.csv")
-                 f.btnLoadConc.PerformClick()
-                 f.txtUncData.Text = Path.Combine(sites, "unc.csv")
-                 f.btnLoadUnc.PerformClick()
+                 LoadFiles(f, "csv", sites)
                  Assert.Equal({"SiteA", "SiteB"}, f.SelectedSiteListBox.Items.Cast(Of String)())
                  Assert.Equal(80, numModTimes)
 

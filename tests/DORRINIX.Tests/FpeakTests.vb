@@ -31,12 +31,12 @@ Public Class FpeakTests
     End Sub
 
     ''' <summary>
-    ''' After the Fpeak run above, clicking another species row of the Fpeak Factor Contributions
+    ''' After an Fpeak run (the one above, when no Fpeak results are left), clicking another species row of the Fpeak Factor Contributions
     ''' grid makes it the current species and redraws the Fpeak pie.
     ''' </summary>
     <Fact>
     Public Sub FpeakPieGridRowRedrawsPie()
-        FpeakRunAfterBaseRunsFillsRunsGrid()
+        If Not DORRINIX.Module1.haveFpeakResults Then FpeakRunAfterBaseRunsFillsRunsGrid()
         OnUI(Sub()
                  Dim f = MainForm
                  f.tcFpeakRotation.SelectedTab = f.tpgFpeakFactorContributions
