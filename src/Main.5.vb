@@ -138,8 +138,9 @@ Partial Public Class Main
         End If
 
         ' The data-review pages and the model execution page are shown only when both
-        ' concentration and uncertainty data are present. Either one missing hides all of them.
-        If haveConData And haveUncData Then
+        ' concentration and uncertainty data are present and samples are selected (FilterSamples
+        ' removes them while no site is checked). Either one missing hides all of them.
+        If haveConData And haveUncData And numModTimes > 0 Then
             If Not tcInputData.TabPages.Contains(tpgConcentrationUncertainty) Then tcInputData.TabPages.Insert(1, hdntpgConcentrationUncertainty)
             If Not tcInputData.TabPages.Contains(tpgConcentrationScatterPlot) Then tcInputData.TabPages.Insert(2, hdntpgConcentrationScatterPlot)
             If Not tcInputData.TabPages.Contains(tpgConcentrationTimeSeries) Then tcInputData.TabPages.Insert(3, hdntpgConcentrationTimeSeries)

@@ -10,6 +10,7 @@ Partial Module Module1
         constraints.Clear()
         dtFactorNames.Rows.Clear()
 
+        Main.dgvFactorNames.DataSource = Nothing
         dtFactorNames.Columns.Clear()
         ' Val treats a missing or non-numeric setting as 0, so the table is left with no columns
         ' or rows until both counts are positive.

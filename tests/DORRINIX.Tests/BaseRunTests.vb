@@ -74,6 +74,28 @@ Public Class BaseRunTests
     End Sub
 
     ''' <summary>
+    ''' Base runs of two factors after runs of four: the Factor Names grid is bound again to the
+    ''' rebuilt table and paints its two columns.
+    ''' </summary>
+    <Fact>
+    Public Sub FewerFactorsThanBeforeLeaveFactorNamesGridPaintable()
+        OnUI(Sub()
+                 Dim f = MainForm
+                 PrepareBaseRuns(2, "fewer")
+                 For Each factors In {"4", "2"}
+                     f.txtNumBaseFactors.Text = factors
+                     Click(f.btnStartBaseRuns)
+                 Next
+
+                 Assert.Equal(2, f.dgvBaseRuns.Rows.Count)
+                 Assert.Equal(2, f.dgvFactorNames.Columns.Count)
+                 Using picture As New Drawing.Bitmap(f.dgvFactorNames.Width, f.dgvFactorNames.Height)
+                     f.dgvFactorNames.DrawToBitmap(picture, New Drawing.Rectangle(Drawing.Point.Empty, picture.Size))
+                 End Using
+             End Sub)
+    End Sub
+
+    ''' <summary>
     ''' After base runs, the Aggregate Contributions sub-tab draws its yearly, seasonal and
     ''' weekday graphs of the current factor when it is first shown, before a factor is picked.
     ''' </summary>

@@ -103,7 +103,8 @@ Public Class DataFilesTests
 
     ''' <summary>
     ''' data\sites: 80 samples, alternately of SiteA and SiteB. Unchecking SiteB leaves SiteA; the
-    ''' Unselect/Select All box acts on its own click only.
+    ''' Unselect/Select All box acts on its own click only. With no site checked the data pages and
+    ''' the Base Model page stay removed until a site is checked again.
     ''' </summary>
     <Fact>
     Public Sub UncheckingOneSiteKeepsTheOtherAndSelectAllActsOnItsClick()
@@ -128,8 +129,15 @@ Public Class DataFilesTests
                  Assert.Equal(80, numModTimes)
                  Click(f.SiteListAll)
                  Assert.Equal(0, f.SelectedSiteListBox.CheckedItems.Count)
+                 ' The pages' Paint and Enter handlers run CheckStatus.
+                 f.CheckStatus()
+                 Assert.Equal({f.tpgDataFiles}, f.tcInputData.TabPages.Cast(Of TabPage)())
+                 Assert.DoesNotContain(f.tpgModelExecution, f.tcMain.TabPages.Cast(Of TabPage)())
                  Click(f.SiteListAll)
                  Assert.Equal(2, f.SelectedSiteListBox.CheckedItems.Count)
+                 f.CheckStatus()
+                 Assert.Contains(f.tpgConcentrationUncertainty, f.tcInputData.TabPages.Cast(Of TabPage)())
+                 Assert.Contains(f.tpgModelExecution, f.tcMain.TabPages.Cast(Of TabPage)())
                  f.txtUncData.Text = ""
              End Sub)
     End Sub
