@@ -85,8 +85,8 @@ Partial Public Class Main
             Application.DoEvents()
 
             UpdateCurrentRun()
-            UpdateResidualsAnalysisTab()
             UpdateOPTimeSeriesTab()
+            UpdateResidualsAnalysisTab()
             UpdateOPScatterPlotTab()
             UpdateAllTabs()
             pgbRuns.Value = 100

@@ -24,6 +24,7 @@ Partial Public Class Main
         ' CheckStatus would then add a key; with loaded cleared it changes nothing.
         loaded = False
         cfg.Clear()
+        lastConcFile = Nothing
         RestoreFromCfg(e)
         ' A file that is not there leaves cfg with the defaults ReadConfig adds, as at a start
         ' without DORRINIX.cfg; later handlers read those keys.

@@ -96,6 +96,26 @@ Public Class BaseRunTests
     End Sub
 
     ''' <summary>
+    ''' A species other than the first picked in the data grid before base runs, with the Obs/Pred
+    ''' species list still empty as before the first runs: the runs complete and fill that list.
+    ''' </summary>
+    <Fact>
+    Public Sub SpeciesPickedBeforeFirstRunsLeavesRunsComplete()
+        OnUI(Sub()
+                 Dim f = MainForm
+                 PrepareBaseRuns(2, "picked")
+                 f.dgvInputData.Rows(2).Selected = True
+                 Assert.Equal(CStr(f.dgvInputData(0, 2).Value), currentSpeciesName)
+                 f.lbSpecies.Items.Clear()
+                 Click(f.btnStartBaseRuns)
+
+                 Assert.Equal(2, f.dgvBaseRuns.Rows.Count)
+                 Assert.Equal(modSpeciesNames.Take(numModSpecies), f.lbSpecies.Items.Cast(Of String)())
+                 Assert.True(f.gbxBaseRuns.Enabled)
+             End Sub)
+    End Sub
+
+    ''' <summary>
     ''' After base runs, the Aggregate Contributions sub-tab draws its yearly, seasonal and
     ''' weekday graphs of the current factor when it is first shown, before a factor is picked.
     ''' </summary>

@@ -63,6 +63,14 @@ Public Class DataFilesTests
                  Assert.False(f.chkOutputLowestQ.Checked)
                  Assert.False(beginTime)
                  Assert.True(f.optEndTime.Checked)
+
+                 ' The same files after Reset All count as new ones and add the totalVar key again.
+                 f.btnNewConfig.PerformClick()
+                 LoadFiles(f, "csv")
+                 Assert.NotNull(cfg("totalVar"))
+                 Using picture As New Drawing.Bitmap(f.dgvInputData.Width, f.dgvInputData.Height)
+                     f.dgvInputData.DrawToBitmap(picture, New Drawing.Rectangle(Drawing.Point.Empty, picture.Size))
+                 End Using
              End Sub)
     End Sub
 
