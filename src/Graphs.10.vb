@@ -97,6 +97,7 @@ Partial Module Graphs
 
         Dim grBmp As New Bitmap(bmWidth, bmHeight, PixelFormat.Format32bppArgb)
         Dim g As Graphics = Graphics.FromImage(grBmp)
+        Try
 
         Dim whiteSmoke As New SolidBrush(Color.WhiteSmoke)
 
@@ -110,6 +111,8 @@ Partial Module Graphs
             x0 = xPos + (chartWidth / 2) - g.MeasureString("(No Data)", fntTitle).Width / 2
             g.DrawString("(No Data)", fntTitle, Brushes.Black, x0, y1)
             g.DrawRectangle(Pens.Black, xPos, top, chartWidth, chartHeight)
+            fntTitle.Dispose()
+            whiteSmoke.Dispose()
 
             DrawEESummaryGraph = grBmp
             g.Dispose()
@@ -372,9 +375,20 @@ Partial Module Graphs
                 x0 = xPos + 175
                 g.DrawLine(Pens.Black, x0 - 10, y1, x0, y1)
             End If
+            fntXAxis.Dispose()
+            fntXAxisUnderline.Dispose()
+            titleFont.Dispose()
+            goldenRod.Dispose()
+            greenTrans.Dispose()
+            blueTrans.Dispose()
+            fntTitle.Dispose()
+            whiteSmoke.Dispose()
             DrawEESummaryGraph = grBmp
             g.Dispose()
         End If
+        Finally
+            g.Dispose()
+        End Try
 
     End Function
 End Module
