@@ -75,7 +75,7 @@ Partial Module Graphs
         End If
         usableGraphWidth = graphRight - leftMargin
         usableGraphHeight = graphBottom - graphTop
-        Dim noData As Boolean = False
+        Dim noData As Boolean = IsNothing(bs) AndAlso IsNothing(bsDisp) AndAlso IsNothing(disp)
         bitmap1 = New Bitmap(bmWidth, bmHeight, PixelFormat.Format32bppArgb)
         g = Graphics.FromImage(bitmap1)
         g.Clear(Color.White)
@@ -88,6 +88,8 @@ Partial Module Graphs
             g.DrawRectangle(Pens.Black, leftMargin, graphTop, usableGraphWidth, usableGraphHeight)
             DrawStackedEESummaryGraph = bitmap1
             g.Dispose()
+            titleFont.Dispose()
+            bgcolor.Dispose()
             Exit Function
         End If
         g.SmoothingMode = SmoothingMode.Default
@@ -179,8 +181,8 @@ Partial Module Graphs
                     ' left to right. With three sets the boxes span -1.5..-0.5, -0.5..0.5 and
                     ' 0.5..1.5 box widths around the centre.
                     If factorCount = 1 And index2 = 1 Then
-                        xPosStart = xPos - boxWidth
-                        xPosEnd = xPos + boxWidth
+                        xPosStart = xPos - boxWidth * 0.5
+                        xPosEnd = xPos + boxWidth * 0.5
                     ElseIf factorCount = 2 And index2 = 1 Then
                         xPosStart = xPos - boxWidth
                         xPosEnd = xPos
@@ -413,9 +415,17 @@ Partial Module Graphs
             xPos = leftMargin + 175
             g.DrawLine(Pens.Black, xPos - 10, yPos, xPos, yPos)
         End If
-        ' The caller owns the returned bitmap. Only the Graphics object is disposed here.
+        ' The caller owns the returned bitmap. The Graphics object, fonts and brushes are disposed here.
         DrawStackedEESummaryGraph = bitmap1
         g.Dispose()
+        axisFont.Dispose()
+        axisFontUnderline.Dispose()
+        titleFont.Dispose()
+        titleFontBold.Dispose()
+        bgcolor.Dispose()
+        bsColor.Dispose()
+        disp2Color.Dispose()
+        dispColor.Dispose()
 
     End Function
 
