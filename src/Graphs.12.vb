@@ -93,6 +93,7 @@ Partial Module Graphs
         g.Clear(Color.White)
         Dim b1 As New SolidBrush(Color.WhiteSmoke)
         g.FillRectangle(b1, x1, y1, xRange, yRange)
+        b1.Dispose()
         Dim fontPixels12 As New Font("Arial", 12, GraphicsUnit.Pixel)
 
         If noData Then
@@ -108,6 +109,7 @@ Partial Module Graphs
             ' An empty bitmap with a frame and "(No Data)" is returned rather than Nothing.
             DrawEEIntervalRatioGraph = bm
             g.Dispose()
+            fontPixels12.Dispose()
             Exit Function
         End If
 
@@ -356,6 +358,13 @@ Partial Module Graphs
 
         DrawEEIntervalRatioGraph = bm
         g.Dispose()
+        fontPixels12.Dispose()
+        fontPixels10a.Dispose()
+        fontPixels12u.Dispose()
+        fontPixels12b.Dispose()
+        bsBaseBrush.Dispose()
+        bsDispBrush.Dispose()
+        dBrush.Dispose()
     End Function
 
     ''' <summary>
@@ -466,6 +475,9 @@ Partial Module Graphs
         borderPen = Nothing
         bsBaseBrush.Dispose()
         bsBaseBrush = Nothing
+        dashPen.Dispose()
+        b1.Dispose()
+        fontPixels10u.Dispose()
     End Function
 
     ''' <summary>
@@ -592,6 +604,8 @@ Partial Module Graphs
         g = Nothing
         fontPixels12.Dispose()
         fontPixels12 = Nothing
+        fontPixels13.Dispose()
+        fontPixels13b.Dispose()
 
         '----- Return the graph as a bitmap.
         Return bm
