@@ -62,6 +62,7 @@ Partial Module Graphs
                 ' The 2-pixel inset on position and size leaves a white gap between neighbouring
                 ' cells.
                 thisGraphicsObj.FillRectangle(cellBrush, x + 2, y + 2, cellWidth - 2, cellHeight - 2)
+                cellBrush.Dispose()
                 ' Negative values get a minus sign so their sign is visible apart from the colour.
                 If data(i, j) < 0 Then
                     thisGraphicsObj.DrawString("-", fnt, Brushes.Black, x + 2, y - 1)
@@ -87,7 +88,7 @@ Partial Module Graphs
         Dim ts As String = ""
         For j As Integer = yMin To yMax
             y = CSng(fullTopOffset + ((j - yMin) / numYCells) * bitmapHeight)
-            ts = Format(modTimes(j), "MM/dd/yyyy hh:mm")
+            ts = Format(modTimes(j), "MM/dd/yyyy HH:mm")
             ' Each time label is right-aligned against the left edge of the grid.
             thisGraphicsObj.DrawString(ts, fnt, Brushes.Black, fullLeftOffset - thisGraphicsObj.MeasureString(ts, fnt).Width, y)
         Next j
@@ -99,6 +100,9 @@ Partial Module Graphs
         thisGraphicsObj.Dispose()
         UnratedBrush.Dispose()
         lightSteelBrush.Dispose()
+        BorderPen.Dispose()
+        notSampledBrush.Dispose()
+        fnt.Dispose()
     End Function
 
     Public Function ColorSpectrum2(ByVal DataValue As Object, ByVal DataMin As Object, _
@@ -330,7 +334,7 @@ Partial Module Graphs
             '-----------------------------------------------------------------------------------------------
             'draws axis
             '-----------------------------------------------------------------------------------------------
-            Call Graphs.YAxis(thisGraphicsObj, CInt(fullLeftOffset), CInt(bottom), CInt(top), -4, CType(maxConc, Single), Color.Black, "Conc.", True, True, False, True, 4, 8, True)
+            Call Graphs.YAxis(thisGraphicsObj, CInt(fullLeftOffset), CInt(bottom), CInt(top), CType(minConc, Single), CType(maxConc, Single), Color.Black, "Conc.", True, True, False, True, 4, 8, True)
             Call Graphs.YAxis(thisGraphicsObj, CInt(fullBitmapWidth), CInt(bottom), CInt(top), CType(minPerc, Single), CType(maxPerc, Single), Color.Black, "%", False, True, False, False, 4, 8, True)
 
             thisGraphicsObj.DrawRectangle(BorderPen, fullLeftOffset, top, bitmapWidth, factorHeight)
@@ -423,6 +427,11 @@ Partial Module Graphs
         barPen = Nothing
         UnratedBrush.Dispose()
         UnratedBrush = Nothing
+        peakBrush.Dispose()
+        peakPen.Dispose()
+        peakDotBrush.Dispose()
+        grayBrush.Dispose()
+        fntunderline.Dispose()
     End Function
 #End Region
 
