@@ -139,9 +139,9 @@ Partial Module Graphs
                 bmg.SmoothingMode = SmoothingMode.Default
                 bmg.DrawString("Total Variable conc. is 0 for this Run/Factor", tf, Brushes.Black, 5.0F, 5.0F)
             End If
-            ' Leaving here avoids dividing by zero, but this panel's trace, all later panels, the
-            ' labels and the title stay undrawn.
-            If minYValue = 0 OrElse maxYValue = 0 OrElse inc = 0 Then Return bm
+            ' Skipping this panel avoids dividing by zero; its trace, labels and axes stay
+            ' undrawn, while later panels and the title are still drawn.
+            If minYValue = 0 OrElse maxYValue = 0 OrElse inc = 0 Then Continue For
 
             p1d.DashStyle = DashStyle.Dash
             For yr As Integer = t1.Year To t2.Year
@@ -260,7 +260,7 @@ Partial Module Graphs
 
         If tl1.Length > 3 Then
             Dim tfsmall As New Font("Arial", 8, FontStyle.Regular, GraphicsUnit.Pixel)
-            bmg.DrawString(tl1(3), tfsmall, Brushes.Red, 5.0F, 5.0F)
+            bmg.DrawString(tl1(2), tfsmall, Brushes.Red, 5.0F, 5.0F)
             tfsmall.Dispose() : tfsmall = Nothing
         End If
 
@@ -276,6 +276,12 @@ Partial Module Graphs
         b2.Dispose() : b2 = Nothing
         p2.Dispose() : p2 = Nothing
         b1.Dispose() : b1 = Nothing
+        gd1.Dispose() : gd1 = Nothing
+        ttfu.Dispose() : ttfu = Nothing
+        p1d.Dispose() : p1d = Nothing
+        b3.Dispose() : b3 = Nothing
+        p3.Dispose() : p3 = Nothing
+        b4.Dispose() : b4 = Nothing
 
     End Function
 
