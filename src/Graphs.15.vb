@@ -62,6 +62,8 @@ Partial Module Graphs
 
             DrawStackedEEIntervalRatioGraph = bm
             gr.Dispose()
+            solidBrushWS.Dispose()
+            largeLabelFont.Dispose()
             Exit Function
         End If
 
@@ -139,6 +141,9 @@ Partial Module Graphs
 
             If minValue > yMax Or yMax <= 0 Then
                 containsNoData = True
+                gr.DrawRectangle(Pens.Black, bm_left, br, bm_width, intervalRatioHeight)
+                gr.DrawString("(No Data)", largeLabelFont, Brushes.Black, CInt(bm_left + (bm_width / 2) - (gr.MeasureString("(No Data)", largeLabelFont).Width / 2)), br + 7)
+                Continue For
             End If
 
             If logScale Then
@@ -359,9 +364,17 @@ Partial Module Graphs
             End If
         End If
 
-        ' The bitmap is returned to the caller; only the Graphics object is released here.
+        ' The bitmap is returned to the caller; the Graphics object, fonts and brushes are released here.
         DrawStackedEEIntervalRatioGraph = bm
         gr.Dispose()
+        solidBrushWS.Dispose()
+        solidBrushBS.Dispose()
+        solidBrushBSDisp.Dispose()
+        solidBrushDisp.Dispose()
+        largeLabelFont.Dispose()
+        labelFont.Dispose()
+        labelFontUnderline.Dispose()
+        titleFont.Dispose()
 
     End Function
 
