@@ -85,10 +85,10 @@ Partial Module Graphs
                 bj = Round(bj, Abs(s + 1))
             Else
                 bj = (Int(be / 2 / bg) + 1) * bg
-                If bj > 5 Then
-                    bj = Int((bj / 5)) * 5
-                ElseIf bj > 10 Then
+                If bj > 10 Then
                     bj = Int((bj / 10)) * 10
+                ElseIf bj > 5 Then
+                    bj = Int((bj / 5)) * 5
                 End If
             End If
         End If
@@ -97,6 +97,7 @@ Partial Module Graphs
 
         'draw the tick marks
         ay = Int(Math.Ceiling(min / bj) * bj)
+        If reverse Then LastX = 99999
         ' Steps are always positive, so min above max draws no ticks.
         For ar = ay To max Step bj
             If ar >= min - 0.0001 Then
@@ -105,7 +106,6 @@ Partial Module Graphs
                 ai = leftX + (ar - min) / b * (rightX - leftX)
                 If reverse Then
                     ai = rightX - (ai - leftX)
-                    LastX = 99999
                 End If
                 at = ai
                 an = axisY
@@ -174,7 +174,7 @@ Partial Module Graphs
             End If
             gr.DrawString(axisTitle, txtFont, Brushes.Black, at, az)
         End If
-        txtFont.Dispose()
+        txtFont.Dispose() : aPen.Dispose()
     End Sub
 
     ''' <summary>
@@ -260,7 +260,11 @@ Partial Module Graphs
                     If reverse Then ao = topY - (ao - bottomY)
                     bb = ao
                     aj = x
-                    av = aj + tickMajorLength
+                    If leftAxis Then
+                        av = aj + tickMajorLength
+                    Else
+                        av = aj - tickMajorLength
+                    End If
                     gr.DrawLine(aPen, av, bb, aj, ao)
                     If lableAxis Then
                         bt = "10           "
@@ -283,14 +287,15 @@ Partial Module Graphs
                     End If
                 End If
             Next
+            txtFont2.Dispose()
         Else
             'draw major ticks
+            If reverse Then LastY = 99999
             For au = ba To max Step bk
                 If au >= min - 0.0001 Then
                     ao = (bottomY - (au - min) / c * (bottomY - topY))
                     If reverse Then
                         ao = topY - (ao - bottomY)
-                        LastY = 99999
                     End If
                     bb = ao
                     aj = x
@@ -302,8 +307,6 @@ Partial Module Graphs
                         av = aj - tickMajorLength
                     End If
                     gr.DrawLine(aPen, av, bb, aj, ao)
-                    bo = gr.MeasureString(bt, txtFont).Width
-                    a = gr.MeasureString(bt, txtFont).Height
                     If lableAxis = True Then
                         If bv = True Then
                             Select Case bk
@@ -336,6 +339,8 @@ Partial Module Graphs
                             End Select
                         End If
 
+                        bo = gr.MeasureString(bt, txtFont).Width
+                        a = gr.MeasureString(bt, txtFont).Height
                         ' Screen y falls as values rise, so labels go upward. A label is kept only
                         ' when its top is at least one text height above the previous one. LastY
                         ' starts at 9999, so the first label is always kept.
@@ -417,7 +422,7 @@ Partial Module Graphs
 
         End If
 
-        txtFont.Dispose() : breshBrush.Dispose()
+        txtFont.Dispose() : breshBrush.Dispose() : aPen.Dispose()
     End Sub
 
     ''' <summary>
