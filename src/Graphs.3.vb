@@ -27,6 +27,7 @@ Partial Module Graphs
 
         Dim oBM As New Bitmap(bmWidth, bmHeight, Imaging.PixelFormat.Format32bppArgb)
         Dim oGr As Graphics = Graphics.FromImage(oBM)
+        Try
         oGr.Clear(Color.White)
 
         Dim oBrushWhiteSmoke As New SolidBrush(Color.WhiteSmoke)
@@ -77,7 +78,9 @@ Partial Module Graphs
                 y2 -= ((yData(xIndex - 1, curFactor) - yMin) / yDelta) * graphVertRange 'set bottom of next rectangle
                 ' Colours wrap every 20 factors here, but the legend indexes yColor without
                 ' wrapping, so yColor needs one entry per factor.
-                oGr.FillRectangle(New SolidBrush(yColor(curFactor Mod 20)), x1, y2, x2 - x1, y1 - y2)
+                Using oBrushFactor As New SolidBrush(yColor(curFactor Mod 20))
+                    oGr.FillRectangle(oBrushFactor, x1, y2, x2 - x1, y1 - y2)
+                End Using
             Next
 
             Dim currY1 As Single = graphBottom
@@ -133,7 +136,9 @@ Partial Module Graphs
         oGr.DrawString("Factor Legend", fontUnderline, Brushes.Black, stringPosX4, stringPosY4)
         stringPosY4 += 20
         For fct As Integer = 0 To cfg("numBaseFactors").value - 1
-            oGr.FillRectangle(New SolidBrush(yColor(fct)), stringPosX4, stringPosY4, 12, 12)
+            Using oBrushLegend As New SolidBrush(yColor(fct))
+                oGr.FillRectangle(oBrushLegend, stringPosX4, stringPosY4, 12, 12)
+            End Using
             oGr.DrawRectangle(oPenDarkGray, stringPosX4, stringPosY4, 12, 12)
             ' Legend names are cut to 20 characters to fit the right margin.
             oGr.DrawString(" - " & yNames(fct).Substring(0, Math.Min(20, yNames(fct).Length)), fontDefaultSmall, Brushes.Black, stringOffsetX, stringPosY4)
@@ -161,6 +166,22 @@ Partial Module Graphs
         oPenBlue = Nothing
         brushDefault.Dispose()
         brushDefault = Nothing
+        oBrushWhiteSmoke.Dispose()
+        fontUnderline.Dispose()
+        oPenHotPink.Dispose()
+        oBrushPink.Dispose()
+        oPenRed2.Dispose()
+        oSBrushLightGreen.Dispose()
+        oPenGreen.Dispose()
+        oBrushDarkOrange.Dispose()
+        oSBrushLightGray.Dispose()
+        oPenDarkGray.Dispose()
+        oBrushDarkGray.Dispose()
+        Catch
+            oGr.Dispose()
+            oBM.Dispose()
+            Throw
+        End Try
     End Function
     ''' <summary>
     ''' Draws species bars on a log10 y scale with contribution markers on a linear z scale. When
@@ -194,6 +215,7 @@ Partial Module Graphs
 
         Dim oBM As New Bitmap(bmWidth, bmHeight, Imaging.PixelFormat.Format32bppArgb)
         Dim oGr As Graphics = Graphics.FromImage(oBM)
+        Try
         oGr.Clear(Color.White)
 
         Dim oBrushWhiteSmoke As New SolidBrush(Color.WhiteSmoke)
@@ -242,7 +264,7 @@ Partial Module Graphs
                 Dim x1 As Single = graphWidth + xIndex * xDelta - (xDelta * 0.75)
                 x2 = x1 + (xDelta / 4)
                 Dim y2 As Single = graphBottom
-                Dim y1 As Single = graphBottom - (((Math.Log10(y0Data(xIndex - 1)) - yMin) / yDelta) * graphVertRange)
+                Dim y1 As Single = graphBottom - (((If(doLog, y0Data(xIndex - 1), Math.Log10(y0Data(xIndex - 1))) - yMin) / yDelta) * graphVertRange)
                 oGr.FillRectangle(oSBrushLightGray, x1, y1, x2 - x1, y2 - y1)
                 oGr.DrawRectangle(oPenDarkGray, x1, y1, x2 - x1, y2 - y1)
             End If
@@ -337,8 +359,8 @@ Partial Module Graphs
             YAxis(oGr, graphWidth, graphBottom, graphTop, yMin, yMax, Color.Black, yLabel, True, True, False, False, 4, 8, False)
             YAxis(oGr, graphRight, graphBottom, graphTop, yMin, yMax, Color.Black, zLabel, False, True, False, False, 4, 8, False)
         Else
-            ' -4 is Log10 of the 0.0001 floor applied to yMin above.
-            YAxis(oGr, graphWidth, graphBottom, graphTop, -4, yMax, Color.Black, yLabel, True, True, False, True, 4, 8, False)
+            ' yMin already holds Log10 of the floored lower bound from above.
+            YAxis(oGr, graphWidth, graphBottom, graphTop, yMin, yMax, Color.Black, yLabel, True, True, False, True, 4, 8, False)
             YAxis(oGr, graphRight, graphBottom, graphTop, zMin, zMax, Color.Black, zLabel, False, True, False, False, 4, 8, False)
         End If
 
@@ -423,5 +445,21 @@ Partial Module Graphs
         oPenBlue = Nothing
         brushDefault.Dispose()
         brushDefault = Nothing
+        oBrushWhiteSmoke.Dispose()
+        fontUnderline.Dispose()
+        oPenHotPink.Dispose()
+        oBrushPink.Dispose()
+        oPenRed2.Dispose()
+        oSBrushLightGreen.Dispose()
+        oPenGreen.Dispose()
+        oBrushDarkOrange.Dispose()
+        oSBrushLightGray.Dispose()
+        oPenDarkGray.Dispose()
+        oBrushDarkGray.Dispose()
+        Catch
+            oGr.Dispose()
+            oBM.Dispose()
+            Throw
+        End Try
     End Function
 End Module
