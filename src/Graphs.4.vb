@@ -115,9 +115,8 @@ Partial Module Graphs
         ' Each legend column is the widest label plus 40 px.
         txtWidth += 40
         ' Legend columns per row. For example, wd 670 and txtWidth 100 give 670 \ 100 - 1 = 5.
-        ' This must come out at 1 or more: a negative result throws in CByte, and 0 makes the
-        ' integer divisions below throw.
-        count = CByte(wd \ txtWidth - 1)
+        ' It is kept at 1 or more, since 0 would make the integer divisions below throw.
+        count = CByte(Math.Max(1, wd \ txtWidth - 1))
         ' The top of the plot area is 48 px plus 13 px per extra legend row. For example, 12
         ' series at 5 per row give (11 \ 5) * 13 = 26, so y0 = 74.
         y0 = 48 + (((seriesData.GetLength(1) - 1) \ count) * 13)
@@ -128,7 +127,14 @@ Partial Module Graphs
         End If
 
         ' Every coordinate below divides by these ranges, so a zero range stops drawing here.
-        If ydeltaLeft = 0 OrElse ydeltaRight = 0 OrElse xdelta = 0 Then Return bmp
+        If ydeltaLeft = 0 OrElse ydeltaRight = 0 OrElse xdelta = 0 Then
+            gr.Dispose()
+            fnt12.Dispose()
+            fnt10.Dispose()
+            fntU11.Dispose()
+            fntBold12.Dispose()
+            Return bmp
+        End If
 
         gr.SmoothingMode = SmoothingMode.HighQuality
 
@@ -208,7 +214,11 @@ Partial Module Graphs
 
                         If Not rightAxis(series) Then
                             ' left y-axis
-                            y1 = ymax - (((seriesData(i, series)) - leftAxisMin) / ydeltaLeft * ht)
+                            If logScale Then
+                                y1 = ymax - ((Math.Log10(Math.Max(seriesData(i, series), 0.00009)) - leftAxisMin) / ydeltaLeft * ht)
+                            Else
+                                y1 = ymax - (((seriesData(i, series)) - leftAxisMin) / ydeltaLeft * ht)
+                            End If
                         Else
                             ' right y-axis
                             If logScale Then
@@ -247,15 +257,15 @@ Partial Module Graphs
                             If (y1 >= y0 And y1 <= ymax) Then
                                 ' Flagged samples take the series color and unflagged ones light
                                 ' gray. For the first point, the marker shape is chosen by the
-                                ' sample index i.
+                                ' ID-group counter goToGraphData0.
                                 If timeFlag(i) Then
                                     If seriesLabel.Length >= series + 2 AndAlso seriesLabel(series + 1).StartsWith("Predicted") Then
                                         gr.FillRectangle(brBlack, x1 - icon2, y1 - icon2, iconSize, iconSize)
                                     Else
-                                        drawIcon(gr, brBlack, x1 - icon2, y1 - icon2, iconSize, iconSize, i)
+                                        drawIcon(gr, brBlack, x1 - icon2, y1 - icon2, iconSize, iconSize, goToGraphData0)
                                     End If
                                 Else
-                                    drawIcon(gr, brGrayFill, x1 - icon2, y1 - icon2, iconSize, iconSize, i)
+                                    drawIcon(gr, brGrayFill, x1 - icon2, y1 - icon2, iconSize, iconSize, goToGraphData0)
                                 End If
 
 
@@ -296,7 +306,11 @@ Partial Module Graphs
 
                         If Not rightAxis(series) Then
                             ' left y-axis
-                            y2 = ymax - (((seriesData(i, series)) - leftAxisMin) / ydeltaLeft * ht)
+                            If logScale Then
+                                y2 = ymax - ((Math.Log10(Math.Max(seriesData(i, series), 0.00009)) - leftAxisMin) / ydeltaLeft * ht)
+                            Else
+                                y2 = ymax - (((seriesData(i, series)) - leftAxisMin) / ydeltaLeft * ht)
+                            End If
                         Else
                             ' right y-axis
                             If logScale Then
@@ -421,6 +435,10 @@ Partial Module Graphs
             pen = Nothing
             brBlack.Dispose()
             brBlack = Nothing
+            penGrayThin.Dispose()
+            penPinkThick.Dispose()
+            brGrayFill.Dispose()
+            brBlack1.Dispose()
         Next
 
         'measure the size of X-label font(s)
@@ -431,10 +449,12 @@ Partial Module Graphs
                 If (Not timeLabel = "") Then
                     timeLabelFont = New Font("Arial", 12, GraphicsUnit.Pixel)
                     gr.DrawString(timeLabel, timeLabelFont, Brushes.Black, xmin + wd / 2 - (gr.MeasureString(timeLabel, fnt12)).Width / 2, ymax + 7)
+                    timeLabelFont.Dispose()
                 End If
             Else
                 xlabelFont = New Font("Arial", 12, GraphicsUnit.Pixel)
                 gr.DrawString(timeLabel, xlabelFont, Brushes.Black, xmin + wd / 2 - (gr.MeasureString(timeLabel, fnt12)).Width / 2, ymax + 7)
+                xlabelFont.Dispose()
             End If
         Else
             If haveDates Then
@@ -450,10 +470,10 @@ Partial Module Graphs
         gr.DrawRectangle(penGray, xmin, y0, wd, ht)
 
         titleFont = New Font("Arial", 12, FontStyle.Regular, GraphicsUnit.Pixel)
-        ' Longer titles append title(4) to the heading and put title(2) in small red text at the
-        ' top-left.
+        ' Longer titles append title(4), when present, to the heading and put title(2) in small red
+        ' text at the top-left.
         If title.Length > 3 Then
-            If drawJustLines Then
+            If drawJustLines OrElse title.Length < 5 Then
                 gr.DrawString(title(0), titleFont, Brushes.Black, xmin + wd / 2 - (gr.MeasureString(title(0), fnt12)).Width / 2, 7)
 
             Else
@@ -482,6 +502,8 @@ Partial Module Graphs
         fntU11 = Nothing
         fntBold12.Dispose()
         fntBold12 = Nothing
+        titleFont.Dispose()
+        titleFont = Nothing
         brLightGray.Dispose()
         brLightGray = Nothing
         Return bmp
