@@ -101,6 +101,7 @@ Partial Module Graphs
         ' Ticks start at midnight of the first day, so they fall on whole days or whole hours
         ' rather than at MinV's time of day.
         StartX = Int(MinV)
+        If Reverse = True Then LastX = 99999
         ' The loop counter is a module field. Resetting it inside the loop moves the next step, so
         ' each step is counted from the snapped month start.
         For x = StartX To MaxV Step Incr
@@ -119,7 +120,6 @@ Partial Module Graphs
 
                 If Reverse = True Then
                     kx = RightX - (kx - LeftX)
-                    LastX = 99999
                 End If
                 XValueInt = kx
                 YValueInt = AxisY
@@ -207,7 +207,9 @@ Partial Module Graphs
         End If
 
         AxisTextFont.Dispose()
+        AxisTextFontBold.Dispose()
         AxisBrush.Dispose()
+        AxisBrush2.Dispose()
 
     End Sub
 
@@ -379,6 +381,7 @@ Partial Module Graphs
             sizeF = gr.MeasureString(xLabels(i), AxisTextFont)
             lblX = lblX - (sizeF.Width / 2)
             gr.DrawString(xLabels(i), AxisTextFont, Brushes.Black, lblX, lblY, sf)
+            sf.Dispose()
 
         Next i
         YAxis(gr, minX, maxY, minY, yMin, yMax, Color.Black, yAxisLabel, True, True, False, False, 4, 8, False)
@@ -402,6 +405,13 @@ Partial Module Graphs
         gr.DrawRectangle(Pens.Black, minX, minY, usableWidth, usableHeight)
 
         gr.Dispose()
+        bgBrush.Dispose()
+        AxisTextFont.Dispose()
+        fontH15.Dispose()
+        AxisTextFontUnderline.Dispose()
+        AxisTextBoldFont.Dispose()
+        rcBrush.Dispose()
+        axisPen.Dispose()
         Return bm
 
     End Function
@@ -578,12 +588,12 @@ Partial Module Graphs
                         xMin = minX + ((s + 1) * metric) - (metric * 0.75)
                         xMax = xMin + (metric / 2)
                     Else
-                        xMin = spot - (50)
+                        xMin = minX + ((s + 1) * metric) - (metric / 2) - (50)
                         xMax = xMin + (100)
                     End If
 
-                    spotT = bandBottom - ((pTiles(s, 3) - baseMin) / metricMax * ph) 'Top is 95th percentile and bottom is 5th percentile
-                    spotB = bandBottom - ((pTiles(s, 1) - baseMin) / metricMax * ph)
+                    spotT = bandBottom - ((pTiles(s, 3) - baseMinPercent) / metricRange * ph) 'Top is 95th percentile and bottom is 5th percentile
+                    spotB = bandBottom - ((pTiles(s, 1) - baseMinPercent) / metricRange * ph)
                     gr.FillRectangle(greenB, xMin, spotT, xMax - xMin, spotB - spotT)
                     gr.DrawRectangle(Pens.Brown, xMin, spotT, xMax - xMin, spotB - spotT)
 
@@ -706,6 +716,11 @@ Partial Module Graphs
             redPen = Nothing
             boxBrush.Dispose()
             boxBrush = Nothing
+            bgBrush.Dispose()
+            greenB.Dispose()
+            wheatB.Dispose()
+            greenPen.Dispose()
+            AxisTextFontUnderline.Dispose()
             Return bm
         End If
     End Function
