@@ -121,6 +121,8 @@ Partial Module Graphs
 
         rectInset = 0
         For groupNum As Integer = 0 To CInt(cfg("numBaseFactors").Value - 1)
+            yMax = -99999
+            yMin = 99999
             ' set pixel coordinates of bar
             yOffset = topMargin + groupNum * barHeight + groupNum * 12
             yPercent = yOffset + barHeight
@@ -181,6 +183,7 @@ Partial Module Graphs
                     xMin = leftMargin + (t + 1) * numSpacingBars - numSpacingBars * 0.75
                     xMax = xMin + numSpacingBars / 2
                 Else
+                    x3 = leftMargin + (t + 1) * numSpacingBars - numSpacingBars / 2
                     xMin = x3 - 50
                     xMax = xMin + 100
                 End If
@@ -313,6 +316,11 @@ Partial Module Graphs
         ' disposed, so the returned bitmap stays usable and belongs to the caller.
         DrawStackedBaseDispConcGraph = bm
 
+        brushForeground.Dispose()
+        brushTan.Dispose()
+        brushGreen.Dispose()
+        penGreen.Dispose()
+        underlineFont.Dispose()
         gr.Dispose()
         pen.Dispose()
         gr = Nothing
@@ -424,7 +432,7 @@ Partial Module Graphs
         titleNames = New String() {title0}
 
         ' yMax starts at 100 and grows to the largest raw speciesFactors value over every factor
-        ' and species. The tan boxes are scaled against it, while the markers use the fixed 0–100
+        ' and species. The tan boxes and the markers both use the fixed 0–100
         ' range of yMinP and yMaxP.
         yMax = 100
 
@@ -496,12 +504,13 @@ Partial Module Graphs
                     xMin = leftMargin + (t + 1) * numSpacingBars - numSpacingBars * 0.75
                     xMax = xMin + numSpacingBars / 2
                 Else
+                    x3 = leftMargin + (t + 1) * numSpacingBars - numSpacingBars / 2
                     xMin = x3 - 50
                     xMax = xMin + 100
                 End If
 
-                y0 = yPercent - (valuesMat(t, 1) - yMin) / yAxisRange * barHeight
-                y1 = yPercent - (valuesMat(t, 3) - yMin) / yAxisRange * barHeight
+                y0 = yPercent - (valuesMat(t, 1) - yMinP) / yAxisRangeP * barHeight
+                y1 = yPercent - (valuesMat(t, 3) - yMinP) / yAxisRangeP * barHeight
 
                 ' Plot base bars
                 gr.FillRectangle(brushTan, xMin, y1, (xMax - xMin), (y0 - y1))
@@ -590,6 +599,11 @@ Partial Module Graphs
 
         DrawStackedBaseBSDispPercentGraph = bm
 
+        brushForeground.Dispose()
+        brushTan.Dispose()
+        brushGreen.Dispose()
+        penGreen.Dispose()
+        underlineFont.Dispose()
         gr.Dispose()
         pen.Dispose()
         gr = Nothing
