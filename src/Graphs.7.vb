@@ -98,6 +98,8 @@ Partial Module Graphs
             g.FillRectangle(whiteBrush, LeftBuffer, y1, xRange, boxWidth)
             baseFV = New Double(numModSpecies - 1, 4) {}
             currFV = New Double(numModSpecies - 1) {}
+            minValue = 99999
+            maxValue = -99999
 
             For j = 0 To numModSpecies - 1
                 baseFV(j, 0) = missingValue
@@ -146,7 +148,7 @@ Partial Module Graphs
                     xTextCenter = LeftBuffer + ((row + 1) * barSpace) - (barSpace * 0.75)
                     xBarCenter = xTextCenter + (barSpace / 2)
                 Else
-                    xTextCenter = xAxisLabel_X - 50
+                    xTextCenter = LeftBuffer + ((row + 1) * barSpace) - (barSpace / 2) - 50
                     xBarCenter = xTextCenter + 100
                 End If
 
@@ -272,5 +274,10 @@ Partial Module Graphs
         linePen = Nothing
         redBrush.Dispose()
         redBrush = Nothing
+        whiteBrush.Dispose()
+        greyBrush.Dispose()
+        brownBrush.Dispose()
+        bsPen.Dispose()
+        FRboldSmallFont.Dispose()
     End Function
 End Module
