@@ -259,9 +259,9 @@ Partial Module Graphs
                     If outliers(i, 2) < 0.0001 Then outliers(i, 2) = 0.0001
                     ' y2 is the panel bottom, so larger values sit higher. For example, with range
                     ' 0-100 and a panel 85 px tall, a median of 50 is drawn 42.5 px above y2.
-                    medianPt = y2 - (((System.Math.Log10(outliers(i, 2)) - bootMin) / range) * graphHeight)
+                    medianPt = y2 - (((System.Math.Log10(outliers(i, 2)) - bootMin) / range) * boxHeight)
                 Else
-                    medianPt = y2 - (((outliers(i, 2) - bootMin) / range) * graphHeight)
+                    medianPt = y2 - (((outliers(i, 2) - bootMin) / range) * boxHeight)
                 End If
 
                 Dim qrtlX As Single
@@ -286,11 +286,11 @@ Partial Module Graphs
                 If logScale Then
                     If outliers(i, 1) < 0.0001 Then outliers(i, 1) = 0.0001
                     If outliers(i, 3) < 0.0001 Then outliers(i, 3) = 0.0001
-                    quartile1Pt = y2 - (((System.Math.Log10(outliers(i, 1)) - bootMin) / range) * graphHeight)
-                    quartile3Pt = y2 - (((System.Math.Log10(outliers(i, 3)) - bootMin) / range) * graphHeight)
+                    quartile1Pt = y2 - (((System.Math.Log10(outliers(i, 1)) - bootMin) / range) * boxHeight)
+                    quartile3Pt = y2 - (((System.Math.Log10(outliers(i, 3)) - bootMin) / range) * boxHeight)
                 Else
-                    quartile1Pt = y2 - (((outliers(i, 1) - bootMin) / range) * graphHeight)
-                    quartile3Pt = y2 - (((outliers(i, 3) - bootMin) / range) * graphHeight)
+                    quartile1Pt = y2 - (((outliers(i, 1) - bootMin) / range) * boxHeight)
+                    quartile3Pt = y2 - (((outliers(i, 3) - bootMin) / range) * boxHeight)
                 End If
 
                 'plot quartiles
@@ -315,9 +315,9 @@ Partial Module Graphs
                                 ' The clamp writes back into bp, so later reads of this sample see
                                 ' 0.0001.
                                 If bp(i, k) < 0.0001 Then bp(i, k) = 0.0001
-                                outlierPt = y2 - (((System.Math.Log10(bp(i, k)) - bootMin) / range) * graphHeight)
+                                outlierPt = y2 - (((System.Math.Log10(bp(i, k)) - bootMin) / range) * boxHeight)
                             Else
-                                outlierPt = y2 - (((bp(i, k) - bootMin) / range) * graphHeight)
+                                outlierPt = y2 - (((bp(i, k) - bootMin) / range) * boxHeight)
                             End If
                             If outlierPt > quartile1Pt OrElse outlierPt < quartile3Pt Then
                                 Dim yTop As Single = outlierPt - 4
@@ -338,15 +338,16 @@ Partial Module Graphs
                     Dim baseline_y As Single
                     If logScale Then
                         If bases(i) < 0.0001 Then bases(i) = 0.0001
-                        baseline_y = y2 - (((System.Math.Log10(bases(i)) - bootMin) / range) * graphHeight)
+                        baseline_y = y2 - (((System.Math.Log10(bases(i)) - bootMin) / range) * boxHeight)
                     Else
-                        baseline_y = y2 - (((bases(i) - bootMin) / range) * graphHeight)
+                        baseline_y = y2 - (((bases(i) - bootMin) / range) * boxHeight)
                     End If
                     If drawOutliers Then g.FillRectangle(Brushes.Blue, qrtlYincrement - offset, baseline_y - offset, symbolSize, symbolSize)
                     Dim bsPt As System.Drawing.Point = New System.Drawing.Point(CInt(qrtlYincrement), CInt(baseline_y))
                     If connectOutliers And i > 0 Then g.DrawLine(bsPenColor, lastMeanPt, bsPt)
                     lastMeanPt = bsPt
                 End If
+                bsPenColor.Dispose()
             Next
 
             ' selectedBootBaseRun is 1-based, while the table rows are 0-based.
@@ -419,6 +420,15 @@ Partial Module Graphs
         ' the Graphics leaves the bitmap intact, and the caller owns it.
         DrawStackedBoxAndOutlierGraph = bm
         g.Dispose()
+        backBrush.Dispose()
+        titleFont.Dispose()
+        axisFont.Dispose()
+        axisUnderFont.Dispose()
+        boldFont.Dispose()
+        boxBrush.Dispose()
+        boxFontBrush.Dispose()
+        outlierBrush.Dispose()
+        teamBrush.Dispose()
 
 
     End Function
