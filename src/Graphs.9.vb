@@ -58,7 +58,7 @@ Partial Module Graphs
         graphHeight = graphBottom - graphTop
         Dim noValues As Boolean = False
         'Special cases of min > max
-        If yMin > yMax Or xData.GetLength(1) = 0 Then noValues = True
+        If yMin >= yMax Or xData.GetLength(1) = 0 Then noValues = True
         If logScale Then
             ' Log10 needs a positive argument, so the lower limit is floored at 0.00005 (log about
             ' -4.3). From here on yMin, yMax and yRange are in log10 units.
@@ -93,6 +93,8 @@ Partial Module Graphs
             g.DrawRectangle(Pens.Black, graphLeft, graphTop, graphWidth, graphHeight)
             DrawBoxAndOutlierGraph = graphBitmap
             g.Dispose()
+            brushWhiteSmoke.Dispose()
+            axisLabelFont.Dispose()
             Exit Function
         End If
 
@@ -210,12 +212,14 @@ Partial Module Graphs
                 End If
                 If drawPoints Then g.FillRectangle(Brushes.Blue, graphXPixelEnd - pointSizeHalf, graphYPixelMaxRect - pointSizeHalf, pointSize, pointSize)
                 pt = New Point(CInt(graphXPixelEnd), CInt(graphYPixelMaxRect))
-                ' The dashed line joins this point to the last drawn point. The first category
-                ' never starts a line.
-                If drawLines And loopIndex > 0 Then g.DrawLine(boxPen, prevPoint, pt)
+                ' The dashed line joins this point to the last drawn point. The first drawn
+                ' point never starts a line.
+                If drawLines And Not prevPoint.IsEmpty Then g.DrawLine(boxPen, prevPoint, pt)
                 prevPoint = pt
             End If
+            boxPen.Dispose()
 
+            graphXPixelEnd = midPoint
             'Draw tick on axis
             g.DrawLine(Pens.Black, graphXPixelEnd, graphBottom, graphXPixelEnd, graphBottom + 5)
             'Draw label underneath
@@ -272,5 +276,11 @@ Partial Module Graphs
         ' The Graphics is disposed here, and the bitmap is handed to the caller.
         DrawBoxAndOutlierGraph = graphBitmap
         g.Dispose()
+        brushWhiteSmoke.Dispose()
+        brushWheat.Dispose()
+        axisLabelFont.Dispose()
+        axisFont.Dispose()
+        underlineFont.Dispose()
+        titleFont.Dispose()
     End Function
 End Module
