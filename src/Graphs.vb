@@ -8,7 +8,7 @@ Partial Module Graphs
   Public Function DrawScatterPlotGraph(ByVal title() As String, ByVal xLabel As String, ByVal xData() As Single, ByVal xMin As Single, ByVal xMax As Single, ByVal yLabel As String, ByVal yData() As Single, ByVal yMin As Single, ByVal yMax As Single, ByVal zLabel As String, ByVal zData() As Single, ByVal zMin As Single, ByVal zMax As Single, ByVal bmWidth As Integer, ByVal bmHeight As Integer, ByVal showOneToOneLine As Boolean, Optional ByVal slope As Single = -999, Optional ByVal intercept As Single = -999, Optional ByVal x0Data() As Single = Nothing, Optional ByVal y0Data() As Single = Nothing, Optional ByVal z0Data() As Single = Nothing) As Bitmap
 
     'Graph variables
-    Dim xOff As Single = (60 + Int(Math.Log10(yMax)) * 2) 'x pixel offset where graph should start
+    Dim xOff As Single = (60 + If(yMax > 0, Int(Math.Log10(yMax)), 0.0) * 2) 'x pixel offset where graph should start
     Dim xRight As Single = bmWidth - 40
     Dim xDim, yDim, xPix, yPix As Single
 
@@ -273,6 +273,9 @@ Partial Module Graphs
 
     brush.Dispose()
     blackPen.Dispose()
+    redPen.Dispose()
+    darkOrangePen.Dispose()
+    labfont.Dispose()
     hBrush.Dispose()
     tfont.Dispose()
 
@@ -316,6 +319,10 @@ Partial Module Graphs
     gr.DrawString("Under", numlabelfont, Brushes.Black, originX + 45, originY + 257)
 
     YAxis(gr, originX + 40, originY + 250, originY + 50, zMin, zMax, Color.Black, "", False, True, False, False, -4, -8, False)
+
+    myPen.Dispose()
+    numlabelfont.Dispose()
+    fillBrush.Dispose()
 
   End Sub
 
