@@ -79,7 +79,7 @@ Partial Public Class Main
 
         ElseIf lastRightClick = "CEESRatio_Factor" Then
 
-            digits = CSng(IIf(IsNumeric(tttbIRMax.Text), Val(tttbIRMax.Text), -9999))
+            digits = CSng(IIf(IsNumeric(tttbCIRMax.Text), Val(tttbCIRMax.Text), -9999))
             pbxStacked.Image = DrawStackedEEIntervalRatioGraph("Constrained EE Interval Ratio Summary", "Species", "Interval Ratio", modSpeciesNames, constrainedBS, constrainedBSDisp, constrainedDISP, -1, pbxStacked.Width, pbxStacked.Height, True, False, False, digits)
 
         ElseIf lastRightClick = "BSPercentage_Factor" Then

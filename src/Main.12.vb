@@ -157,7 +157,7 @@ Partial Public Class Main
         ' IIf evaluates both branches, so Val runs even on text that is not numeric. The limit is
         ' then -9999: "2.5" gives 2.5, while "" or "abc" gives -9999.
         maxIR = IIf(IsNumeric(tttbCIRMax.Text), Val(tttbCIRMax.Text), -9999)
-        If haveConstrainedResults = True OrElse haveConstrainedBSDISPResults = True OrElse haveConstrainedDISPResults = True Then
+        If haveConstrainedBootResults = True OrElse haveConstrainedBSDISPResults = True OrElse haveConstrainedDISPResults = True Then
             If currentFactor > 0 Then UpdateCEESIntervalRatioGraph(currentFactor, False, Nothing, maxIR)
         End If
 
@@ -192,7 +192,7 @@ Partial Public Class Main
 
             'Concentration Graph
             If currentFactor > 0 Then UpdateEESConcentrationGraph(currentFactor, False, Nothing)
-            maxEESIR = IIf(IsNumeric(tttbCIRMax.Text), Val(tttbCIRMax.Text), -9999)
+            maxEESIR = IIf(IsNumeric(tttbIRMax.Text), Val(tttbIRMax.Text), -9999)
 
             If haveBootResults = True OrElse haveBaseBSDISPResults = True OrElse haveBaseDISPResults = True Then
 

@@ -48,7 +48,7 @@ Public Class StackedGraphs
             pbxStackedGraphs.Image = Graphs.DrawStackedEESummaryGraph("Constrained EE Concentration Summary", "Species", "Concentration", modSpeciesNames, constrainedBS, constrainedBSDisp, constrainedDISP, -1, pbxStackedGraphs.Width, pbxStackedGraphs.Height, True, False, True)
 
         ElseIf lastRightClick = "CEESRatio_Factor" Then
-            Dim IRmax As Single = IIf(IsNumeric(Main.tttbIRMax.Text), Val(Main.tttbIRMax.Text), -9999)
+            Dim IRmax As Single = IIf(IsNumeric(Main.tttbCIRMax.Text), Val(Main.tttbCIRMax.Text), -9999)
             pbxStackedGraphs.Image = Graphs.DrawStackedEEIntervalRatioGraph("Constrained EE Interval Ratio Summary", "Species", "Interval Ratio", modSpeciesNames, constrainedBS, constrainedBSDisp, constrainedDISP, -1, pbxStackedGraphs.Width, pbxStackedGraphs.Height, True, False, False, IRmax)
 
         ElseIf lastRightClick = "BSPercentage_Factor" Then
