@@ -240,7 +240,7 @@ Partial Public Class Main
                     tssl3.Text = "Total Variable = " + cfg("totalVar").Value
                     tssl3.Visible = True
                     tssl4.ForeColor = Color.Black
-                    tssl4.Text = "Species Factor = " & fpeak(currentFpeak - 1).speciesFactors(LookupModSpeciesName(cfg("totalVar").Value), currentFactor - 1)
+                    tssl4.Text = "Species Factor = " & base(constrainedBaseRun - 1).speciesFactors(LookupModSpeciesName(cfg("totalVar").Value), currentFactor - 1)
                     tssl4.Visible = True
                     tssl5.Visible = False
                     tssl6.Visible = False
