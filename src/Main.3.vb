@@ -122,6 +122,7 @@ Partial Public Class Main
                 If loaded Then
                     MsgBox("Please specify a concentration file.")
                 End If
+                loadingFromConfig = False
                 Exit Sub
             End If
 
@@ -148,6 +149,7 @@ Partial Public Class Main
                     OpenConFile()
                 Else
                     ' non-file exists, no data folder
+                    loadingFromConfig = False
                     Exit Sub
                 End If
             End If
@@ -180,10 +182,11 @@ Partial Public Class Main
 
             ' The uncertainty file is opened after the concentration file because OpenConFile sets
             ' haveUncData to False; the other order would leave it unset.
-            txtUncData.Text = cfg("uncFile").Value
+            If Not IsNothing(cfg("uncFile")) Then txtUncData.Text = cfg("uncFile").Value
 
             If txtUncData.Text.Trim.Length = 0 Then
                 MsgBox("Please specify an uncertainty file.")
+                loadingFromConfig = False
                 Exit Sub
             End If
             lastUncFile = txtUncData.Text.Substring(txtUncData.Text.LastIndexOf("\") + 1)
@@ -197,6 +200,7 @@ Partial Public Class Main
                     OpenUncFile()
                 Else
                     ' non-file exists, no data folder
+                    loadingFromConfig = False
                     Exit Sub
                 End If
             End If
