@@ -27,7 +27,7 @@ Partial Public Class Main
             UpdateConcentrationTimeSeries(False, Nothing)
         End If
         Try
-            If idxMinSelTime >= 0 And selSample(idxMinSelTime) Then
+            If idxMinSelTime >= 0 AndAlso selSample(idxMinSelTime) Then
                 If haveIDs Then
                     tssl1.ForeColor = Color.Black
                     tssl1.Text = "Sample ID:  " & sampleID(idxMinSelTime)
@@ -90,7 +90,7 @@ Partial Public Class Main
             selSample(idxMinSelTime) = True
             ' Check if Point selected is not excluded
             Try
-                If currentGraphData(idxMinSelTime - zoomMinIndex).dataIndex > 0 Then
+                If currentGraphData(idxMinSelTime - zoomMinIndex).dataIndex >= 0 Then
                     UpdateConcentrationTimeSeries(False, Nothing)
                 Else
                     Exit Sub
@@ -180,6 +180,9 @@ Partial Public Class Main
 
 #Region " Data Entry Tab "
 
+    Private ReadOnly inputDataBoldFont As New Font("Microsoft Sans Serif", 8.25, FontStyle.Bold)
+    Private ReadOnly inputDataRegularFont As New Font("Microsoft Sans Serif", 8.25, FontStyle.Regular)
+
     Private Sub dgvInputData_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvInputData.CellFormatting
         ' Strong is green and Weak is orange. Any other category text, including empty, gets the
         ' third colour.
@@ -198,9 +201,9 @@ Partial Public Class Main
         ' The row of the current total variable is drawn bold. Comparing against cfg on every
         ' format call keeps the grid right after the total variable is toggled.
         If sid = cfg("totalVar").Value Then
-            e.CellStyle.Font = New Font("Microsoft Sans Serif", 8.25, FontStyle.Bold)
+            e.CellStyle.Font = inputDataBoldFont
         Else
-            e.CellStyle.Font = New Font("Microsoft Sans Serif", 8.25, FontStyle.Regular)
+            e.CellStyle.Font = inputDataRegularFont
         End If
     End Sub
 
@@ -496,9 +499,9 @@ Partial Public Class Main
         End If
         Dim sid As String = dgvBaseStats.Rows(e.RowIndex).Cells(0).Value
         If sid = cfg("totalVar").Value Then
-            e.CellStyle.Font = New Font("Microsoft Sans Serif", 8.25, FontStyle.Bold)
+            e.CellStyle.Font = inputDataBoldFont
         Else
-            e.CellStyle.Font = New Font("Microsoft Sans Serif", 8.25, FontStyle.Regular)
+            e.CellStyle.Font = inputDataRegularFont
         End If
     End Sub
 
