@@ -13,6 +13,9 @@ Partial Public Class Main
 
 #Region " Dim Private Variables and Constants "
 
+    ' Screen position of the point box currently on screen, whichever plot drew it.
+    Private pointBoxScreenVerts As Point
+
 #End Region
 
 #End Region
@@ -121,7 +124,7 @@ Partial Public Class Main
         If pointBox = True Then
             ' Erases the box from the previous hover by redrawing it at its saved screen position.
             ' This only works while pointBox says a box is still on screen.
-            rect = New Rectangle(lastpointVerts.X - 6, lastpointVerts.Y - 6, 13, 13)
+            rect = New Rectangle(pointBoxScreenVerts.X - 6, pointBoxScreenVerts.Y - 6, 13, 13)
             ControlPaint.DrawReversibleFrame(rect, Color.WhiteSmoke, FrameStyle.Dashed)
         End If
 
@@ -139,6 +142,7 @@ Partial Public Class Main
         'Save the current point location:
         '--------------------------------
         lastpointVerts = pt
+        pointBoxScreenVerts = pt
         ' Tells the next hover on any plot that a box is on screen and must be erased first.
         pointBox = True
 
@@ -269,7 +273,7 @@ Partial Public Class Main
         'Display a different point box:
         '------------------------------
         If pointBox = True Then
-            rect = New Rectangle(lastopVerts.X - 6, lastopVerts.Y - 6, 13, 13)
+            rect = New Rectangle(pointBoxScreenVerts.X - 6, pointBoxScreenVerts.Y - 6, 13, 13)
             ControlPaint.DrawReversibleFrame(rect, Color.WhiteSmoke, FrameStyle.Dashed)
         End If
 
@@ -283,6 +287,7 @@ Partial Public Class Main
         'Save the current point location:
         '--------------------------------
         lastopVerts = pt
+        pointBoxScreenVerts = pt
         pointBox = True
 
         If nearestPointIndex >= 0 Then
@@ -409,11 +414,18 @@ Partial Public Class Main
 
             'If there are no points at all, exit this sub:
             '--------------------------------------------
-            If nearestPointIndex = -1 Then Exit Sub
+            If nearestPointIndex = -1 Then
+                following = False
+                Exit Sub
+            End If
 
             'Clear old point box:
             '--------------------
-            If pointBox = True Then pointBox = False
+            If pointBox = True Then
+                rect = New Rectangle(pointBoxScreenVerts.X - 6, pointBoxScreenVerts.Y - 6, 13, 13)
+                ControlPaint.DrawReversibleFrame(rect, Color.WhiteSmoke, FrameStyle.Dashed)
+                pointBox = False
+            End If
 
             'Find the coordinates of the new point:
             '--------------------------------------
@@ -425,7 +437,6 @@ Partial Public Class Main
             ' The box position is saved in screen coordinates, matching what DrawReversibleFrame
             ' expects.
             lastopTSVerts = pt
-            pointBox = True
 
             'Display the Sample ID and results information:
             '----------------------------------------------
@@ -581,7 +592,7 @@ Partial Public Class Main
         'Display a different point box:
         '------------------------------
         If pointBox = True Then
-            rect = New Rectangle(lastgsVerts.X - 6, lastgsVerts.Y - 6, 13, 13)
+            rect = New Rectangle(pointBoxScreenVerts.X - 6, pointBoxScreenVerts.Y - 6, 13, 13)
             ControlPaint.DrawReversibleFrame(rect, Color.WhiteSmoke, FrameStyle.Dashed)
         End If
 
@@ -595,6 +606,7 @@ Partial Public Class Main
         'Save the current point location:
         '--------------------------------
         lastgsVerts = pt
+        pointBoxScreenVerts = pt
         pointBox = True
 
         If nearestPointIndex >= 0 Then
