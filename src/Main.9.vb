@@ -247,7 +247,7 @@ Partial Public Class Main
 
             ' Samples are checked against selSample only as far as currentGraphData.Length. The
             ' first selected one is enough to offer Enable Constraint.
-            For i = 0 To currentGraphData.Length - 1
+            For i = 0 To If(IsNothing(currentGraphData), 0, currentGraphData.Length) - 1
                 If selSample(i) Then
                     rowSelected = True
                     Exit For
@@ -388,7 +388,7 @@ Partial Public Class Main
             lastMousePoint = currentMousePoint
 
             'Confine the mouse movement to only within the client region of the form
-            Cursor.Clip = pbxOPTimeSeries.RectangleToScreen(pbxCTimeSeries.ClientRectangle)
+            Cursor.Clip = pbxOPTimeSeries.RectangleToScreen(pbxOPTimeSeries.ClientRectangle)
 
         End If
     End Sub
