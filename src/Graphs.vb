@@ -148,13 +148,11 @@ Partial Module Graphs
 
           currentGraphData(i).x = xPix 'save pixel location of point into currentGraphData (for pointmap)
           currentGraphData(i).y = yPix 'save pixel location of point into currentGraphData (for pointmap)
-          ' When neither branch applies, sampleID and sampleDT keep their earlier values for this
-          ' index.
+          ' The caller sets sampleID. When neither branch applies, sampleDT keeps its earlier
+          ' value for this index.
           If currentSubTab = "tpgConcentrationUncertainty" Or currentSubTab = "tpgInputData" Then
-            currentGraphData(i).sampleID = sampleID(i) 'save sampleID and datetime for each point if Err>0 for popup point info
             currentGraphData(i).sampleDT = sampleDT(i)
           ElseIf haveBaseResults Then
-            currentGraphData(i).sampleID = sampleID(i) 'save sampleID and datetime for each point if Err>0 for popup point info
             currentGraphData(i).sampleDT = sampleDT(i)
           End If
         End If

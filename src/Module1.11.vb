@@ -433,7 +433,7 @@ Partial Module Module1
             currentGraphData(k).xValue = a(k)
             currentGraphData(k).yValue = b(k)
             currentGraphData(k).dateTime = modTimes(k)
-            currentGraphData(k).sampleID = sampleID(k)
+            currentGraphData(k).sampleID = modSampleID(k)
         Next
 
         oString = ""

@@ -542,7 +542,7 @@ exitCalc:
             currentGraphData(j).xValue = xData(j)
             currentGraphData(j).yValue = yData(j)
             currentGraphData(j).dateTime = modTimes(j)
-            currentGraphData(j).sampleID = sampleID(j)
+            currentGraphData(j).sampleID = modSampleID(j)
 
         Next
 

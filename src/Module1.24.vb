@@ -282,7 +282,7 @@ Partial Module Module1
             currentGraphData(j).xValue = yVal(j)
             currentGraphData(j).yValue = xVal(j)
             currentGraphData(j).dateTime = modTimes(j)
-            currentGraphData(j).sampleID = sampleID(j)
+            currentGraphData(j).sampleID = modSampleID(j)
         Next
 
 
@@ -386,7 +386,7 @@ Partial Module Module1
             currentGraphData(j).xValue = yVal(j)
             currentGraphData(j).yValue = xVal(j)
             currentGraphData(j).dateTime = modTimes(j)
-            currentGraphData(j).sampleID = sampleID(j)
+            currentGraphData(j).sampleID = modSampleID(j)
         Next
 
 
