@@ -400,9 +400,9 @@ Partial Module Module1
             ' On any error the user can retry, which reopens and rewrites the whole file from the
             ' start; Cancel leaves the loop without finishing the file.
             Do While True
+                'create output stream
+                Dim outFile As StreamWriter = Nothing
                 Try
-                    'create output stream
-                    Dim outFile As StreamWriter
                     ' The file name is the output folder, the user's qualifier and a fixed
                     ' "_contributions" suffix, so an existing report with the same qualifier is
                     ' overwritten.
@@ -524,11 +524,12 @@ CONTINUE_NEXT_RUN:
                             outFile.WriteLine("(Total Variable = " & species(LookupSpeciesName(cfg("totalVar").Value)).name & ")")
                             outFile.WriteLine()
 
-                            outFile.Write(delimiter)
-
-                            outFile.Write(delimiter)
-
-                            outFile.Write(delimiter)
+                            If haveIDs Or (Not haveDates) Then
+                                outFile.Write(delimiter)
+                            End If
+                            If haveDates Then
+                                outFile.Write(delimiter)
+                            End If
 
                             If userFactorNames Then
                                 'there are user-defined factors in a file - read these
@@ -547,7 +548,7 @@ CONTINUE_NEXT_RUN:
 
                                 If haveIDs Or (Not haveDates) Then
                                     If haveDates Then
-                                        outFile.Write(K + 1 & delimiter & Right(sampleIDDT(time), sampleIDDT(time).Length - sampleIDDT(time).IndexOf(" - ") - 3))
+                                        outFile.Write(K + 1 & delimiter & Left(sampleIDDT(time), sampleIDDT(time).IndexOf(" - ")) & delimiter & Right(sampleIDDT(time), sampleIDDT(time).Length - sampleIDDT(time).IndexOf(" - ") - 3))
                                     Else
                                         outFile.Write(K + 1 & delimiter & sampleID(time))
                                     End If
@@ -581,6 +582,12 @@ CONTINUE_NEXT_RUN_2:
                     outFile.Close()
                     Exit Do
                 Catch ex As Exception
+                    If outFile IsNot Nothing Then
+                        Try
+                            outFile.Close()
+                        Catch
+                        End Try
+                    End If
                     Select Case MsgBox(ex.Message & vbCrLf & vbCrLf & "Please close all output files.", MsgBoxStyle.RetryCancel, Application.ProductName)
                         Case MsgBoxResult.Retry
                         Case MsgBoxResult.Cancel
