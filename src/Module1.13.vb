@@ -32,6 +32,7 @@ Partial Module Module1
         ' CSV and text.
         If outputFileType <> FileType.XLS And outputFileType <> FileType.XLSX Then
             outFile_Profile = New StreamWriter(cfg("outFolder").Value & "\" & cfg("outFileQual").Value & "_profiles" & "." & fileExt)
+            Try
             ' cfg values are strings, so the arithmetic here relies on implicit numeric
             ' conversion. A non-numeric numBaseRuns throws.
             For CurrentBaseRun = 0 To cfg("numBaseRuns").Value - 1
@@ -184,7 +185,9 @@ Partial Module Module1
                     Next
                 End If
             Next
-            outFile_Profile.Close()
+            Finally
+                outFile_Profile.Close()
+            End Try
         End If
     End Sub
     Sub WriteResidTxt()
@@ -337,7 +340,7 @@ Partial Module Module1
                             ' One leading delimiter is written per ID and date column, so the
                             ' per-species Q(true)/Qexp values fall under the species headers when
                             ' those columns are present.
-                            If haveIDs = True Then outFile_Residuals.Write(d)
+                            If haveIDs = True Or haveDates = False Then outFile_Residuals.Write(d)
                             If haveDates = True Then outFile_Residuals.Write(d)
                             outFile_Residuals.Write("Q(true)/Qexp:".PadLeft(16))
                             For CurrentBaseSpecies = 0 To numModSpecies - 1
@@ -349,6 +352,7 @@ Partial Module Module1
                     outFile_Residuals.Close()
                 End If
             Catch ex As Exception
+                If outFile_Residuals IsNot Nothing Then outFile_Residuals.Close()
                 eOut = MsgBox(ex.Message & vbNewLine & vbNewLine & "Please close all output files.", 4 + 1, Application.ProductName)
                 If eOut = 4 Then
                     Continue Do
@@ -402,6 +406,7 @@ Partial Module Module1
                     outFile_Strength.Close()
                 End If
             Catch ex As Exception
+                If outFile_Strength IsNot Nothing Then outFile_Strength.Close()
                 eOut = MsgBox(ex.Message & vbNewLine & vbNewLine & "Please close all output files.", 4 + 1, Application.ProductName)
                 If eOut = 4 Then
                     Continue Do
@@ -417,6 +422,7 @@ Partial Module Module1
         Dim lines() As String
         ' The report is read from the application's startup folder, not from the output folder.
         Dim sr As New StreamReader(Application.StartupPath & "\" & "PMFReport.txt")
+        Try
         ' The first line is read and discarded before the loop, so it is never parsed as data.
         Dim line As String = sr.ReadLine()
         arrayIndex = 0
@@ -454,7 +460,9 @@ Partial Module Module1
                 arrayIndex += 1
             End If
         Loop
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
     End Sub
     Sub CheckForOutputFolder()
         ' Create also builds any missing parent folders. This must run before the writers are
