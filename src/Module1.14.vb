@@ -41,6 +41,7 @@ Partial Module Module1
         ' The StreamWriter constructor overwrites any existing file of the same name.
         Dim myStreamWriter As System.IO.StreamWriter = _
             New System.IO.StreamWriter(cfg("outFolder").Value & "\" & cfg("outFileQual").Value & "_BaseErrorEstimationSummary." & ext)
+        Try
 
 
         myStreamWriter.WriteLine()
@@ -593,8 +594,10 @@ Partial Module Module1
             myStreamWriter.WriteLine()
         Next
 
+        Finally
         ' Close flushes the buffered text, so the file is incomplete until this line runs.
         myStreamWriter.Close()
+        End Try
 
     End Sub
 
