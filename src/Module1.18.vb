@@ -531,8 +531,8 @@ Partial Module Module1
                     If j >= 0 Then
                         totalAmount = 0
                         For k = 0 To cfg("numBaseFactors").Value - 1
-                            ' The reference percentage marker comes from constrained(0). The
-                            ' concentration marker further down comes from base(i).
+                            ' The reference percentage marker comes from constrained(0), as does
+                            ' the concentration marker further down.
                             totalAmount = totalAmount + constrained(0).speciesFactors(s, k)
                         Next
                         If totalAmount > 0 Then
@@ -608,10 +608,10 @@ Partial Module Module1
 
                     'Get concentration from original base factor contributions
                     If j >= 0 Then
-                        ' The concentration marker uses base run i, while the percentage marker
-                        ' above used constrained(0). It also widens the range so the marker stays
+                        ' The concentration marker uses constrained(0), like the percentage marker
+                        ' above. It also widens the range so the marker stays
                         ' on the axis.
-                        factor(s) = base(i).speciesFactors(s, j)
+                        factor(s) = constrained(0).speciesFactors(s, j)
                         If factor(s) < yMinOverall Then
                             yMinOverall = factor(s)
                         End If
