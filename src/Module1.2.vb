@@ -79,9 +79,9 @@ Partial Module Module1
         Dim exprStr(Main.dgvExpressions.Rows.Count * 3 - 1) As String
         For Each gr As DataGridViewRow In Main.dgvExpressions.Rows
 
-            exprStr(idx) = gr.Cells("dgvcExpression").Value.ToString.Trim
+            exprStr(idx) = Convert.ToString(gr.Cells("dgvcExpression").Value).Trim
             idx += 1
-            exprStr(idx) = gr.Cells("dgvcdQ").Value.ToString.Trim
+            exprStr(idx) = Convert.ToString(gr.Cells("dgvcdQ").Value).Trim
             idx += 1
 
             If IsNothing(gr.Cells("dgvcContribution").Value) Then
