@@ -68,7 +68,7 @@ Partial Module Module1
         xCnt = 0
         xMin = 0.0
         If species(xSpeciesIndex).conMin < 0.0 Then
-            xMin = CSng(species(xSpeciesIndex).conMin - (0.02 * species(xSpeciesIndex).conMin))
+            xMin = CSng(species(xSpeciesIndex).conMin + (0.02 * species(xSpeciesIndex).conMin))
         End If
         ' Adds 2% headroom, e.g. conMax 50 gives xMax 51. The lower bound stays 0 unless the
         ' species has negative concentrations.
@@ -76,7 +76,7 @@ Partial Module Module1
         yCnt = 0
         yMin = 0.0
         If species(ySpeciesIndex).conMin < 0.0 Then
-            yMin = CSng(species(ySpeciesIndex).conMin - (0.02 * species(ySpeciesIndex).conMin))
+            yMin = CSng(species(ySpeciesIndex).conMin + (0.02 * species(ySpeciesIndex).conMin))
         End If
         yMax = CSng(species(ySpeciesIndex).conMax + (0.02 * species(ySpeciesIndex).conMax))
 
