@@ -389,7 +389,7 @@ exitCalc:
         minY = 0
         maxy = -99999
         xt = ""
-        If species(j).units <> "" Then xt = species(j).units
+        If species(CInt(modSpecies(j))).units <> "" Then xt = species(CInt(modSpecies(j))).units
 
         seriesName = New String() {"Concentration" & xt, "Observed Concentration", "Predicted Concentration"}
         colors = New Color() {Color.Blue, Color.Red}
