@@ -560,7 +560,7 @@ CONTINUE_NEXT_RUN:
                                     End If
                                 End If
 
-                                If modTimes.Contains(allTimes(time)) Then
+                                If modTimes.Contains(allTimes(time)) AndAlso LookupModSpeciesName(cfg("totalVar").Value) >= 0 Then
                                     Dim dayNum As Integer = Array.IndexOf(modTimes, allTimes(time))
 
                                     For i As Integer = 0 To cfg("numBaseFactors").Value - 1

@@ -162,9 +162,9 @@ Partial Module Module1
         If outputFileType <> FileType.XLS AndAlso outputFileType <> FileType.XLSX Then
 TRYAGAIN:
             Do
+                Dim file2 As System.IO.StreamWriter = Nothing
                 Try
                     '***** PART 1 *****
-                    Dim file2 As System.IO.StreamWriter
                     ' StreamWriter replaces any existing file of this name, so a retry always
                     ' starts the file from scratch.
                     file2 = New System.IO.StreamWriter(cfg("outFolder").Value & "\" & cfg("outFileQual").Value & "_Fpeak_diagnostics." & ext)
@@ -439,7 +439,7 @@ TRYAGAIN:
                                     End If
                                 End If
 
-                                If modTimes.Contains(allTimes(k)) Then
+                                If modTimes.Contains(allTimes(k)) AndAlso LookupModSpeciesName(cfg("totalVar").Value) >= 0 Then
                                     For m As Integer = 0 To cfg("numBaseFactors").Value - 1
                                         ' Concentration is the contribution times the factor's
                                         ' profile value for the total variable. For example, 1.5 ×
@@ -470,6 +470,7 @@ TRYAGAIN:
                     file2.Close()
 
                 Catch ex As Exception
+                    If file2 IsNot Nothing Then file2.Dispose()
                     ' Retry reopens and rewrites the whole file. Cancel leaves this format
                     ' unwritten but still lets the .txt pass below run.
                     If MsgBox(ex.Message & vbCrLf & vbCrLf & "Please close all output files.", MsgBoxStyle.RetryCancel, Application.ProductName) = MsgBoxResult.Retry Then
