@@ -41,13 +41,13 @@ Partial Module Module1
         Next
 
         'if base results are loaded then update the % dQ columns of the base constraints datagridviews in the constraints tab
-        If haveBaseResults = True Then
+        If haveBaseResults = True AndAlso runNumber >= 1 Then
             ' The flag stays raised only while these cells are rewritten in code and is lowered
             ' once both grids are done.
             neverMind = True
             For Each iRow In Main.dgvExpressions.Rows
-                ' runNumber must be at least 1 here, because the guard above does not cover this
-                ' block. Example: a dQ of 12.5 against a qRobust of 500 shows as "2.50".
+                ' runNumber is at least 1 here, because the condition on this block requires it.
+                ' Example: a dQ of 12.5 against a qRobust of 500 shows as "2.50".
                 iRow.Cells("dgvcPercentdQ").Value = Format((iRow.Cells("dgvcdQ").Value / base(runNumber - 1).qRobust) * 100, "0.00")
             Next
             For Each iRow In Main.dgvConstraints.Rows
