@@ -445,7 +445,7 @@ Partial Module Module1
                             ' Each converged run contributes one value per boot factor mapped to
                             ' base factor i.
                             If boot(j).baseFactorMatch(z) = i Then
-                                stackFactorStrengths.Push(boot(j).factorStrength(i))
+                                stackFactorStrengths.Push(boot(j).factorStrength(z))
                             End If
                         Next z
                     End If
@@ -759,8 +759,8 @@ Partial Module Module1
         'Save as XLS file and free resources
         If File.Exists(cfg("outFolder").Value & "\" & cfg("outFileQual").Value & _
                 "_diagnostics." & outputFileType.ToString.ToLower) Then
-            ' This loops until the delete succeeds or the user picks Cancel. Both paths reach Exit
-            ' While, and SaveAs below runs in either case.
+            ' This loops until the delete succeeds or the user picks Cancel. A successful delete
+            ' reaches Exit While and SaveAs below runs; Cancel closes the spreadsheet and returns.
             While True
                 Try
                     File.Delete(cfg("outFolder").Value & "\" & cfg("outFileQual").Value & _
@@ -772,6 +772,8 @@ Partial Module Module1
                             ' Retry repeats the delete with the same path.
                             Continue While
                         Case MsgBoxResult.Cancel
+                            diagSpreadsheet.Close()
+                            Exit Sub
                     End Select
                 End Try
                 Exit While

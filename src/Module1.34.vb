@@ -503,6 +503,9 @@ Partial Module Module1
             Catch ex As Exception
                 If MsgBox(ex.Message & vbNewLine & vbNewLine & "Please close all output files.", MsgBoxStyle.RetryCancel, Application.ProductName) = MsgBoxResult.Retry Then
                     Continue While
+                Else
+                    book.Close()
+                    Exit Sub
                 End If
             End Try
             Exit While
