@@ -384,9 +384,9 @@ Partial Module Module1
                 regBSBoxPlotData(k, 3) = missingValue
             End If
             If j >= 0 Then
-                ' The reference value for the concentration plot comes from base(i) and also
+                ' The reference value for the concentration plot comes from fpeak(0) and also
                 ' widens the axis.
-                BSValue(k) = base(i).speciesFactors(k, j)
+                BSValue(k) = fpeak(0).speciesFactors(k, j)
                 If BSValue(k) < y Then y = BSValue(k)
                 If BSValue(k) > x Then x = BSValue(k)
             Else
