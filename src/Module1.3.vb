@@ -433,13 +433,15 @@ Partial Module Module1
                 For j = 0 To speciesColumnArray.Length - 1
                     If Not xlWorksheet.Cell(xlRow, speciesColumnArray(j)).ValueAsString.Trim = "" Then
 
-                        Try
-                            ' If the read throws, the cell keeps 0 from the freshly dimensioned
-                            ' array.
-                            con(i, j) = xlWorksheet.Cell(xlRow, speciesColumnArray(j)).ValueAsDouble
-                        Catch ex As Exception
-
-                        End Try
+                        ' A cell whose text is not a number ends the load, and haveConData
+                        ' stays False.
+                        If Not IsNumeric(xlWorksheet.Cell(xlRow, speciesColumnArray(j)).ValueAsString) Then
+                            MessageBox.Show("Non-numeric concentration values are not permitted.  Please check your concentration worksheet.")
+                            Main.pgbRuns.Value = 0
+                            Main.Cursor = Cursors.Default
+                            Exit Sub
+                        End If
+                        con(i, j) = xlWorksheet.Cell(xlRow, speciesColumnArray(j)).ValueAsDouble
 
                         ' nm counts only the values that differ from missingValue.
                         If con(i, j) <> missingValue Then species(j).nm += 1
@@ -450,9 +452,9 @@ Partial Module Module1
                         Main.Cursor = Cursors.Default
                         Exit Sub
                     End If
-                    ' Only values below -900, other than missingValue itself, raise the null-code
-                    ' warning.
-                    If con(i, j) <> missingValue AndAlso con(i, j) < -900 Then foundMV = True
+                    ' Only values below -900 or above 9000, other than missingValue itself, raise
+                    ' the null-code warning.
+                    If con(i, j) <> missingValue AndAlso (con(i, j) < -900 OrElse con(i, j) > 9000) Then foundMV = True
                 Next j
                 ' Every row read is marked for modeling and starts unselected.
                 modSample(i) = True

@@ -386,9 +386,9 @@ Partial Module Module1
                                 Main.Cursor = System.Windows.Forms.Cursors.Default
                                 Exit Sub
                             End If
-                            ' The flag is raised only for values below -900 that differ from
-                            ' missingValue.
-                            If con(rowCount, speciesIndex) = missingValue Or (con(rowCount, speciesIndex) >= -900) Then
+                            ' The flag is raised only for values below -900 or above 9000 that
+                            ' differ from missingValue.
+                            If con(rowCount, speciesIndex) = missingValue Or (con(rowCount, speciesIndex) >= -900 And con(rowCount, speciesIndex) <= 9000) Then
                             Else
                                 wasAdjusted = True
                             End If
