@@ -31,6 +31,7 @@ Partial Module Module1
 
         tempstring = fileReader.ReadLine()
 
+        Try
         ' Columns 0-7 hold the error code and columns 8-19 the DQ value. Val returns 0 for a blank
         ' or non-numeric field instead of failing.
         dispErrorCode = Val(tempstring.Substring(0, 8).Trim)
@@ -119,7 +120,9 @@ Partial Module Module1
         Next 'species
 
 
-        fileReader.Close()
+        Finally
+            fileReader.Close()
+        End Try
 
     End Sub
     ''' <summary>
@@ -140,6 +143,7 @@ Partial Module Module1
 
         tempstring = fileReader.ReadLine()
 
+        Try
         constrainedDispErrorCode = Val(tempstring.Substring(0, 8).Trim)
         constrainedDispDQ = Val(tempstring.Substring(8, 12).Trim)
 
@@ -218,7 +222,9 @@ Partial Module Module1
         Next 'species
 
 
-        fileReader.Close()
+        Finally
+            fileReader.Close()
+        End Try
 
     End Sub
 
@@ -256,6 +262,7 @@ Partial Module Module1
         If numBootCases < 3 Then
             MsgBox("Not enough BS-DISP runs.  Try running more bootstraps.", MsgBoxStyle.Information, "IXDEZO PMF")
             neverMind = True
+            fileReader.Close()
             Exit Sub
         End If
 
@@ -372,55 +379,55 @@ Partial Module Module1
 
         'sort the data and get the percentiles
         For i = 0 To numModSpecies - 1
-            ' For each species and factor, the values are gathered across all bootstrap indexes
+            ' For each species and factor, the values are gathered across bootstrap indexes 1 and up
             ' and reduced to one percentile each.
             For k = 0 To cfg("numBaseFactors").Value - 1
 
                 ' Dim with bounds inside the loop gives a new zeroed array on each pass. The later
                 ' ReDims do the same.
-                Dim arrBsData(0 To numBootCases - 1) As Double
-                For j = 0 To numBootCases - 1
-                    arrBsData(j) = bsDisp(j).ninetyfifthPercentile(i, k)
+                Dim arrBsData(0 To numBootCases - 2) As Double
+                For j = 1 To numBootCases - 1
+                    arrBsData(j - 1) = bsDisp(j).ninetyfifthPercentile(i, k)
                 Next
                 Dim twBsData As Extreme.Statistics.NumericalVariable
                 twBsData = New Extreme.Statistics.NumericalVariable(arrBsData)
                 bsDisp(0).ninetyfifthPercentile(i, k) = twBsData.GetPercentile(95)
 
-                ReDim arrBsData(0 To numBootCases - 1)
-                For j = 0 To numBootCases - 1
-                    arrBsData(j) = bsDisp(j).fifthPercentile(i, k)
+                ReDim arrBsData(0 To numBootCases - 2)
+                For j = 1 To numBootCases - 1
+                    arrBsData(j - 1) = bsDisp(j).fifthPercentile(i, k)
                 Next
                 Dim fivBsData As Extreme.Statistics.NumericalVariable
                 fivBsData = New Extreme.Statistics.NumericalVariable(arrBsData)
                 bsDisp(0).fifthPercentile(i, k) = fivBsData.GetPercentile(5)
 
-                ReDim arrBsData(0 To numBootCases - 1)
-                For j = 0 To numBootCases - 1
-                    arrBsData(j) = bsDisp(j).ninetyfifthPercentilePercent(i, k)
+                ReDim arrBsData(0 To numBootCases - 2)
+                For j = 1 To numBootCases - 1
+                    arrBsData(j - 1) = bsDisp(j).ninetyfifthPercentilePercent(i, k)
                 Next
                 Dim ninPvBsData As Extreme.Statistics.NumericalVariable
                 ninPvBsData = New Extreme.Statistics.NumericalVariable(arrBsData)
                 bsDisp(0).ninetyfifthPercentilePercent(i, k) = ninPvBsData.GetPercentile(95)
 
-                ReDim arrBsData(0 To numBootCases - 1)
-                For j = 0 To numBootCases - 1
-                    arrBsData(j) = bsDisp(j).fifthPercentilePercent(i, k)
+                ReDim arrBsData(0 To numBootCases - 2)
+                For j = 1 To numBootCases - 1
+                    arrBsData(j - 1) = bsDisp(j).fifthPercentilePercent(i, k)
                 Next
                 Dim fivPvBsData As Extreme.Statistics.NumericalVariable
                 fivPvBsData = New Extreme.Statistics.NumericalVariable(arrBsData)
                 bsDisp(0).fifthPercentilePercent(i, k) = fivPvBsData.GetPercentile(5)
 
-                ReDim arrBsData(0 To numBootCases - 1)
-                For j = 0 To numBootCases - 1
-                    arrBsData(j) = bsDisp(j).fifthPercentilePercent(i, k)
+                ReDim arrBsData(0 To numBootCases - 2)
+                For j = 1 To numBootCases - 1
+                    arrBsData(j - 1) = bsDisp(j).fifthPercentilePercent(i, k)
                 Next
                 Dim twfBsData As Extreme.Statistics.NumericalVariable
                 twfBsData = New Extreme.Statistics.NumericalVariable(arrBsData)
                 bsDisp(0).twentyfifthPercentile(i, k) = twfBsData.GetPercentile(25)
 
-                ReDim arrBsData(0 To numBootCases - 1)
-                For j = 0 To numBootCases - 1
-                    arrBsData(j) = bsDisp(j).fifthPercentilePercent(i, k)
+                ReDim arrBsData(0 To numBootCases - 2)
+                For j = 1 To numBootCases - 1
+                    arrBsData(j - 1) = bsDisp(j).fifthPercentilePercent(i, k)
                 Next
                 Dim svnBsData As Extreme.Statistics.NumericalVariable
                 svnBsData = New Extreme.Statistics.NumericalVariable(arrBsData)
