@@ -124,10 +124,10 @@ Partial Module Module1
         'go through each factor and species and set first run to 5th and 95th percentiles for normal operations
         For sp As Integer = 0 To numModSpecies - 1
             For f As Integer = 0 To CInt(cfg("numBaseFactors").Value) - 1
-                Dim plotData(numConstrainedBSDISPRuns - 1) As Double
+                Dim plotData(numConstrainedBSDISPRuns - 2) As Double
 
-                For i As Integer = 0 To numConstrainedBSDISPRuns - 1
-                    plotData(i) = constrainedBSDisp(i).ninetyfifthPercentile(sp, f)
+                For i As Integer = 1 To numConstrainedBSDISPRuns - 1
+                    plotData(i - 1) = constrainedBSDisp(i).ninetyfifthPercentile(sp, f)
                 Next i
                 Dim p90 As Extreme.Statistics.NumericalVariable
                 p90 = New Extreme.Statistics.NumericalVariable(plotData)
@@ -135,25 +135,25 @@ Partial Module Module1
                 ' values here, and the 5th percentile of the lower values below.
                 constrainedBSDisp(0).ninetyfifthPercentile(sp, f) = p90.GetPercentile(95)
 
-                ReDim plotData(numConstrainedBSDISPRuns - 1)
-                For i As Integer = 0 To numConstrainedBSDISPRuns - 1
-                    plotData(i) = constrainedBSDisp(i).fifthPercentile(sp, f)
+                ReDim plotData(numConstrainedBSDISPRuns - 2)
+                For i As Integer = 1 To numConstrainedBSDISPRuns - 1
+                    plotData(i - 1) = constrainedBSDisp(i).fifthPercentile(sp, f)
                 Next i
                 Dim p05 As Extreme.Statistics.NumericalVariable
                 p05 = New Extreme.Statistics.NumericalVariable(plotData)
                 constrainedBSDisp(0).fifthPercentile(sp, f) = p05.GetPercentile(5)
 
-                ReDim plotData(numConstrainedBSDISPRuns - 1)
-                For i As Integer = 0 To numConstrainedBSDISPRuns - 1
-                    plotData(i) = constrainedBSDisp(i).ninetyfifthPercentilePercent(sp, f)
+                ReDim plotData(numConstrainedBSDISPRuns - 2)
+                For i As Integer = 1 To numConstrainedBSDISPRuns - 1
+                    plotData(i - 1) = constrainedBSDisp(i).ninetyfifthPercentilePercent(sp, f)
                 Next i
                 Dim p90pct As Extreme.Statistics.NumericalVariable
                 p90pct = New Extreme.Statistics.NumericalVariable(plotData)
                 constrainedBSDisp(0).ninetyfifthPercentilePercent(sp, f) = p90pct.GetPercentile(95)
 
-                ReDim plotData(numConstrainedBSDISPRuns - 1)
-                For i As Integer = 0 To numConstrainedBSDISPRuns - 1
-                    plotData(i) = constrainedBSDisp(i).fifthPercentilePercent(sp, f)
+                ReDim plotData(numConstrainedBSDISPRuns - 2)
+                For i As Integer = 1 To numConstrainedBSDISPRuns - 1
+                    plotData(i - 1) = constrainedBSDisp(i).fifthPercentilePercent(sp, f)
                 Next i
                 Dim p05pct As Extreme.Statistics.NumericalVariable
                 p05pct = New Extreme.Statistics.NumericalVariable(plotData)
@@ -337,7 +337,7 @@ Partial Module Module1
         'Note:  if yMax is set to -9999, user wants maximum y based on concentration graph
         If neverMind Then Exit Sub
         Dim title As String = "Constrained Error Estimation Interval Ratio Summary"
-        title &= " - " & dtFactorNames.Rows(currentRun - 1)(j - 1)
+        title &= " - " & dtFactorNames.Rows(constrainedBaseRun - 1)(j - 1)
         If saveGraph Then
             If lastRightClick = "CEESIntervalRatio_Factor" Then
                 bm = Graphs.DrawEESummaryGraph(title, "Species", "Ratio", modSpeciesNames, constrainedBS, constrainedBSDisp, constrainedDISP, j - 1, Main.pbxCEESRatio.Width, Main.pbxCEESRatio.Height, False)
