@@ -278,7 +278,7 @@ Partial Module Module1
                     End If
                 Next
                 j = New NumericalVariable("y", sumOverSpecies)
-                baseRunStatsPSS(spec, f).lowestQ = base(minQrobustRun - 1).speciesFactors(spec, f) / PSSLowestQ * 100
+                If PSSLowestQ > 0 Then baseRunStatsPSS(spec, f).lowestQ = base(minQrobustRun - 1).speciesFactors(spec, f) / PSSLowestQ * 100
                 baseRunStatsPSS(spec, f).min = Stats.Min(j)
                 baseRunStatsPSS(spec, f).p25th = Stats.Percentile(j, 25)
                 baseRunStatsPSS(spec, f).p50th = Stats.Percentile(j, 50)
@@ -321,9 +321,9 @@ Partial Module Module1
                     End If
                 Next
                 i = New NumericalVariable("z", sumOverSpecies)
-                ' The lowest-Q value uses the denominator captured for run minQrobustRun, and it
-                ' has no check for a zero denominator.
-                baseRunStatsPTV(spec, f).lowestQ = base(minQrobustRun - 1).speciesFactors(spec, f) / lowestQTV * 100
+                ' The lowest-Q value uses the denominator captured for run minQrobustRun. When that
+                ' denominator is 0 or less, the value keeps the 0 it got from the ReDim.
+                If lowestQTV > 0 Then baseRunStatsPTV(spec, f).lowestQ = base(minQrobustRun - 1).speciesFactors(spec, f) / lowestQTV * 100
                 baseRunStatsPTV(spec, f).min = Stats.Min(i)
                 baseRunStatsPTV(spec, f).p25th = Stats.Percentile(i, 25)
                 baseRunStatsPTV(spec, f).p50th = Stats.Percentile(i, 50)
