@@ -228,9 +228,9 @@ Partial Module Module1
                 End If
 
                 For col = 0 To speciesColumnIndex.Length - 1
-                    ' A cell passes if it equals missingValue, or if it is non-blank and not
-                    ' negative.
-                    If (worksheet.Cell(row, speciesColumnIndex(col)).ValueAsDouble = missingValue OrElse (worksheet.Cell(row, speciesColumnIndex(col)).ValueAsString.Trim <> "" AndAlso worksheet.Cell(row, speciesColumnIndex(col)).ValueAsDouble >= 0)) Then
+                    ' A cell passes if it equals missingValue, or if it is non-blank and
+                    ' positive.
+                    If (worksheet.Cell(row, speciesColumnIndex(col)).ValueAsDouble = missingValue OrElse (worksheet.Cell(row, speciesColumnIndex(col)).ValueAsString.Trim <> "" AndAlso worksheet.Cell(row, speciesColumnIndex(col)).ValueAsDouble > 0)) Then
                         unc(filteredIndex, col) = worksheet.Cell(row, speciesColumnIndex(col)).ValueAsDouble
                     Else
                         MessageBox.Show("Null, zero, and negative uncertainty values are not permitted.  Please check your uncertainty worksheet.")
@@ -363,7 +363,7 @@ Partial Module Module1
         Else
             'select sites checked
             Dim s() As String = cfg.Item("selectedSites").Value.Split(",")
-            If s.Length = Main.SelectedSiteListBox.SelectedItems.Count - 1 Then
+            If s.Length = Main.SelectedSiteListBox.Items.Count Then
                 Main.SiteListAll.Checked = True
             Else
                 Main.SiteListAll.Checked = False
@@ -394,7 +394,7 @@ Partial Module Module1
 
         Dim delim As Char
         Try
-            Dim reader As New IO.StreamReader(textFilename)
+            Using reader As New IO.StreamReader(textFilename)
             Dim line As String = ""
             delim = ControlChars.NullChar
 
@@ -428,6 +428,7 @@ Partial Module Module1
 
             Main.DateTimeComboBox.Enabled = True
             Main.SiteComboBox.Enabled = True
+            End Using
         Catch ex As Exception
 
         End Try
