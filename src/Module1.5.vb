@@ -88,11 +88,22 @@ Partial Module Module1
     Dim realSampleIDDT = New List(Of String)
     Dim realSelSample = New List(Of Boolean)
 
-    ' Writes the current flags over the start of the full-length arrays before they are filtered
-    ' again; totalModSample and totalmvSample must be at least as long as modSample and mvSample.
-    Array.Copy(modSample, totalModSample, modSample.Length)
+    ' Writes the current flags back onto the matching rows of the full-length arrays before they
+    ' are filtered again; filtered rows keep the order of the full arrays.
+    If modSample.Length = totalModSample.Length Then
+      Array.Copy(modSample, totalModSample, modSample.Length)
 
-    Array.Copy(mvSample, totalmvSample, mvSample.Length)
+      Array.Copy(mvSample, totalmvSample, mvSample.Length)
+    Else
+      j = 0
+      For i = 0 To (totalModSample.Length - 1)
+        If j < modSample.Length AndAlso j < sampleIDDT.Length AndAlso totalSampleIDDT(i) = sampleIDDT(j) Then
+          totalModSample(i) = modSample(j)
+          totalmvSample(i) = mvSample(j)
+          j += 1
+        End If
+      Next
+    End If
 
     numModTimes = 0
 

@@ -112,7 +112,8 @@ Public Class DataFilesTests
     ''' <summary>
     ''' data\sites: 80 samples, alternately of SiteA and SiteB. Unchecking SiteB leaves SiteA; the
     ''' Unselect/Select All box acts on its own click only. With no site checked the data pages and
-    ''' the Base Model page stay removed until a site is checked again.
+    ''' the Base Model page stay removed until a site is checked again. A sample excluded while a
+    ''' site is unchecked is the one that stays excluded when the site comes back.
     ''' </summary>
     <Fact>
     Public Sub UncheckingOneSiteKeepsTheOtherAndSelectAllActsOnItsClick()
@@ -146,6 +147,24 @@ Public Class DataFilesTests
                  f.CheckStatus()
                  Assert.Contains(f.tpgConcentrationUncertainty, f.tcInputData.TabPages.Cast(Of TabPage)())
                  Assert.Contains(f.tpgModelExecution, f.tcMain.TabPages.Cast(Of TabPage)())
+
+                 ' The second SiteA sample, excluded while SiteB is unchecked, is the one that stays
+                 ' excluded when SiteB comes back.
+                 f.SelectedSiteListBox.SetItemChecked(1, False)
+                 f.SelectedSiteListBox.SelectedIndex = 0
+                 f.tcInputData.SelectedTab = f.tpgConcentrationTimeSeries
+                 f.clbSpecies.SetItemChecked(0, True)
+                 f.tpgConcentrationTimeSeries.Refresh()
+                 Dim point = currentGraphData(1)
+                 GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.pbxCTimeSeries, {New MouseEventArgs(MouseButtons.Left, 1, CInt(point.x), CInt(point.y), 0)})
+                 Click(f.btnRemoveSamples)
+                 f.clbSpecies.SetItemChecked(0, False)
+                 f.tcInputData.SelectedTab = f.tpgDataFiles
+                 f.SelectedSiteListBox.SetItemChecked(1, True)
+                 f.SelectedSiteListBox.SelectedIndex = 1
+                 Assert.Equal(80, modSample.Length)
+                 Assert.False(modSample(2))
+                 Assert.True(modSample(1))
                  f.txtUncData.Text = ""
              End Sub)
     End Sub
