@@ -372,9 +372,9 @@ Partial Module Module1
                         End Try
                     End If
 
-                    ' Only the hour is tested, so times within the midnight hour are labelled with
-                    ' the date alone.
-                    If sampleDT(i).Hour <> 0 Then
+                    ' Any non-zero time of day counts as a time, so a value such as 00:30 is
+                    ' labelled with its time.
+                    If sampleDT(i).TimeOfDay <> TimeSpan.Zero Then
                         haveTimes = True
                         sampleIDDT(i) = sampleID(i) + " - " +
                             Format(sampleDT(i), dateFormat + " " + timeFormat)
@@ -421,7 +421,7 @@ Partial Module Module1
                     ' Out-of-order dates only produce a warning. They are tracked only when dates
                     ' exist without site IDs.
                     If allTimes(i) < prevDate Then unorderedDates = True
-                    If allTimes(i).Hour <> 0 Then haveTimes = True
+                    If allTimes(i).TimeOfDay <> TimeSpan.Zero Then haveTimes = True
                     prevDate = allTimes(i)
                 Else
                     ' When site IDs exist, allTimes is not read from the sheet. It is filled with

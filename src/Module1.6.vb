@@ -34,6 +34,8 @@ Partial Module Module1
         haveConstrainedBootResults = False
         Main.pgbRuns.Value = 0
         Main.Cursor = System.Windows.Forms.Cursors.WaitCursor
+        Dim lineReader As StreamReader = Nothing
+        Dim newreader As StreamReader = Nothing
 
         Try
 
@@ -46,7 +48,7 @@ Partial Module Module1
             isEuroFormat = False
 
             'Count the number of lines
-            Dim lineReader As StreamReader = New StreamReader(textFilename)
+            lineReader = New StreamReader(textFilename)
             Dim enCA As System.Globalization.CultureInfo = System.Globalization.CultureInfo.InvariantCulture
             While lineReader.Peek <> -1
                 line = lineReader.ReadLine()
@@ -94,8 +96,7 @@ Partial Module Module1
                             End If
                         Else
                             Try
-                                If valuesStr(valueCount).Contains("/") Or (valuesStr(valueCount).Contains("-")) Then
-                                    testDate = DateTime.ParseExact(valuesStr(valueCount), selDateFormat, enCA)
+                                If (valuesStr(valueCount).Contains("/") Or (valuesStr(valueCount).Contains("-"))) AndAlso DateTime.TryParseExact(valuesStr(valueCount), selDateFormat, enCA, System.Globalization.DateTimeStyles.None, testDate) Then
                                     dtCol = valueCount
                                     haveDates = True
                                 End If
@@ -173,7 +174,7 @@ Partial Module Module1
             lineReader.Close()
 
             Dim tmp As Object = Main.DateTimeComboBox.SelectedIndex
-            Dim newreader As StreamReader = New StreamReader(textFilename)
+            newreader = New StreamReader(textFilename)
 
             'Read the header row and create an array of species.
             If newreader.Peek <> -1 Then
@@ -217,10 +218,10 @@ Partial Module Module1
                         'then this must be a line of units.
                         Dim isUnitsLine As Integer
                         ' The units row is recognised only on the first row after the header, by
-                        ' the first character of its third field. A row with fewer than three
+                        ' its third field being non-numeric. A row with fewer than three
                         ' fields, or an empty third field, throws and ends in the generic format
                         ' message.
-                        If (rowCount = 0) AndAlso (Not IsNumeric(valuesStr(2).Substring(0, 1))) Then
+                        If (rowCount = 0) AndAlso (Not IsNumeric(valuesStr(2).Substring(0, 1))) AndAlso (Not IsNumeric(valuesStr(2))) Then
                             isUnitsLine = 1
                         Else
                             isUnitsLine = 0
@@ -308,9 +309,9 @@ Partial Module Module1
                                     Exit Sub
                                 End Try
                             End If
-                            ' Only a non-zero hour counts as a time of day, so a value such as
-                            ' 00:30 is formatted as a date only.
-                            If sampleDT(rowCount).Hour <> 0 Then
+                            ' Any non-zero time of day counts as a time, so a value such as
+                            ' 00:30 is formatted with its time.
+                            If sampleDT(rowCount).TimeOfDay <> TimeSpan.Zero Then
                                 haveTimes = True
                                 sampleIDDT(rowCount) = sampleID(rowCount) & " - " & Format(sampleDT(rowCount), dateFormat & " " & timeFormat)
                             Else
@@ -354,7 +355,7 @@ Partial Module Module1
                             If allTimes(rowCount) < prevDate Then
                                 unorderedDates = True
                             End If
-                            If allTimes(rowCount).Hour <> 0 Then
+                            If allTimes(rowCount).TimeOfDay <> TimeSpan.Zero Then
                                 haveTimes = True
                             End If
                             prevDate = allTimes(rowCount)
@@ -418,10 +419,10 @@ Partial Module Module1
             'of the structure and don't need to access them randomly.
             'Sort the array
             Array.Sort(dateArray)
+            Dim firstDate As Boolean = True
             For Each p As Date In dateArray
-                ' prevDate is not reset here, so the first sorted date is compared against the
-                ' last date read in the loop above.
-                If p = prevDate Then 'fires everytime the next date is the same as previous
+                ' The first sorted date has no predecessor, so it is not compared.
+                If (Not firstDate) AndAlso p = prevDate Then 'fires everytime the next date is the same as previous
                     ' Each duplicated date is queued once, in ascending order, for the message
                     ' below.
                     If Not Arr.Contains(prevDate) Then
@@ -430,6 +431,7 @@ Partial Module Module1
                     duplicateDates = True
                 End If
                 prevDate = p
+                firstDate = False
             Next
             If (Not inputDataAnalyzed = True) And unorderedDates = True Then
                 If Not loadingFromConfig Then
@@ -471,6 +473,9 @@ Partial Module Module1
             If firstLoad Then
                 Dim result As Integer = MsgBox("Unrecognizable file format, please select another file.", MsgBoxStyle.OkOnly, Application.ProductName)
             End If
+        Finally
+            If lineReader IsNot Nothing Then lineReader.Close()
+            If newreader IsNot Nothing Then newreader.Close()
         End Try
         Main.pgbRuns.Value = 0
         Main.Cursor = System.Windows.Forms.Cursors.Default

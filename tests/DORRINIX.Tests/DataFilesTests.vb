@@ -34,6 +34,29 @@ Public Class DataFilesTests
                  Assert.Equal(4, f.lstCSPXAxis.Items.Count)
                  Assert.Equal(5, numModTimes)
              End Sub)
+
+        ' With a fixed date format, -999 in the first two samples is a value: the first sample is
+        ' no units row, and no field of the third line is taken for a date.
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "dateformat" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        For Each name In {"conc", "unc"}
+            Dim lines = File.ReadAllLines(Path.Combine(BaseData, name & ".csv"))
+            For row = 1 To 2
+                Dim fields = lines(row).Split(","c)
+                fields(2) = "-999"
+                lines(row) = String.Join(",", fields)
+            Next
+            File.WriteAllLines(Path.Combine(folder, name & ".csv"), lines)
+        Next
+        OnUI(Sub()
+                 Dim f = MainForm
+                 f.cmbDateFormat.Text = "M/d/yyyy H:m"
+                 Dim messages = WithMessages(Sub() LoadFiles(f, "csv", folder))
+                 f.cmbDateFormat.Text = "Automatic"
+                 Assert.Empty(messages)
+                 Assert.True(haveConData AndAlso haveUncData)
+                 Assert.Equal(40, allTimes.Length)
+             End Sub)
     End Sub
 
     <Fact>
