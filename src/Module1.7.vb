@@ -53,12 +53,14 @@ Partial Module Module1
 
 
 
+        Dim inReader As StreamReader = Nothing
+        Dim inReader2 As StreamReader = Nothing
         Main.Cursor = Cursors.WaitCursor
         Try
-            Dim inReader As New StreamReader(textFilename)
+            inReader = New StreamReader(textFilename)
             ' A second reader on the same file counts the rows, so the first reader stays just
             ' past the header. The count includes the header line.
-            Dim inReader2 As New StreamReader(textFilename)
+            inReader2 = New StreamReader(textFilename)
 
             line = ""
 
@@ -72,6 +74,7 @@ Partial Module Module1
             Else
                 MessageBox.Show("No data found in uncertainty file.")
                 inReader.Close()
+                inReader2.Close()
                 Main.pgbRuns.Value = 0
                 Main.Cursor = Cursors.Default
                 Exit Sub
@@ -253,8 +256,9 @@ Partial Module Module1
 
                     If species(i).name <> allFields(i) Then
                         Dim unaResponse As DialogResult
-                        unaResponse = MessageBox.Show("Species in uncertainty file do not match those in concentration file.")
+                        unaResponse = MessageBox.Show("Species in uncertainty file do not match those in concentration file.  Do you wish to continue?", My.Application.Info.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
                         If unaResponse = Windows.Forms.DialogResult.No Then
+                            inReader.Close()
                             Main.pgbRuns.Value = 0
                             Main.Cursor = Cursors.Default
                             Exit Sub
@@ -341,6 +345,8 @@ Partial Module Module1
             TotalUnc = unc
         Catch mdlerr As Exception
             ' Any exception in reading, parsing or sizing ends here with one generic message.
+            If inReader IsNot Nothing Then inReader.Close()
+            If inReader2 IsNot Nothing Then inReader2.Close()
             MsgBox("Unrecognizable file format, please select another file.", MsgBoxStyle.OkOnly, Application.ProductName)
         End Try
 
@@ -479,6 +485,7 @@ Partial Module Module1
         Main.dgvInputData.Rows.Clear()
 
         If Not haveConData OrElse Not haveUncData Then
+            neverMind = False
             Exit Sub
 
         Else
