@@ -8,6 +8,7 @@ Partial Module Module1
         Dim line As String
         Dim sR As New System.IO.StreamReader(Application.StartupPath + "\iniParamsDefault.txt")
         Dim sW As New System.IO.StreamWriter(Application.StartupPath + "\iniParams.txt")
+        Try
         line = ""
         While sR.Peek <> -1
             line = sR.ReadLine
@@ -113,8 +114,10 @@ Partial Module Module1
 
             End If
         End While
+        Finally
         sR.Close()
         sW.Close()
+        End Try
         ' Overwrites any earlier copy.
         IO.File.Copy(Application.StartupPath + "\iniParams.txt", Application.StartupPath + "\iniParams_copy.txt", True)
     End Sub
@@ -129,7 +132,7 @@ Partial Module Module1
             line = sR.ReadLine
             ' The leading space is part of the expected marker, and only the first line is
             ' checked.
-            If line.StartsWith(" PMF=ready") Then
+            If line IsNot Nothing AndAlso line.StartsWith(" PMF=ready") Then
                 CheckRunStatus = True
             Else
                 CheckRunStatus = False
