@@ -370,6 +370,8 @@ Again:
             sr.Close()
 
         Catch ex As Exception
+            If sr IsNot Nothing Then sr.Close()
+            If wr IsNot Nothing Then wr.Close()
             errString = MsgBox(ex.Message & vbCrLf & vbCrLf & _
                            "Please close all output files.", MsgBoxStyle.RetryCancel, Application.ProductName)
             If errString = vbRetry Then
