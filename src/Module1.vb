@@ -290,6 +290,7 @@ Partial Module Module1
         Main.dgvConstrainedRuns.ColumnHeadersDefaultCellStyle = boldAlign
         Main.dgvExpressions.ColumnHeadersDefaultCellStyle = boldAlign
 
+        boldAlign = boldAlign.Clone()
         boldAlign.BackColor = SystemColors.Window
         boldAlign.ForeColor = SystemColors.ControlText
         boldAlign.WrapMode = DataGridViewTriState.False
