@@ -106,7 +106,7 @@ Partial Module Graphs
 
             Dim minValue As Single = 9999
 
-            For s = 0 To numModSpecies - 1
+            For s As Integer = 0 To numModSpecies - 1
                 If Not IsNothing(bs) Then
                     count += 1
                     intervalRatio(s) = bs(0).intervalRatio(s, factor)

@@ -9,86 +9,85 @@ Partial Module Graphs
     ''' All working values live at module level, so the routines share them between calls and must
     ''' not run at the same time on different threads.
     ''' </summary>
-    Private a As Single
-    Private b As Single
-    Private c As Single
-    Private d As String
-    Private f As Double
-    Private g As Integer
-    Private h As Integer
-    Private l As Integer
-    Private m As Integer
-    Private q As Integer
-    Private r As Integer
-    Private s As Integer
-    Private u As Integer
-    Private ad As Double
-    Private ae As Double
-    Private ag As Double
-    Private ai As Single
-    Private aj As Single
-    Private ak As Double
-    Private an As Single
-    Private ao As Single
-    Private ap As Double
-    Private ar As Double
-    Private at As Single
-    Private au As Double
-    Private av As Single
-    Private ay As Double
-    Private az As Single
-    Private ba As Double
-    Private bb As Single
-    Private be As Double
-    Private bf As Double
-    Private bg As Double
-    Private bh As Double
-    Private bj As Double
-    Private bk As Double
-    Private bn As Single
-    Private bo As Single
-    Private bq As String
-    Private bt As String
-    Private bv As Boolean
+    Private yAxisTextHeight As Single
+    Private xAxisSpan As Single
+    Private yAxisSpan As Single
+    Private trimSlope As Double
+    Private leftCrossed As Integer
+    Private bottomCrossed As Integer
+    Private rightCrossed As Integer
+    Private topCrossed As Integer
+    Private firstPointSet As Integer
+    Private edgesCrossed As Integer
+    Private xAxisExponent As Integer
+    Private yAxisExponent As Integer
+    Private trimIntercept As Double
+    Private leftEdgeY As Double
+    Private bottomEdgeX As Double
+    Private xAxisTickPixel As Single
+    Private yAxisLineX As Single
+    Private rightEdgeY As Double
+    Private xAxisLineY As Single
+    Private yAxisTickPixel As Single
+    Private topEdgeX As Double
+    Private xAxisTickValue As Double
+    Private xAxisDrawX As Single
+    Private yAxisTickValue As Double
+    Private yAxisDrawX As Single
+    Private xAxisFirstTick As Double
+    Private xAxisDrawY As Single
+    Private yAxisFirstTick As Double
+    Private yAxisDrawY As Single
+    Private xAxisUnitsPerInch As Double
+    Private yAxisUnitsPerInch As Double
+    Private xAxisMinorStep As Double
+    Private yAxisMinorStep As Double
+    Private xAxisMajorStep As Double
+    Private yAxisMajorStep As Double
+    Private xAxisTextWidth As Single
+    Private yAxisTextWidth As Single
+    Private xAxisLabelText As String
+    Private yAxisLabelText As String
+    Private yAxisIsDate As Boolean
 
     ''' <summary>
     ''' Tick steps scale with data units per inch of axis. Example: 0..100 across 400 pixels at 96
-    ''' dpi is 24 units per inch, which gives s 0, minor step 1, and major step 13 cut to 10.
+    ''' dpi is 24 units per inch, which gives xAxisExponent 0, minor step 1, and major step 13 cut to 10.
     ''' </summary>
     Sub XAxis(ByRef gr As System.Drawing.Graphics, ByVal leftX As Integer, ByVal rightX As Integer, ByVal axisY As Integer, ByVal min As Single, ByVal max As Single, ByVal aColor As System.Drawing.Color, Optional ByVal axisTitle As String = "", Optional ByVal bottomAxis As Boolean = True, Optional ByVal lableAxis As Boolean = True, Optional ByVal reverse As Boolean = False)
         'draws an X-axis from the min to max values of the axis
         Dim aPen As Pen, LastX As Single = -99999
         Dim keepLabels As Boolean
         Dim txtFont As Font
-        ' Equal bounds or a zero width would divide by zero in b and be.
+        ' Equal bounds or a zero width would divide by zero in xAxisSpan and xAxisUnitsPerInch.
         If min = max Then Exit Sub
         If leftX = rightX Then Exit Sub
-        b = max - min
-        be = Abs(b) / (Abs(rightX - leftX) / gr.DpiX)
+        xAxisSpan = max - min
+        xAxisUnitsPerInch = Abs(xAxisSpan) / (Abs(rightX - leftX) / gr.DpiX)
         txtFont = New Font("Arial", 12, GraphicsUnit.Pixel)
 
         ' A maximum of exactly 23 bypasses scaling: major 1 and minor 0.5 on axes wider than 500
         ' pixels, otherwise major 2 and minor 1.
         If max = 23 Then
             If Abs(rightX - leftX) > 500 Then
-                bj = 1 : bg = 0.5
+                xAxisMajorStep = 1 : xAxisMinorStep = 0.5
             Else
-                bj = 2 : bg = 1
+                xAxisMajorStep = 2 : xAxisMinorStep = 1
             End If
         Else
-            ' Int floors, so below 4 units per inch s turns negative. For example, 0.2 per inch
-            ' gives s -2, minor step 0.01 and major step 0.1.
-            s = Int(Math.Log10(be / 4)) 'exponent of the classing variable
-            bg = (10 ^ s)
-            If bg < 1 Then
-                bj = 10 ^ (s + 1)
-                bj = Round(bj, Abs(s + 1))
+            ' Int floors, so below 4 units per inch xAxisExponent turns negative. For example, 0.2 per inch
+            ' gives xAxisExponent -2, minor step 0.01 and major step 0.1.
+            xAxisExponent = Int(Math.Log10(xAxisUnitsPerInch / 4)) 'exponent of the classing variable
+            xAxisMinorStep = (10 ^ xAxisExponent)
+            If xAxisMinorStep < 1 Then
+                xAxisMajorStep = 10 ^ (xAxisExponent + 1)
+                xAxisMajorStep = Round(xAxisMajorStep, Abs(xAxisExponent + 1))
             Else
-                bj = (Int(be / 2 / bg) + 1) * bg
-                If bj > 10 Then
-                    bj = Int((bj / 10)) * 10
-                ElseIf bj > 5 Then
-                    bj = Int((bj / 5)) * 5
+                xAxisMajorStep = (Int(xAxisUnitsPerInch / 2 / xAxisMinorStep) + 1) * xAxisMinorStep
+                If xAxisMajorStep > 10 Then
+                    xAxisMajorStep = Int((xAxisMajorStep / 10)) * 10
+                ElseIf xAxisMajorStep > 5 Then
+                    xAxisMajorStep = Int((xAxisMajorStep / 5)) * 5
                 End If
             End If
         End If
@@ -96,89 +95,89 @@ Partial Module Graphs
         gr.DrawLine(aPen, leftX, axisY, rightX, axisY)
 
         'draw the tick marks
-        ay = Int(Math.Ceiling(min / bj) * bj)
+        xAxisFirstTick = Int(Math.Ceiling(min / xAxisMajorStep) * xAxisMajorStep)
         If reverse Then LastX = 99999
         ' Steps are always positive, so min above max draws no ticks.
-        For ar = ay To max Step bj
-            If ar >= min - 0.0001 Then
+        For xAxisTickValue = xAxisFirstTick To max Step xAxisMajorStep
+            If xAxisTickValue >= min - 0.0001 Then
                 ' Linear map: with min 0 and max 100 on pixels 50..450, the value 25 lands at 150,
                 ' and reverse mirrors it to 350.
-                ai = leftX + (ar - min) / b * (rightX - leftX)
+                xAxisTickPixel = leftX + (xAxisTickValue - min) / xAxisSpan * (rightX - leftX)
                 If reverse Then
-                    ai = rightX - (ai - leftX)
+                    xAxisTickPixel = rightX - (xAxisTickPixel - leftX)
                 End If
-                at = ai
-                an = axisY
-                az = an - 8
-                gr.DrawLine(aPen, at, az, ai, an)
+                xAxisDrawX = xAxisTickPixel
+                xAxisLineY = axisY
+                xAxisDrawY = xAxisLineY - 8
+                gr.DrawLine(aPen, xAxisDrawX, xAxisDrawY, xAxisTickPixel, xAxisLineY)
                 If lableAxis = True Then
                     ' Decimals follow the major step, narrowest case first. Steps under 0.0001
                     ' switch to scientific notation.
-                    If bj > -0.0001 And bj < 0.0001 Then
-                        bq = Format(Round(ar, Abs(s + 1)), "0.0E-")
-                    ElseIf bj >= -0.001 And bj <= 0.001 Then
-                        bq = Format(ar, "0.000")
-                    ElseIf bj >= -0.01 And bj <= 0.01 Then
-                        bq = Format(ar, "0.00")
-                    ElseIf bj > -1 And bj < 1 Then
-                        bq = Format(ar, "0.0")
+                    If xAxisMajorStep > -0.0001 And xAxisMajorStep < 0.0001 Then
+                        xAxisLabelText = Format(Round(xAxisTickValue, Abs(xAxisExponent + 1)), "0.0E-")
+                    ElseIf xAxisMajorStep >= -0.001 And xAxisMajorStep <= 0.001 Then
+                        xAxisLabelText = Format(xAxisTickValue, "0.000")
+                    ElseIf xAxisMajorStep >= -0.01 And xAxisMajorStep <= 0.01 Then
+                        xAxisLabelText = Format(xAxisTickValue, "0.00")
+                    ElseIf xAxisMajorStep > -1 And xAxisMajorStep < 1 Then
+                        xAxisLabelText = Format(xAxisTickValue, "0.0")
                     Else
-                        bq = Format(ar, "0")
+                        xAxisLabelText = Format(xAxisTickValue, "0")
                     End If
-                    bn = gr.MeasureString(bq, txtFont).Width
-                    at = ai - bn / 2
+                    xAxisTextWidth = gr.MeasureString(xAxisLabelText, txtFont).Width
+                    xAxisDrawX = xAxisTickPixel - xAxisTextWidth / 2
                     ' Labels are drawn left to right, and LastX holds the previous label's left
                     ' edge. A label is kept only when its left edge clears that one by its own
                     ' width. LastX starts at -99999, so the first label is always drawn.
                     keepLabels = False
                     If reverse Then
-                        If at + bn < LastX - bn - 12 Then keepLabels = True
-                    ElseIf at > LastX + bn Then
+                        If xAxisDrawX + xAxisTextWidth < LastX - xAxisTextWidth - 12 Then keepLabels = True
+                    ElseIf xAxisDrawX > LastX + xAxisTextWidth Then
                         keepLabels = True
                     End If
                     If keepLabels Then
                         ' Bottom-axis labels sit 8 pixels below the line. Top-axis labels sit 10
                         ' pixels plus the text height above it.
                         If bottomAxis Then
-                            az = an + 5 + 3
+                            xAxisDrawY = xAxisLineY + 5 + 3
                         Else
-                            az = an - 10 - gr.MeasureString(bq, txtFont).Height
+                            xAxisDrawY = xAxisLineY - 10 - gr.MeasureString(xAxisLabelText, txtFont).Height
                         End If
 
-                        gr.DrawString(bq, txtFont, Brushes.Black, at, az)
-                        LastX = at
+                        gr.DrawString(xAxisLabelText, txtFont, Brushes.Black, xAxisDrawX, xAxisDrawY)
+                        LastX = xAxisDrawX
                     End If
                 End If
             End If
         Next
         'draw the minor ticks
-        ay = Int(Math.Ceiling(min / bg) * bg)
-        For ar = ay To max Step bg
-            If ar >= min Then
-                ai = leftX + (ar - min) / b * (rightX - leftX)
-                If reverse Then ai = rightX - (ai - leftX)
-                at = ai
-                an = axisY
-                az = an - 4
-                gr.DrawLine(aPen, at, az, ai, an)
+        xAxisFirstTick = Int(Math.Ceiling(min / xAxisMinorStep) * xAxisMinorStep)
+        For xAxisTickValue = xAxisFirstTick To max Step xAxisMinorStep
+            If xAxisTickValue >= min Then
+                xAxisTickPixel = leftX + (xAxisTickValue - min) / xAxisSpan * (rightX - leftX)
+                If reverse Then xAxisTickPixel = rightX - (xAxisTickPixel - leftX)
+                xAxisDrawX = xAxisTickPixel
+                xAxisLineY = axisY
+                xAxisDrawY = xAxisLineY - 4
+                gr.DrawLine(aPen, xAxisDrawX, xAxisDrawY, xAxisTickPixel, xAxisLineY)
             End If
         Next
         'add the axis title
         If lableAxis = True And Not axisTitle = "" Then
-            bn = gr.MeasureString(axisTitle, txtFont).Width
-            at = leftX + (rightX - leftX) / 2 - bn / 2
+            xAxisTextWidth = gr.MeasureString(axisTitle, txtFont).Width
+            xAxisDrawX = leftX + (rightX - leftX) / 2 - xAxisTextWidth / 2
             If bottomAxis Then
-                az = (axisY) + gr.MeasureString(axisTitle, txtFont).Height * 1.5
+                xAxisDrawY = (axisY) + gr.MeasureString(axisTitle, txtFont).Height * 1.5
             Else
-                az = (axisY - 15) - gr.MeasureString(axisTitle, txtFont).Height * 1.5
+                xAxisDrawY = (axisY - 15) - gr.MeasureString(axisTitle, txtFont).Height * 1.5
             End If
-            gr.DrawString(axisTitle, txtFont, Brushes.Black, at, az)
+            gr.DrawString(axisTitle, txtFont, Brushes.Black, xAxisDrawX, xAxisDrawY)
         End If
         txtFont.Dispose() : aPen.Dispose()
     End Sub
 
     ''' <summary>
-    ''' Example: 0..50 over 300 pixels at 96 dpi is 16 units per inch, which gives u 0, minor step
+    ''' Example: 0..50 over 300 pixels at 96 dpi is 16 units per inch, which gives yAxisExponent 0, minor step
     ''' 1, and major step 9 cut to 5.
     ''' </summary>
     Sub YAxis(ByRef gr As System.Drawing.Graphics, ByVal x As Integer, ByVal bottomY As Integer, ByVal topY As Integer, ByVal min As Single, ByVal max As Single, ByVal aColor As System.Drawing.Color, Optional ByVal axisTitle As String = "", Optional ByVal leftAxis As Boolean = True, Optional ByVal lableAxis As Boolean = True, Optional ByVal reverse As Boolean = False, Optional ByVal logScale As System.Boolean = False, Optional ByVal tickMinorLength As System.Int32 = 4, Optional ByVal tickMajorLength As System.Int32 = 8, Optional ByVal stacked As Boolean = False)
@@ -190,56 +189,56 @@ Partial Module Graphs
 
         If min = max Then Exit Sub
         If bottomY = topY Then Exit Sub
-        c = max - min
-        bf = Abs(c) / (Abs(bottomY - topY) / gr.DpiY)
+        yAxisSpan = max - min
+        yAxisUnitsPerInch = Abs(yAxisSpan) / (Abs(bottomY - topY) / gr.DpiY)
         txtFont = New Font("Arial", 12, GraphicsUnit.Pixel)
 
         ' Date steps count in days, so 1/24 is an hour and 1/288 is five minutes.
         If IsDate(min) Then
-            bv = True
-            Select Case bf
+            yAxisIsDate = True
+            Select Case yAxisUnitsPerInch
                 Case Is >= 200
-                    bk = CInt(bf) : bh = 30
+                    yAxisMajorStep = CInt(yAxisUnitsPerInch) : yAxisMinorStep = 30
                 Case Is >= 20
-                    bk = CInt(bf) : bh = 7
+                    yAxisMajorStep = CInt(yAxisUnitsPerInch) : yAxisMinorStep = 7
                 Case Is >= 2
-                    bk = CInt(bf) : bh = 1
+                    yAxisMajorStep = CInt(yAxisUnitsPerInch) : yAxisMinorStep = 1
                 Case Is >= 1
-                    bk = 2 : bh = 1
+                    yAxisMajorStep = 2 : yAxisMinorStep = 1
                 Case Is >= 0.375
-                    bk = 1 : bh = (1 / 24)
+                    yAxisMajorStep = 1 : yAxisMinorStep = (1 / 24)
                 Case Is >= (1 / 24)
-                    bk = (1 / 24) : bh = (1 / 48)
+                    yAxisMajorStep = (1 / 24) : yAxisMinorStep = (1 / 48)
                 Case Is >= (1 / 48)
-                    bk = (1 / 144) : bh = (1 / 288)
+                    yAxisMajorStep = (1 / 144) : yAxisMinorStep = (1 / 288)
                 Case Else   'minutes
-                    bk = (1 / 288) : bh = (1 / 288)
+                    yAxisMajorStep = (1 / 288) : yAxisMinorStep = (1 / 288)
 
             End Select
         Else  '**************************scale data (not a date time)
-            bv = False
-            ' In log scale bk and bh are not recomputed. The log branch below draws one tick per
+            yAxisIsDate = False
+            ' In log scale yAxisMajorStep and yAxisMinorStep are not recomputed. The log branch below draws one tick per
             ' whole exponent and never reads them.
             If logScale = True Then
-                u = 1
+                yAxisExponent = 1
             Else
-                u = Int(Math.Log10(bf / 5)) 'exponent of the classing variable
-                bh = (10 ^ u)
+                yAxisExponent = Int(Math.Log10(yAxisUnitsPerInch / 5)) 'exponent of the classing variable
+                yAxisMinorStep = (10 ^ yAxisExponent)
                 'NiceRangeY/5 gives the minimum tick mark interval DivBy which is adjusted below
-                If bh < 1 Then
-                    bk = 10 ^ (u + 1)
-                    bk = Round(bk, Abs(u + 1))
+                If yAxisMinorStep < 1 Then
+                    yAxisMajorStep = 10 ^ (yAxisExponent + 1)
+                    yAxisMajorStep = Round(yAxisMajorStep, Abs(yAxisExponent + 1))
                 Else
-                    bk = (Int(bf / 2 / bh) + 1) * bh
-                    ' A bk of 40 comes from 60 to 80 units per inch and is halved to 20 before the
+                    yAxisMajorStep = (Int(yAxisUnitsPerInch / 2 / yAxisMinorStep) + 1) * yAxisMinorStep
+                    ' A yAxisMajorStep of 40 comes from 60 to 80 units per inch and is halved to 20 before the
                     ' clamp below.
-                    If bk = 40 Then bk /= 2
-                    If bk > 10 Then
+                    If yAxisMajorStep = 40 Then yAxisMajorStep /= 2
+                    If yAxisMajorStep > 10 Then
                         'major tick interval limited to multiples of 10
-                        bk = Int((bk / 10)) * 10
-                    ElseIf bk > 5 Then
+                        yAxisMajorStep = Int((yAxisMajorStep / 10)) * 10
+                    ElseIf yAxisMajorStep > 5 Then
                         'major tick interval limited to multiples of 5
-                        bk = Int((bk / 5)) * 5
+                        yAxisMajorStep = Int((yAxisMajorStep / 5)) * 5
                     End If
                 End If
             End If
@@ -248,42 +247,42 @@ Partial Module Graphs
         aPen = New Pen(aColor)
         gr.DrawLine(aPen, x, topY, x, bottomY)
 
-        ba = Int(Math.Ceiling(min / bk) * bk)
+        yAxisFirstTick = Int(Math.Ceiling(min / yAxisMajorStep) * yAxisMajorStep)
         If logScale Then
             txtFont2 = New Font("Arial", 8, GraphicsUnit.Pixel)
-            ' Here min and max are taken as base-10 exponents. Each whole value u gets a tick and
+            ' Here min and max are taken as base-10 exponents. Each whole value yAxisExponent gets a tick and
             ' a "10" label, and the trailing spaces widen the measured text to leave room for the
             ' exponent.
-            For u = Int(min) To Int(max)
-                If u >= min Then
-                    ao = bottomY - (u - min) / c * (bottomY - topY)
-                    If reverse Then ao = topY - (ao - bottomY)
-                    bb = ao
-                    aj = x
+            For yAxisExponent = Int(min) To Int(max)
+                If yAxisExponent >= min Then
+                    yAxisTickPixel = bottomY - (yAxisExponent - min) / yAxisSpan * (bottomY - topY)
+                    If reverse Then yAxisTickPixel = topY - (yAxisTickPixel - bottomY)
+                    yAxisDrawY = yAxisTickPixel
+                    yAxisLineX = x
                     If leftAxis Then
-                        av = aj + tickMajorLength
+                        yAxisDrawX = yAxisLineX + tickMajorLength
                     Else
-                        av = aj - tickMajorLength
+                        yAxisDrawX = yAxisLineX - tickMajorLength
                     End If
-                    gr.DrawLine(aPen, av, bb, aj, ao)
+                    gr.DrawLine(aPen, yAxisDrawX, yAxisDrawY, yAxisLineX, yAxisTickPixel)
                     If lableAxis Then
-                        bt = "10           "
-                        bo = gr.MeasureString(bt, txtFont).Width
-                        a = gr.MeasureString(bt, txtFont).Height
-                        bb = ao - a / 2
+                        yAxisLabelText = "10           "
+                        yAxisTextWidth = gr.MeasureString(yAxisLabelText, txtFont).Width
+                        yAxisTextHeight = gr.MeasureString(yAxisLabelText, txtFont).Height
+                        yAxisDrawY = yAxisTickPixel - yAxisTextHeight / 2
                         If Not leftAxis Then
-                            av = aj + 5
-                            If av + bo > maxValue Then maxValue = av + bo
+                            yAxisDrawX = yAxisLineX + 5
+                            If yAxisDrawX + yAxisTextWidth > maxValue Then maxValue = yAxisDrawX + yAxisTextWidth
                         Else
-                            av = aj - 9 - gr.MeasureString(bt, txtFont).Width
-                            If av < minValue Then minValue = av
+                            yAxisDrawX = yAxisLineX - 9 - gr.MeasureString(yAxisLabelText, txtFont).Width
+                            If yAxisDrawX < minValue Then minValue = yAxisDrawX
                         End If
-                        gr.DrawString(bt, txtFont, Brushes.Black, av, bb)
+                        gr.DrawString(yAxisLabelText, txtFont, Brushes.Black, yAxisDrawX, yAxisDrawY)
                         ' The exponent goes 14 pixels right of and 4 pixels above the base text,
                         ' in the 8-pixel font.
-                        av += 14
-                        bb -= 4
-                        gr.DrawString(u.ToString(), txtFont2, Brushes.Black, av, bb)
+                        yAxisDrawX += 14
+                        yAxisDrawY -= 4
+                        gr.DrawString(yAxisExponent.ToString(), txtFont2, Brushes.Black, yAxisDrawX, yAxisDrawY)
                     End If
                 End If
             Next
@@ -291,119 +290,119 @@ Partial Module Graphs
         Else
             'draw major ticks
             If reverse Then LastY = 99999
-            For au = ba To max Step bk
-                If au >= min - 0.0001 Then
-                    ao = (bottomY - (au - min) / c * (bottomY - topY))
+            For yAxisTickValue = yAxisFirstTick To max Step yAxisMajorStep
+                If yAxisTickValue >= min - 0.0001 Then
+                    yAxisTickPixel = (bottomY - (yAxisTickValue - min) / yAxisSpan * (bottomY - topY))
                     If reverse Then
-                        ao = topY - (ao - bottomY)
+                        yAxisTickPixel = topY - (yAxisTickPixel - bottomY)
                     End If
-                    bb = ao
-                    aj = x
+                    yAxisDrawY = yAxisTickPixel
+                    yAxisLineX = x
                     ' A positive tick length points into the plot: right of a left axis, left of a
                     ' right axis.
                     If leftAxis Then
-                        av = aj + tickMajorLength
+                        yAxisDrawX = yAxisLineX + tickMajorLength
                     Else
-                        av = aj - tickMajorLength
+                        yAxisDrawX = yAxisLineX - tickMajorLength
                     End If
-                    gr.DrawLine(aPen, av, bb, aj, ao)
+                    gr.DrawLine(aPen, yAxisDrawX, yAxisDrawY, yAxisLineX, yAxisTickPixel)
                     If lableAxis = True Then
-                        If bv = True Then
-                            Select Case bk
+                        If yAxisIsDate = True Then
+                            Select Case yAxisMajorStep
                                 Case 7
-                                    bt = Format(au, "Short Date")
+                                    yAxisLabelText = Format(yAxisTickValue, "Short Date")
                                 Case Is >= 1
-                                    bt = Format(au, "Short Date")
+                                    yAxisLabelText = Format(yAxisTickValue, "Short Date")
                                 Case 1 / 24
-                                    bt = Format(au, "hh")  'hours
+                                    yAxisLabelText = Format(yAxisTickValue, "hh")  'hours
                                 Case Else 'minutes
-                                    bt = Format(au, "hhnn")
+                                    yAxisLabelText = Format(yAxisTickValue, "hhnn")
                             End Select
-                        ElseIf au > -0.0001 And au < 0.0001 And au <> 0 Then      'catch scientific notation numbers
-                            bt = Format(Round(au, Abs(u + 1)), "0.0E-")
+                        ElseIf yAxisTickValue > -0.0001 And yAxisTickValue < 0.0001 And yAxisTickValue <> 0 Then      'catch scientific notation numbers
+                            yAxisLabelText = Format(Round(yAxisTickValue, Abs(yAxisExponent + 1)), "0.0E-")
                         Else
-                            ' Decimals match the major step 10^(u+1). For example, u -2 gives step
-                            ' 0.1 and one decimal, u -5 gives four, and u -1 or higher prints
+                            ' Decimals match the major step 10^(yAxisExponent+1). For example, yAxisExponent -2 gives step
+                            ' 0.1 and one decimal, yAxisExponent -5 gives four, and yAxisExponent -1 or higher prints
                             ' whole numbers.
-                            Select Case u + 2
+                            Select Case yAxisExponent + 2
                                 Case -3
-                                    bt = Format(Round(au, 4), "0.0000")
+                                    yAxisLabelText = Format(Round(yAxisTickValue, 4), "0.0000")
                                 Case -2
-                                    bt = Format(Round(au, 3), "0.000")
+                                    yAxisLabelText = Format(Round(yAxisTickValue, 3), "0.000")
                                 Case -1
-                                    bt = Format(Round(au, 2), "0.00")
+                                    yAxisLabelText = Format(Round(yAxisTickValue, 2), "0.00")
                                 Case 0
-                                    bt = Format(Round(au, 1), "0.0")
+                                    yAxisLabelText = Format(Round(yAxisTickValue, 1), "0.0")
                                 Case Else
-                                    bt = Format(Round(au, 0), "0")
+                                    yAxisLabelText = Format(Round(yAxisTickValue, 0), "0")
                             End Select
                         End If
 
-                        bo = gr.MeasureString(bt, txtFont).Width
-                        a = gr.MeasureString(bt, txtFont).Height
+                        yAxisTextWidth = gr.MeasureString(yAxisLabelText, txtFont).Width
+                        yAxisTextHeight = gr.MeasureString(yAxisLabelText, txtFont).Height
                         ' Screen y falls as values rise, so labels go upward. A label is kept only
                         ' when its top is at least one text height above the previous one. LastY
                         ' starts at 9999, so the first label is always kept.
-                        bb = ao - a / 2
+                        yAxisDrawY = yAxisTickPixel - yAxisTextHeight / 2
                         keepLabels = False
                         If reverse Then
-                            If bb + a < LastY - a - 3 Then keepLabels = True
+                            If yAxisDrawY + yAxisTextHeight < LastY - yAxisTextHeight - 3 Then keepLabels = True
                         Else
-                            If bb < (LastY - a) Then keepLabels = True
+                            If yAxisDrawY < (LastY - yAxisTextHeight) Then keepLabels = True
                         End If
                         If keepLabels Then
                             If leftAxis = False Then
                                 ' A negative tick length on a right axis points outward, so the
                                 ' labels move past the tick.
                                 If tickMajorLength >= 0 Then
-                                    av = aj + 5
+                                    yAxisDrawX = yAxisLineX + 5
                                 Else
-                                    av = aj + 5 - tickMajorLength
+                                    yAxisDrawX = yAxisLineX + 5 - tickMajorLength
                                 End If
 
                                 ' minValue and maxValue track the outermost label edge so the
                                 ' title clears the labels.
-                                If av + bo > maxValue Then maxValue = av + bo
+                                If yAxisDrawX + yAxisTextWidth > maxValue Then maxValue = yAxisDrawX + yAxisTextWidth
                             Else
-                                av = aj - 5 - gr.MeasureString(bt, txtFont).Width
-                                If av < minValue Then minValue = av
+                                yAxisDrawX = yAxisLineX - 5 - gr.MeasureString(yAxisLabelText, txtFont).Width
+                                If yAxisDrawX < minValue Then minValue = yAxisDrawX
                             End If
-                            gr.DrawString(bt, txtFont, Brushes.Black, av, bb)
-                            LastY = bb
+                            gr.DrawString(yAxisLabelText, txtFont, Brushes.Black, yAxisDrawX, yAxisDrawY)
+                            LastY = yAxisDrawY
                         End If
                     End If
                 End If
             Next
             'draw the minor ticks
-            ba = Int(Math.Ceiling(min / bh) * bh)
-            For au = ba To max Step bh
-                If au >= min Then
-                    ao = (bottomY - (au - min) / c * (bottomY - topY))
-                    If reverse Then ao = topY - (ao - bottomY)
-                    bb = ao
-                    aj = x
+            yAxisFirstTick = Int(Math.Ceiling(min / yAxisMinorStep) * yAxisMinorStep)
+            For yAxisTickValue = yAxisFirstTick To max Step yAxisMinorStep
+                If yAxisTickValue >= min Then
+                    yAxisTickPixel = (bottomY - (yAxisTickValue - min) / yAxisSpan * (bottomY - topY))
+                    If reverse Then yAxisTickPixel = topY - (yAxisTickPixel - bottomY)
+                    yAxisDrawY = yAxisTickPixel
+                    yAxisLineX = x
                     If leftAxis Then
-                        av = aj + tickMinorLength
+                        yAxisDrawX = yAxisLineX + tickMinorLength
                     Else
-                        av = aj - tickMinorLength
+                        yAxisDrawX = yAxisLineX - tickMinorLength
                     End If
-                    gr.DrawLine(aPen, av, bb, aj, ao)
+                    gr.DrawLine(aPen, yAxisDrawX, yAxisDrawY, yAxisLineX, yAxisTickPixel)
                 End If
             Next
         End If
         'add the axis title
         breshBrush = New SolidBrush(Color.Black)
         If lableAxis = True And Not axisTitle = "" Then
-            bo = gr.MeasureString(axisTitle, txtFont).Width
-            a = gr.MeasureString(axisTitle, txtFont).Height
+            yAxisTextWidth = gr.MeasureString(axisTitle, txtFont).Width
+            yAxisTextHeight = gr.MeasureString(axisTitle, txtFont).Height
 
             ' The left title is turned -90 degrees to read bottom to top. Its origin is one line
             ' height left of the outermost label and half the title width below center, which
             ' centers it along the axis.
             If leftAxis Then
-                av = (minValue - a)
-                bb = (bottomY - (bottomY - topY) / 2) + (bo / 2)
-                gr.TranslateTransform(av, bb)
+                yAxisDrawX = (minValue - yAxisTextHeight)
+                yAxisDrawY = (bottomY - (bottomY - topY) / 2) + (yAxisTextWidth / 2)
+                gr.TranslateTransform(yAxisDrawX, yAxisDrawY)
                 gr.RotateTransform(-90)
                 gr.DrawString(axisTitle, txtFont, breshBrush, 0, 0)
                 ' ResetTransform returns gr to identity, which also clears any transform the
@@ -411,9 +410,9 @@ Partial Module Graphs
                 gr.ResetTransform()
             Else
                 ' The right title reads top to bottom, starting half the title width above center.
-                av = maxValue + a - 1
-                bb = (bottomY - (bottomY - topY) / 2) - (bo / 2)
-                gr.TranslateTransform(av, bb)
+                yAxisDrawX = maxValue + yAxisTextHeight - 1
+                yAxisDrawY = (bottomY - (bottomY - topY) / 2) - (yAxisTextWidth / 2)
+                gr.TranslateTransform(yAxisDrawX, yAxisDrawY)
 
                 gr.RotateTransform(90)
                 gr.DrawString(axisTitle, txtFont, breshBrush, 0, 0)
@@ -490,130 +489,130 @@ Partial Module Graphs
         End If
         'need to avoid problem of infinite slope when x1=x2 
         If x1 <> x2 Then
-            'f is the slope of the line
-            f = (y2 - y1) / (x2 - x1)
+            'trimSlope is the slope of the line
+            trimSlope = (y2 - y1) / (x2 - x1)
         Else
             ' A vertical segment gets slope 999999999, so its crossings of the top and bottom edge
             ' lines fall almost exactly at x1.
-            f = 999999999
+            trimSlope = 999999999
         End If
-        ' A zero slope becomes 1e-9 so that ap and ag below don't divide by zero. A horizontal
+        ' A zero slope becomes 1e-9 so that topEdgeX and bottomEdgeX below don't divide by zero. A horizontal
         ' line then meets the top and bottom edge lines far outside the box, and those edges don't
         ' count.
-        If f = 0 Then f = 0.000000001
+        If trimSlope = 0 Then trimSlope = 0.000000001
 
-        'ad is the y-intercept 
-        ad = y2 - f * x2
+        'trimIntercept is the y-intercept 
+        trimIntercept = y2 - trimSlope * x2
 
-        'ak is the y-coordinate where the line x= FScaleX
-        ak = FScaleX * f + ad
+        'rightEdgeY is the y-coordinate where the line x= FScaleX
+        rightEdgeY = FScaleX * trimSlope + trimIntercept
 
-        'ap is the x-coordinate where the line y= FScaleY
-        ap = (FScaleY - ad) / f
+        'topEdgeX is the x-coordinate where the line y= FScaleY
+        topEdgeX = (FScaleY - trimIntercept) / trimSlope
 
-        'ae is the y-coordinate where the line x= OriginX
-        ae = OriginX * f + ad
+        'leftEdgeY is the y-coordinate where the line x= OriginX
+        leftEdgeY = OriginX * trimSlope + trimIntercept
 
-        'ag is the x-coordinate where the line y= OriginY
-        ag = (OriginY - ad) / f
+        'bottomEdgeX is the x-coordinate where the line y= OriginY
+        bottomEdgeX = (OriginY - trimIntercept) / trimSlope
 
-        g = 0 : h = 0 : l = 0 : m = 0 : q = 0 : r = 0
+        leftCrossed = 0 : bottomCrossed = 0 : rightCrossed = 0 : topCrossed = 0 : firstPointSet = 0 : edgesCrossed = 0
 
         ' An edge counts only when the crossing lies strictly inside that edge and the endpoints
         ' sit on opposite sides of it. A crossing exactly at a corner, or an endpoint lying on the
         ' edge line, is not counted.
-        If (ae > OriginY And ae < FScaleY) And ((x1 < OriginX And x2 > OriginX) Or (x1 > OriginX And x2 < OriginX)) Then
-            g = -1
-            r += 1
+        If (leftEdgeY > OriginY And leftEdgeY < FScaleY) And ((x1 < OriginX And x2 > OriginX) Or (x1 > OriginX And x2 < OriginX)) Then
+            leftCrossed = -1
+            edgesCrossed += 1
         End If
 
-        If (ag > OriginX And ag < FScaleX) And ((y1 < OriginY And y2 > OriginY) Or (y1 > OriginY And y2 < OriginY)) Then
-            h = -1
-            r += 1
+        If (bottomEdgeX > OriginX And bottomEdgeX < FScaleX) And ((y1 < OriginY And y2 > OriginY) Or (y1 > OriginY And y2 < OriginY)) Then
+            bottomCrossed = -1
+            edgesCrossed += 1
         End If
 
-        If (ak > OriginY And ak < FScaleY) And ((x1 < FScaleX And x2 > FScaleX) Or (x1 > FScaleX And x2 < FScaleX)) Then
-            l = -1
-            r += 1
+        If (rightEdgeY > OriginY And rightEdgeY < FScaleY) And ((x1 < FScaleX And x2 > FScaleX) Or (x1 > FScaleX And x2 < FScaleX)) Then
+            rightCrossed = -1
+            edgesCrossed += 1
         End If
 
-        If (ap > OriginX And ap < FScaleX) And ((y1 < FScaleY And y2 > FScaleY) Or (y1 > FScaleY And y2 < FScaleY)) Then
-            m = -1
-            r += 1
+        If (topEdgeX > OriginX And topEdgeX < FScaleX) And ((y1 < FScaleY And y2 > FScaleY) Or (y1 > FScaleY And y2 < FScaleY)) Then
+            topCrossed = -1
+            edgesCrossed += 1
         End If
 
-        ' r is the number of edges crossed. One crossing means one endpoint is inside, and only
+        ' edgesCrossed is the number of edges crossed. One crossing means one endpoint is inside, and only
         ' the outside endpoint moves. Two crossings mean both endpoints are outside, and the
         ' crossings become the new endpoints. Any other count leaves the points unchanged.
-        Select Case r
+        Select Case edgesCrossed
             Case 0    ' No lines cross the viewport
                 x1 = -999
             Case 1
-                ' g, h, l and m are -1 or 0, so If reads them as True or False.
-                If g Then   ' The Left Edge is crossed
+                ' leftCrossed, bottomCrossed, rightCrossed and topCrossed are -1 or 0, so If reads them as True or False.
+                If leftCrossed Then   ' The Left Edge is crossed
                     If x1 < OriginX Then
                         x1 = OriginX
-                        y1 = ae
+                        y1 = leftEdgeY
                     Else
                         x2 = OriginX
-                        y2 = ae
+                        y2 = leftEdgeY
                     End If
-                ElseIf h Then ' The Bottom Edge
+                ElseIf bottomCrossed Then ' The Bottom Edge
                     If y1 < OriginY Then
-                        x1 = ag
+                        x1 = bottomEdgeX
                         y1 = OriginY
                     Else
-                        x2 = ag
+                        x2 = bottomEdgeX
                         y2 = OriginY
                     End If
-                ElseIf l Then ' The Right Edge
+                ElseIf rightCrossed Then ' The Right Edge
                     If x1 > FScaleX Then
                         x1 = FScaleX
-                        y1 = ak
+                        y1 = rightEdgeY
                     Else
                         x2 = FScaleX
-                        y2 = ak
+                        y2 = rightEdgeY
                     End If
-                ElseIf m Then ' The Top Edge
+                ElseIf topCrossed Then ' The Top Edge
                     If y1 > FScaleY Then
-                        x1 = ap
+                        x1 = topEdgeX
                         y1 = FScaleY
                     Else
-                        x2 = ap
+                        x2 = topEdgeX
                         y2 = FScaleY
                     End If
                 End If
             Case 2 'Two line cross the viewport
-                ' q marks that the first point has already been taken by an earlier edge, so a
+                ' firstPointSet marks that the first point has already been taken by an earlier edge, so a
                 ' later edge fills the second point. Edges are taken in the order left, bottom,
                 ' right, top.
-                q = 0
-                If g <> 0 Then   ' The Left Edge is crossed
+                firstPointSet = 0
+                If leftCrossed <> 0 Then   ' The Left Edge is crossed
                     x1 = OriginX
-                    y1 = ae
-                    q = -1
+                    y1 = leftEdgeY
+                    firstPointSet = -1
                 End If
-                If h <> 0 Then ' The Bottom Edge
-                    If q Then
-                        x2 = ag
+                If bottomCrossed <> 0 Then ' The Bottom Edge
+                    If firstPointSet Then
+                        x2 = bottomEdgeX
                         y2 = OriginY
                     Else
-                        x1 = ag
+                        x1 = bottomEdgeX
                         y1 = OriginY
-                        q = -1
+                        firstPointSet = -1
                     End If
                 End If
-                If l <> 0 Then ' The Right Edge
-                    If q Then
+                If rightCrossed <> 0 Then ' The Right Edge
+                    If firstPointSet Then
                         x2 = FScaleX
-                        y2 = ak
+                        y2 = rightEdgeY
                     Else
                         x1 = FScaleX
-                        y1 = ak
+                        y1 = rightEdgeY
                     End If
                 End If
-                If m <> 0 Then ' The Top Edge
-                    x2 = ap
+                If topCrossed <> 0 Then ' The Top Edge
+                    x2 = topEdgeX
                     y2 = FScaleY
                 End If
         End Select
