@@ -20,11 +20,11 @@ Partial Module Graphs
                               Optional drawLines As Boolean = False, _
                               Optional logScale As Boolean = False) As Bitmap
         'set up basic graph params
-        Dim xPos As Single = 50, yPos As Single = bmWidth - 25
+        Dim xPos As Single = 50, xRight As Single = bmWidth - 25
         Dim top As Single = 33
         Dim bottom As Single = bmHeight - 80
-        ' yPos holds the right edge of the plot area, 25 px in from the bitmap edge.
-        Dim chartWidth As Single = yPos - xPos
+        ' The right edge of the plot area lies 25 px in from the bitmap edge.
+        Dim chartWidth As Single = xRight - xPos
         Dim chartHeight As Single = bottom - top
         Dim xSlice As Single
         Dim i As Byte
@@ -54,7 +54,7 @@ Partial Module Graphs
 
         ' A bmWidth of 75 or less, or a bmHeight of 113 or less, leaves no plot area, and Nothing
         ' is returned instead of a bitmap.
-        If yPos <= xPos Then Return Nothing
+        If xRight <= xPos Then Return Nothing
         If bottom <= top Then Return Nothing
         Dim boxCount As Integer = 0
         For w = 0 To numModSpecies - 1

@@ -8,18 +8,18 @@ Partial Module Graphs
     Public Function DrawFactorFingerprintGraph(ByVal titles() As String, ByVal xLabel As String, ByVal xData() As String, ByVal yLabel As String, ByVal yData(,) As Single, ByVal yMin As Single, ByVal yMax As Single, ByVal yNames() As String, ByVal yColor() As Color, ByVal bmWidth As Integer, ByVal bmHeight As Integer) As Bitmap
         'returns a bitmap containing a line graph
         'based on the provided data and style argument
-        Dim graphWidth As Single = 60
+        Dim graphLeft As Single = 60
         ' Keeps 220 px on the right for the legend, so bmWidth must exceed 280 or no chart is
         ' drawn.
         Dim graphRight As Single = bmWidth - 220
-        If graphRight <= graphWidth Then Return Nothing
+        If graphRight <= graphLeft Then Return Nothing
 
         Dim graphTop As Single = 40
         ' Keeps 100 px below the plot for the slanted species labels, so bmHeight must exceed 140.
         Dim graphBottom As Single = bmHeight - 100
         If graphBottom <= graphTop Then Return Nothing
 
-        Dim graphHorzRange As Single = graphRight - graphWidth
+        Dim graphHorzRange As Single = graphRight - graphLeft
         Dim graphVertRange As Single = graphBottom - graphTop
 
         Dim yDelta As Single = yMax - yMin
@@ -31,7 +31,7 @@ Partial Module Graphs
         oGr.Clear(Color.White)
 
         Dim oBrushWhiteSmoke As New SolidBrush(Color.WhiteSmoke)
-        oGr.FillRectangle(oBrushWhiteSmoke, graphWidth, graphTop, graphHorzRange, graphVertRange)
+        oGr.FillRectangle(oBrushWhiteSmoke, graphLeft, graphTop, graphHorzRange, graphVertRange)
 
         oGr.SmoothingMode = Drawing2D.SmoothingMode.Default
 
@@ -61,12 +61,12 @@ Partial Module Graphs
         Dim numXs As Int16 = xData.Length
         Dim x2 As Single
         Dim xDelta As Single = graphHorzRange / numXs
-        Dim colWidth As Int16 = 0
+        Dim speciesNumber As Int16 = 0
 
         For xIndex As Int16 = 1 To numXs
             ' Each bar fills the middle half of its slot. For example, with xDelta 40 the first
-            ' bar runs from graphWidth+10 to graphWidth+30.
-            Dim x1 As Single = graphWidth + xIndex * xDelta - (xDelta * 0.75)
+            ' bar runs from graphLeft+10 to graphLeft+30.
+            Dim x1 As Single = graphLeft + xIndex * xDelta - (xDelta * 0.75)
             x2 = x1 + (xDelta / 2)
             Dim y2 As Single = graphBottom
             ' Runs from the highest factor down so that it sits at the bottom of the stack. Each
@@ -88,16 +88,16 @@ Partial Module Graphs
             oGr.DrawRectangle(oPenDarkGray, x1, currY2, x2 - x1, currY1 - currY2)
             ' Converts the 1-based visible column into the species position in the full list when
             ' zoomed, which is how selectedSpeciesIndex is compared.
-            colWidth = xIndex
-            If zoomModeProfiles Then colWidth += (zoomMinSpecies - 1)
-            If selectedSpeciesIndex.Contains(colWidth) Then
+            speciesNumber = xIndex
+            If zoomModeProfiles Then speciesNumber += (zoomMinSpecies - 1)
+            If selectedSpeciesIndex.Contains(speciesNumber) Then
                 oGr.DrawRectangle(oPenHotPink, x1, currY2, x2 - x1, currY1 - currY2)
             End If
         Next
 
         ' Draw tick marks on the x-axis
         For xIndex As Int16 = 1 To numXs
-            x2 = graphWidth + (xIndex * xDelta) - (xDelta / 2)
+            x2 = graphLeft + (xIndex * xDelta) - (xDelta / 2)
             oGr.DrawLine(pen, x2, graphBottom - 4, x2, graphBottom + 4)
             Dim stringSize As Single = oGr.MeasureString("X", fontDefaultSmall).Height / 2
             Dim stringPosX As Single = (x2 - stringSize)
@@ -117,10 +117,10 @@ Partial Module Graphs
 
         ' titles(1) and titles(2) label the left and right axes, so titles needs at least three
         ' entries. titles(3), if present, is printed small in red at the top left.
-        YAxis(oGr, graphWidth, graphBottom, graphTop, yMin, yMax, Color.Black, titles(1), True, True, False, False, 4, 8, False)
+        YAxis(oGr, graphLeft, graphBottom, graphTop, yMin, yMax, Color.Black, titles(1), True, True, False, False, 4, 8, False)
         YAxis(oGr, graphRight, graphBottom, graphTop, yMin, yMax, Color.Black, titles(2), False, True, False, False, 4, 8, False)
         Dim stringPosY4 As Single = 9
-        Dim stringPosX4 As Single = (graphWidth + (graphHorzRange / 2)) - oGr.MeasureString(titles(0), fontDefault).Width / 2
+        Dim stringPosX4 As Single = (graphLeft + (graphHorzRange / 2)) - oGr.MeasureString(titles(0), fontDefault).Width / 2
         oGr.DrawString(titles(0), fontDefault, Brushes.Black, stringPosX4, stringPosY4)
         If titles.Length > 3 Then
             Dim oSmallBoldFont As New Font("Arial", 8, FontStyle.Regular, GraphicsUnit.Pixel)
@@ -145,7 +145,7 @@ Partial Module Graphs
             stringPosY4 += 20
         Next
 
-        oGr.DrawRectangle(pen, graphWidth, graphTop, graphHorzRange, graphVertRange)
+        oGr.DrawRectangle(pen, graphLeft, graphTop, graphHorzRange, graphVertRange)
         ' The result is set before the Graphics is disposed; disposing the Graphics leaves the
         ' bitmap usable.
         DrawFactorFingerprintGraph = oBM
@@ -190,13 +190,13 @@ Partial Module Graphs
     Public Function DrawFingerprintGraph(ByVal title() As String, ByVal xLabel As String, ByVal xData() As String, ByVal yLabel As String, ByVal yData() As Double, ByVal yMin As Single, ByVal yMax As Single, ByVal zLabel As String, ByVal zData() As Double, ByVal zMin As Single, ByVal zMax As Single, ByVal bmWidth As Integer, ByVal bmHeight As Integer, Optional ByVal y0Data() As Double = Nothing, Optional ByVal z0Data() As Double = Nothing) As Bitmap
         'returns a bitmap containing a line graph
         'based on the provided data and style argument
-        Dim graphWidth As Single = 65
+        Dim graphLeft As Single = 65
         Dim graphRight As Single = bmWidth - 65
-        If graphRight <= graphWidth Then Return Nothing
+        If graphRight <= graphLeft Then Return Nothing
         Dim graphTop As Single = 40
         Dim graphBottom As Single = bmHeight - 80
         If graphBottom <= graphTop Then Return Nothing
-        Dim graphHorzRange As Single = graphRight - graphWidth
+        Dim graphHorzRange As Single = graphRight - graphLeft
         Dim graphVertRange As Single = graphBottom - graphTop
         ' When doLog is True, yData and the y bounds are used as given and the z markers are not
         ' drawn. Otherwise the bounds are converted to log10 here.
@@ -219,7 +219,7 @@ Partial Module Graphs
         oGr.Clear(Color.White)
 
         Dim oBrushWhiteSmoke As New SolidBrush(Color.WhiteSmoke)
-        oGr.FillRectangle(oBrushWhiteSmoke, graphWidth, graphTop, graphHorzRange, graphVertRange)
+        oGr.FillRectangle(oBrushWhiteSmoke, graphLeft, graphTop, graphHorzRange, graphVertRange)
 
         oGr.SmoothingMode = Drawing2D.SmoothingMode.Default
 
@@ -246,7 +246,7 @@ Partial Module Graphs
         Dim numXs As Int16 = xData.Length
         Dim xDelta As Single = graphHorzRange / numXs
         Dim x2 As Single
-        Dim colWidth As Int16 = 0
+        Dim speciesNumber As Int16 = 0
         'size of zee column
         Dim zColWidth As Int16 = xDelta / 4
         If zColWidth < 4 Then zColWidth = 4
@@ -261,7 +261,7 @@ Partial Module Graphs
             ' The base bar takes the second quarter of the slot. Values below 0.0001 are skipped
             ' because they fall under the log floor.
             If Not IsNothing(y0Data) AndAlso y0Data(xIndex - 1) >= 0.0001 Then
-                Dim x1 As Single = graphWidth + xIndex * xDelta - (xDelta * 0.75)
+                Dim x1 As Single = graphLeft + xIndex * xDelta - (xDelta * 0.75)
                 x2 = x1 + (xDelta / 4)
                 Dim y2 As Single = graphBottom
                 Dim y1 As Single = graphBottom - (((If(doLog, y0Data(xIndex - 1), Math.Log10(y0Data(xIndex - 1))) - yMin) / yDelta) * graphVertRange)
@@ -273,10 +273,10 @@ Partial Module Graphs
                 ' With a base run the current bar moves to the third quarter of the slot;
                 ' otherwise it fills the middle half.
                 If Not IsNothing(y0Data) Then
-                    x1 = graphWidth + xIndex * xDelta - (xDelta / 2)
+                    x1 = graphLeft + xIndex * xDelta - (xDelta / 2)
                     x2 = x1 + (xDelta / 4)
                 Else
-                    x1 = graphWidth + xIndex * xDelta - (xDelta * 0.75)
+                    x1 = graphLeft + xIndex * xDelta - (xDelta * 0.75)
                     x2 = x1 + (xDelta / 2)
                 End If
                 Dim y2 As Single = graphBottom
@@ -295,15 +295,15 @@ Partial Module Graphs
                     oGr.FillRectangle(brushDefault, x1, y1, x2 - x1, y2 - y1)
                     oGr.DrawRectangle(oPenBlue, x1, y1, x2 - x1, y2 - y1)
                 End If
-                colWidth = xIndex
-                If zoomModeProfiles Then colWidth += (zoomMinSpecies - 1)
-                If selectedSpeciesIndex.Contains(colWidth) Then
+                speciesNumber = xIndex
+                If zoomModeProfiles Then speciesNumber += (zoomMinSpecies - 1)
+                If selectedSpeciesIndex.Contains(speciesNumber) Then
                     oGr.DrawRectangle(oPenHotPink, x1, y1, x2 - x1, y2 - y1)
                 End If
                 If currentRun = constrainedBaseRun Then
                     ' The constraints table uses 0-based species and factor indexes, hence the -1
                     ' on both values.
-                    Dim drs As DataRow() = constraints.Select("SpeciesIndex = " & colWidth - 1 & "AND FactorIndex = " & currentFactor - 1)
+                    Dim drs As DataRow() = constraints.Select("SpeciesIndex = " & speciesNumber - 1 & "AND FactorIndex = " & currentFactor - 1)
                     If drs.Length > 0 Then
                         oGr.DrawRectangle(oPenRed2, x1, y1, x2 - x1, y2 - y1)
                     End If
@@ -317,7 +317,7 @@ Partial Module Graphs
                 If Not IsNothing(z0Data) Then
                     ' 0.625 centres the base marker over the base bar in the second quarter of the
                     ' slot.
-                    x2 = graphWidth + xIndex * xDelta - (xDelta * 0.625)
+                    x2 = graphLeft + xIndex * xDelta - (xDelta * 0.625)
                     Dim y1 As Single = graphBottom - (((z0Data(xIndex - 1) - zMin) / zDelta) * graphVertRange)
                     oGr.FillRectangle(oBrushDarkGray, x2 - zOff, y1 - zOff, zColWidth, zColWidth)
                 End If
@@ -325,9 +325,9 @@ Partial Module Graphs
                 If Not IsNothing(y0Data) Then
                     ' 0.375 centres the current marker over the current bar in the third quarter;
                     ' without a base run the marker sits at the slot centre.
-                    x2 = graphWidth + xIndex * xDelta - (xDelta * 0.375)
+                    x2 = graphLeft + xIndex * xDelta - (xDelta * 0.375)
                 Else
-                    x2 = graphWidth + xIndex * xDelta - (xDelta / 2)
+                    x2 = graphLeft + xIndex * xDelta - (xDelta / 2)
                 End If
                 Dim y2 As Single = graphBottom - (((zData(xIndex - 1) - zMin) / zDelta) * graphVertRange)
                 If title(0).StartsWith("Fpeak") Or title(0).StartsWith("Constrained") Then
@@ -335,15 +335,15 @@ Partial Module Graphs
                 Else
                     oGr.FillRectangle(oBrushRed, x2 - zOff, y2 - zOff, zColWidth, zColWidth)
                 End If
-                colWidth = xIndex
-                If zoomModeProfiles Then colWidth += (zoomMinSpecies - 1)
-                If selectedSpeciesIndex.Contains(colWidth) Then
+                speciesNumber = xIndex
+                If zoomModeProfiles Then speciesNumber += (zoomMinSpecies - 1)
+                If selectedSpeciesIndex.Contains(speciesNumber) Then
                     oGr.FillRectangle(oBrushPink, x2 - zOff, y2 - zOff, zColWidth, zColWidth)
                 End If
             Next
         End If
         For xIndex As Int16 = 1 To numXs
-            x2 = graphWidth + xIndex * xDelta - (xDelta / 2)
+            x2 = graphLeft + xIndex * xDelta - (xDelta / 2)
             oGr.DrawLine(pen, x2, graphBottom - 4, x2, graphBottom + 4)
             Dim stringSize As Single = oGr.MeasureString("X", fontDefaultSmall).Height / 2
             Dim stringPosX As Single = (x2 - stringSize)
@@ -356,22 +356,22 @@ Partial Module Graphs
             oGr.ResetTransform()
         Next
         If doLog Then
-            YAxis(oGr, graphWidth, graphBottom, graphTop, yMin, yMax, Color.Black, yLabel, True, True, False, False, 4, 8, False)
+            YAxis(oGr, graphLeft, graphBottom, graphTop, yMin, yMax, Color.Black, yLabel, True, True, False, False, 4, 8, False)
             YAxis(oGr, graphRight, graphBottom, graphTop, yMin, yMax, Color.Black, zLabel, False, True, False, False, 4, 8, False)
         Else
             ' yMin already holds Log10 of the floored lower bound from above.
-            YAxis(oGr, graphWidth, graphBottom, graphTop, yMin, yMax, Color.Black, yLabel, True, True, False, True, 4, 8, False)
+            YAxis(oGr, graphLeft, graphBottom, graphTop, yMin, yMax, Color.Black, yLabel, True, True, False, True, 4, 8, False)
             YAxis(oGr, graphRight, graphBottom, graphTop, zMin, zMax, Color.Black, zLabel, False, True, False, False, 4, 8, False)
         End If
 
         Dim stringPosY4 As Single = 9
         Dim stringPosX4 As Single
         If doLog Then
-            stringPosX4 = (graphWidth + (graphHorzRange / 2)) - oGr.MeasureString(title(0), fontDefault).Width / 2
+            stringPosX4 = (graphLeft + (graphHorzRange / 2)) - oGr.MeasureString(title(0), fontDefault).Width / 2
             oGr.DrawString(title(0), fontDefault, Brushes.Black, stringPosX4, stringPosY4)
         Else
             ' In this mode the title also includes title(4), so title needs five entries.
-            stringPosX4 = (graphWidth + (graphHorzRange / 2)) - oGr.MeasureString(title(0) & " - " & title(4), fontDefault).Width / 2
+            stringPosX4 = (graphLeft + (graphHorzRange / 2)) - oGr.MeasureString(title(0) & " - " & title(4), fontDefault).Width / 2
             oGr.DrawString(title(0) & " - " & title(4), fontDefault, Brushes.Black, stringPosX4, stringPosY4)
         End If
         If title.Length > 3 Then
@@ -385,9 +385,9 @@ Partial Module Graphs
             ' The base-run legend sits at the top left, and the current run's heading is shifted
             ' left of the right-hand legend.
             stringPosY4 = 10
-            stringPosX4 = graphWidth
+            stringPosX4 = graphLeft
             oGr.DrawString("Base Run:", fontDefaultSmall, Brushes.Black, stringPosX4, stringPosY4)
-            stringPosX4 = graphWidth + 80
+            stringPosX4 = graphLeft + 80
             oGr.DrawString(title(1), fontDefaultSmall, Brushes.Black, stringPosX4, stringPosY4)
             oGr.FillRectangle(oBrushDarkGray, stringPosX4 - 12, stringPosY4 + 3, 6, 6)
             stringPosY4 += 12
@@ -426,7 +426,7 @@ Partial Module Graphs
             oGr.DrawRectangle(oPenBlue, stringPosX4 - 18, stringPosY4 + 3, 16, 6)
         End If
 
-        oGr.DrawRectangle(pen, graphWidth, graphTop, graphHorzRange, graphVertRange)
+        oGr.DrawRectangle(pen, graphLeft, graphTop, graphHorzRange, graphVertRange)
         DrawFingerprintGraph = oBM
         oGr.Dispose()
         pen.Dispose()

@@ -265,17 +265,17 @@ Partial Module Graphs
                 End If
 
                 Dim qrtlX As Single
-                Dim qrtlYIncrement As Single
+                Dim qrtlRightX As Single
 
                 ' Up to a 200 px column, the box spans the middle half of the column. For example,
                 ' a 40 px column gives a box from 10 to 30 px into it. Wider columns get a fixed
                 ' 100 px box around the centre.
                 If graphIncrement <= 200 Then
                     qrtlX = xStart + ((i + 1) * graphIncrement) - (0.75 * graphIncrement)
-                    qrtlYIncrement = qrtlX + (graphIncrement / 2)
+                    qrtlRightX = qrtlX + (graphIncrement / 2)
                 Else
                     qrtlX = bcX - 50
-                    qrtlYincrement = qrtlX + 100
+                    qrtlRightX = qrtlX + 100
                 End If
 
 
@@ -294,17 +294,17 @@ Partial Module Graphs
                 End If
 
                 'plot quartiles
-                g.FillRectangle(boxFontBrush, qrtlX, quartile3Pt, qrtlYincrement - qrtlX, quartile1Pt - quartile3Pt)
-                g.DrawRectangle(Pens.Brown, qrtlX, quartile3Pt, qrtlYincrement - qrtlX, quartile1Pt - quartile3Pt)
+                g.FillRectangle(boxFontBrush, qrtlX, quartile3Pt, qrtlRightX - qrtlX, quartile1Pt - quartile3Pt)
+                g.DrawRectangle(Pens.Brown, qrtlX, quartile3Pt, qrtlRightX - qrtlX, quartile1Pt - quartile3Pt)
 
                 'plot medians
                 If bp.GetUpperBound(1) > 0 Then
-                    g.DrawLine(Pens.Green, qrtlX, medianPt, qrtlYincrement, medianPt)
+                    g.DrawLine(Pens.Green, qrtlX, medianPt, qrtlRightX, medianPt)
                 End If
 
                 If bp.GetUpperBound(1) > 0 Then
                     qrtlX = bcX - 4
-                    qrtlYincrement = bcX + 4
+                    qrtlRightX = bcX + 4
                     'plot outliers
                     For k As Integer = 0 To bp.GetLength(1) - 1
                         ' Only samples outside the interquartile range are candidates. The pixel
@@ -322,7 +322,7 @@ Partial Module Graphs
                             If outlierPt > quartile1Pt OrElse outlierPt < quartile3Pt Then
                                 Dim yTop As Single = outlierPt - 4
                                 Dim yBot As Single = outlierPt + 4
-                                g.DrawLine(Pens.Brown, qrtlX, outlierPt, qrtlYincrement, outlierPt)
+                                g.DrawLine(Pens.Brown, qrtlX, outlierPt, qrtlRightX, outlierPt)
                                 g.DrawLine(Pens.Brown, bcX, yTop, bcX, yBot)
                             End If
                         End If
@@ -334,7 +334,7 @@ Partial Module Graphs
                 bsPenColor.DashStyle = System.Drawing.Drawing2D.DashStyle.Dash
                 ' A base value of -999 means there is no base value, so no marker is drawn.
                 If bases(i) <> -999 Then
-                    qrtlYincrement = bcX
+                    qrtlRightX = bcX
                     Dim baseline_y As Single
                     If logScale Then
                         If bases(i) < 0.0001 Then bases(i) = 0.0001
@@ -342,8 +342,8 @@ Partial Module Graphs
                     Else
                         baseline_y = y2 - (((bases(i) - bootMin) / range) * boxHeight)
                     End If
-                    If drawOutliers Then g.FillRectangle(Brushes.Blue, qrtlYincrement - offset, baseline_y - offset, symbolSize, symbolSize)
-                    Dim bsPt As System.Drawing.Point = New System.Drawing.Point(CInt(qrtlYincrement), CInt(baseline_y))
+                    If drawOutliers Then g.FillRectangle(Brushes.Blue, qrtlRightX - offset, baseline_y - offset, symbolSize, symbolSize)
+                    Dim bsPt As System.Drawing.Point = New System.Drawing.Point(CInt(qrtlRightX), CInt(baseline_y))
                     If connectOutliers And i > 0 Then g.DrawLine(bsPenColor, lastMeanPt, bsPt)
                     lastMeanPt = bsPt
                 End If

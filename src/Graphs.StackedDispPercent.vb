@@ -426,16 +426,16 @@ Partial Module Graphs
         Dim bm As Bitmap
         Dim gr As Graphics
         Dim bgBrush As SolidBrush
-        Dim greenB As SolidBrush
+        Dim wheatBrush As SolidBrush
         Dim redB As SolidBrush
-        Dim wheatB As SolidBrush
+        Dim lightGreenBrush As SolidBrush
         Dim AxisTextFont As Font
         Dim AxisTextFont2 As Font
         Dim AxisTextFontUnderline As Font
         Dim AxisTitleFont As Font
         Dim axisPen As Pen
         Dim greenPen As Pen
-        Dim redPen As Pen
+        Dim bluePen As Pen
         Dim boxBrush As SolidBrush
 
         Dim minX As Single = 60
@@ -501,11 +501,11 @@ Partial Module Graphs
         ''Brushes and Pens
         axisPen = New Pen(Color.Black)
         boxBrush = New SolidBrush(Color.Blue)
-        redPen = New Pen(Color.Blue)
+        bluePen = New Pen(Color.Blue)
         redB = New SolidBrush(Color.Red)
-        wheatB = New SolidBrush(Color.LightGreen)
+        lightGreenBrush = New SolidBrush(Color.LightGreen)
         greenPen = New Pen(Color.Green)
-        greenB = New SolidBrush(Color.Wheat) 'Box color
+        wheatBrush = New SolidBrush(Color.Wheat) 'Box color
 
         i1 = currentRun - 1
         speciesLables = modSpeciesNames
@@ -594,7 +594,7 @@ Partial Module Graphs
 
                     spotT = bandBottom - ((pTiles(s, 3) - baseMinPercent) / metricRange * ph) 'Top is 95th percentile and bottom is 5th percentile
                     spotB = bandBottom - ((pTiles(s, 1) - baseMinPercent) / metricRange * ph)
-                    gr.FillRectangle(greenB, xMin, spotT, xMax - xMin, spotB - spotT)
+                    gr.FillRectangle(wheatBrush, xMin, spotT, xMax - xMin, spotB - spotT)
                     gr.DrawRectangle(Pens.Brown, xMin, spotT, xMax - xMin, spotB - spotT)
 
                 Next s
@@ -610,7 +610,7 @@ Partial Module Graphs
                     If titles(0).StartsWith("Fpeak") Or titles(0).StartsWith("Constrained") Then
                         ' Constrained and Fpeak runs fill the marker with the Wheat brush. Other
                         ' runs use blue.
-                        gr.FillRectangle(greenB, cX - halfRectSize + position, spotT - halfRectSize + position, rectSize - (position * 2), rectSize - (position * 2))
+                        gr.FillRectangle(wheatBrush, cX - halfRectSize + position, spotT - halfRectSize + position, rectSize - (position * 2), rectSize - (position * 2))
 
                     Else
                         gr.FillRectangle(boxBrush, cX - halfRectSize + position, spotT - halfRectSize + position, rectSize - (position * 2), rectSize - (position * 2))
@@ -712,13 +712,13 @@ Partial Module Graphs
             AxisTitleFont = Nothing
             redB.Dispose()
             redB = Nothing
-            redPen.Dispose()
-            redPen = Nothing
+            bluePen.Dispose()
+            bluePen = Nothing
             boxBrush.Dispose()
             boxBrush = Nothing
             bgBrush.Dispose()
-            greenB.Dispose()
-            wheatB.Dispose()
+            wheatBrush.Dispose()
+            lightGreenBrush.Dispose()
             greenPen.Dispose()
             AxisTextFontUnderline.Dispose()
             Return bm

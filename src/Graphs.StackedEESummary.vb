@@ -27,7 +27,7 @@ Partial Module Graphs
         Dim yPos As Integer
         Dim ptBottom As Point
         Dim pointSize As Short
-        Dim labelHeaderHt As Byte
+        Dim numFactors As Byte
         Dim minPct1 As Single
         Dim maxPct1 As Single
         Dim ptTop1 As Integer
@@ -42,7 +42,7 @@ Partial Module Graphs
         Dim index3 As Short
         Dim labelHeight As Single
         Dim xPosStart As Integer
-        Dim zScoreMult As Single
+        Dim baseValue As Single
         Dim labelHeaderPos As Single
         Dim labelBottom As Single
         Dim factorCount As Integer
@@ -102,11 +102,11 @@ Partial Module Graphs
         ptBottom = New Point
         ' Byte holds the panel count, so numBaseFactors must be 1 to 255. Zero makes the division
         ' below infinite.
-        labelHeaderHt = cfg("numBaseFactors").Value
+        numFactors = cfg("numBaseFactors").Value
         ' Each panel gets its share of the height less 10, and panels are stacked 12 apart. For
         ' example, a usable height of 400 with 4 factors gives panels 90 high, with tops at 33,
         ' 135, 237 and 339.
-        labelHeight = (usableGraphHeight / labelHeaderHt) - 10
+        labelHeight = (usableGraphHeight / numFactors) - 10
         For factor = 0 To cfg("numBaseFactors").Value - 1
             labelHeaderPos = graphTop + (factor * labelHeight) + (factor * 12)
             labelBottom = labelHeaderPos + labelHeight
@@ -320,21 +320,21 @@ Partial Module Graphs
                 End If
                 ' The base value comes from the same species and factor as the box. Run numbers
                 ' are 1-based, hence the -1.
-                zScoreMult = 0
+                baseValue = 0
                 ' The title text decides whether the constrained run or the selected bootstrap
                 ' base run is shown.
                 If graphTitle.Contains("Constrained") Then
-                    zScoreMult = base(constrainedBaseRun - 1).speciesFactors(index, factor)
+                    baseValue = base(constrainedBaseRun - 1).speciesFactors(index, factor)
                 Else
-                    zScoreMult = base(selectedBootBaseRun - 1).speciesFactors(index, factor)
+                    baseValue = base(selectedBootBaseRun - 1).speciesFactors(index, factor)
                 End If
                 If logScale Then
                     ' Uses the same floor as the boxes so the line stays aligned with them on a
                     ' log scale.
-                    If zScoreMult < 0.0001 Then zScoreMult = 0.0001
-                    yPos = labelBottom - ((Math.Log10(zScoreMult) - combMinVal) / scaleFactor * labelHeight)
+                    If baseValue < 0.0001 Then baseValue = 0.0001
+                    yPos = labelBottom - ((Math.Log10(baseValue) - combMinVal) / scaleFactor * labelHeight)
                 Else
-                    yPos = labelBottom - ((zScoreMult - combMinVal) / scaleFactor * labelHeight)
+                    yPos = labelBottom - ((baseValue - combMinVal) / scaleFactor * labelHeight)
                 End If
                 ' The base line spans the whole slot, less 2 px on each side, so neighbouring
                 ' lines do not touch.

@@ -352,9 +352,8 @@ Partial Module Graphs
             ' The tick marks straddle the bottom edge of the last panel at each slot centre.
             thisGraphicsObj.DrawLine(BorderPen, xx, bitmapHeight - halfDotLength, xx, bitmapHeight + halfDotLength)
 
-            Dim sloff As Single = xx
             Dim size As SizeF = thisGraphicsObj.MeasureString("X", fntmedium)
-            Dim x As Single = sloff - (size.Height / 2)
+            Dim x As Single = xx - (size.Height / 2)
             Dim y As Single = bitmapHeight - 16
             thisGraphicsObj.TranslateTransform(x + 10, y + 20)
             thisGraphicsObj.RotateTransform(45)

@@ -23,7 +23,7 @@ Partial Module Graphs
         Dim labelFont As Font
         Dim labelFontUnderline As Font
         Dim titleFont As Font
-        Dim br As Single
+        Dim panelTop As Single
         Dim panelBottom As Single
         Dim bm_left As Single = 50
         Dim bm_right As Single = bmWidth - 25
@@ -91,12 +91,12 @@ Partial Module Graphs
 
             ' Panels are spaced 12 pixels apart but each loses only 10 of its share. For example,
             ' with a panel height of 111.75, factor 2 starts at 33 + 223.5 + 24 = 280.5.
-            br = bm_top + (factor * intervalRatioHeight) + (factor * 12)
-            panelBottom = br + intervalRatioHeight
+            panelTop = bm_top + (factor * intervalRatioHeight) + (factor * 12)
+            panelBottom = panelTop + intervalRatioHeight
 
-            gr.FillRectangle(solidBrushWS, bm_left, br, bm_width, intervalRatioHeight)
+            gr.FillRectangle(solidBrushWS, bm_left, panelTop, bm_width, intervalRatioHeight)
 
-            gr.FillRectangle(solidBrushWS, bm_left, br, bm_width, intervalRatioHeight)
+            gr.FillRectangle(solidBrushWS, bm_left, panelTop, bm_width, intervalRatioHeight)
 
             ' Collect IntervalRatios for this factor
             Dim intervalRatio(numModSpecies - 1) As Single
@@ -141,8 +141,8 @@ Partial Module Graphs
 
             If minValue > yMax Or yMax <= 0 Then
                 containsNoData = True
-                gr.DrawRectangle(Pens.Black, bm_left, br, bm_width, intervalRatioHeight)
-                gr.DrawString("(No Data)", largeLabelFont, Brushes.Black, CInt(bm_left + (bm_width / 2) - (gr.MeasureString("(No Data)", largeLabelFont).Width / 2)), br + 7)
+                gr.DrawRectangle(Pens.Black, bm_left, panelTop, bm_width, intervalRatioHeight)
+                gr.DrawString("(No Data)", largeLabelFont, Brushes.Black, CInt(bm_left + (bm_width / 2) - (gr.MeasureString("(No Data)", largeLabelFont).Width / 2)), panelTop + 7)
                 Continue For
             End If
 
@@ -156,7 +156,7 @@ Partial Module Graphs
 
             Dim yRange As Single = (yMax - minValue)
 
-            gr.DrawRectangle(Pens.Black, bm_left, br, bm_width, intervalRatioHeight)
+            gr.DrawRectangle(Pens.Black, bm_left, panelTop, bm_width, intervalRatioHeight)
 
             Dim numSpaces As Short = CType(xLabels.Length, Short)
             ' count was bumped once per species for each series present. Dividing by the label
@@ -169,15 +169,15 @@ Partial Module Graphs
             ' example, 725 / 20 = 36.25 per slot and 36.25 / 3 gives 12, so the radius is 8.
             Dim radius As Short = CShort(spaceUnit / count) - 4
             If radius > 20 Then radius = 20
-            Dim count2 As Byte = CByte(0)
+            Dim count2 As Byte = 0
             ' Slot x reads element x of each series, so there must be no more labels than
             ' numModSpecies.
             For x As Short = 0 To numSpaces - 1 Step 1
                 x1 = CInt(bm_left + ((x + 1) * spaceUnit) - (spaceUnit / 2))
-                gr.DrawLine(Pens.LightGray, x1 - (spaceUnit / 2), panelBottom, x1 - (spaceUnit / 2), br)
+                gr.DrawLine(Pens.LightGray, x1 - (spaceUnit / 2), panelBottom, x1 - (spaceUnit / 2), panelTop)
                 count2 = 0
                 If Not IsNothing(bs) Then
-                    count2 += CByte(1)
+                    count2 += 1
                     ' position holds the left and right edges of the ellipse, not a point. The
                     ' series sit side by side around x1. With 3 series, radius 8 and x1 100, they
                     ' span 88-96, 96-104 and 104-112.
@@ -208,7 +208,7 @@ Partial Module Graphs
                     End If
                     ' A point whose centre falls outside the panel is skipped rather than clipped.
                     ' This happens, for example, with values above a fixed yMax.
-                    If (((y + x2) / 2) >= br AndAlso (((y + x2) / 2) <= panelBottom)) Then
+                    If (((y + x2) / 2) >= panelTop AndAlso (((y + x2) / 2) <= panelBottom)) Then
                         Dim path As New GraphicsPath
                         path.AddEllipse(position.X, x2, position.Y - position.X, y - x2)
                         Dim pthGrBrush As New PathGradientBrush(path)
@@ -221,7 +221,7 @@ Partial Module Graphs
                     End If
                 End If
                 If Not IsNothing(bsDisp) Then
-                    count2 += CByte(1)
+                    count2 += 1
                     If count = 1 And count2 = 1 Then
                         position.X = CInt(x1 - (radius * 0.5)) : position.Y = CInt(x1 + (radius * 0.5))
                     ElseIf count = 2 And count2 = 1 Then
@@ -243,7 +243,7 @@ Partial Module Graphs
                         y = CInt(panelBottom - ((intervalRatioDisp(x) - minValue) / yRange * intervalRatioHeight) + (radius * 0.5))
                         x2 = CInt(panelBottom - ((intervalRatioDisp(x) - minValue) / yRange * intervalRatioHeight) - (radius * 0.5))
                     End If
-                    If (((y + x2) / 2) >= br AndAlso (((y + x2) / 2) <= panelBottom)) Then
+                    If (((y + x2) / 2) >= panelTop AndAlso (((y + x2) / 2) <= panelBottom)) Then
                         Dim path As New GraphicsPath
                         path.AddEllipse(position.X, x2, position.Y - position.X, y - x2)
                         Dim pthGrBrush As New PathGradientBrush(path)
@@ -256,7 +256,7 @@ Partial Module Graphs
                     End If
                 End If
                 If Not IsNothing(disp) Then
-                    count2 += CByte(1)
+                    count2 += 1
                     If count = 1 And count2 = 1 Then
                         position.X = CInt(x1 - (radius * 0.5)) : position.Y = CInt(x1 + (radius * 0.5))
                     ElseIf count = 2 And count2 = 1 Then
@@ -278,7 +278,7 @@ Partial Module Graphs
                         y = CInt(panelBottom - ((intervalRatioDisp2(x) - minValue) / yRange * intervalRatioHeight) + (radius * 0.5))
                         x2 = CInt(panelBottom - ((intervalRatioDisp2(x) - minValue) / yRange * intervalRatioHeight) - (radius * 0.5))
                     End If
-                    If (((y + x2) / 2) >= br AndAlso (((y + x2) / 2) <= panelBottom)) Then
+                    If (((y + x2) / 2) >= panelTop AndAlso (((y + x2) / 2) <= panelBottom)) Then
                         Dim path As New GraphicsPath
                         path.AddEllipse(position.X, x2, position.Y - position.X, y - x2)
                         Dim pthGrBrush As New PathGradientBrush(path)
@@ -300,9 +300,9 @@ Partial Module Graphs
             End If
             If logScale Then
                 ' The two calls differ only in the log-scale flag.
-                YAxis(gr, CInt(bm_left), CInt(panelBottom), CInt(br), minValue, yMax, Color.Black, yAxisLabel, True, True, False, True, 4, 8, False)
+                YAxis(gr, CInt(bm_left), CInt(panelBottom), CInt(panelTop), minValue, yMax, Color.Black, yAxisLabel, True, True, False, True, 4, 8, False)
             Else
-                YAxis(gr, CInt(bm_left), CInt(panelBottom), CInt(br), minValue, yMax, Color.Black, yAxisLabel, True, True, False, False, 4, 8, False)
+                YAxis(gr, CInt(bm_left), CInt(panelBottom), CInt(panelTop), minValue, yMax, Color.Black, yAxisLabel, True, True, False, False, 4, 8, False)
             End If
 
         Next factor

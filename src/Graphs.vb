@@ -35,11 +35,11 @@ Partial Module Graphs
     Dim defaultColor As Color = Color.DarkSlateGray
     Dim blackPen As Pen = New Pen(Color.Black)
     Dim redPen As New Pen(Color.FromArgb(140, 255, 0, 0))
-    Dim darkOrangePen As New Pen(Color.FromArgb(140, 0, 0, 255))
+    Dim bluePen As New Pen(Color.FromArgb(140, 0, 0, 255))
     redPen.EndCap = Drawing2D.LineCap.ArrowAnchor
-    darkOrangePen.EndCap = Drawing2D.LineCap.ArrowAnchor
+    bluePen.EndCap = Drawing2D.LineCap.ArrowAnchor
     redPen.DashStyle = Drawing2D.DashStyle.Dot
-    darkOrangePen.DashStyle = Drawing2D.DashStyle.Dot
+    bluePen.DashStyle = Drawing2D.DashStyle.Dot
     Dim brush As New SolidBrush(Color.LightSlateGray)
 
     'Define graph Bitmap
@@ -126,11 +126,11 @@ Partial Module Graphs
             If title(0).StartsWith("Constrained Pulling") AndAlso yData(i) > 0 Then g.DrawLine(redPen, xPix, yPix, xPix, yOrigin)
           ElseIf zData(i) = 4 Then '4
             g.FillRectangle(Brushes.Green, xPix - pRad, yPix - pRad, pDiam + 1, pDiam + 1)
-            If title(0).StartsWith("Constrained Pulling") AndAlso xData(i) > 0 Then g.DrawLine(darkOrangePen, xPix, yPix, xOrigin, yPix)
+            If title(0).StartsWith("Constrained Pulling") AndAlso xData(i) > 0 Then g.DrawLine(bluePen, xPix, yPix, xOrigin, yPix)
 
           ElseIf zData(i) = 5 Then
             g.FillRectangle(Brushes.Green, xPix - pRad, yPix - pRad, pDiam, pDiam)
-            If title(0).StartsWith("Constrained Pulling") AndAlso xData(i) > 0 Then g.DrawLine(darkOrangePen, xPix, yPix, xOrigin, yPix)
+            If title(0).StartsWith("Constrained Pulling") AndAlso xData(i) > 0 Then g.DrawLine(bluePen, xPix, yPix, xOrigin, yPix)
             g.DrawRectangle(Pens.Red, xPix - pRad, yPix - pRad, pDiam, pDiam)
             If title(0).StartsWith("Constrained Pulling") AndAlso yData(i) > 0 Then g.DrawLine(redPen, xPix, yPix, xPix, yOrigin)
           End If
@@ -272,7 +272,7 @@ Partial Module Graphs
     brush.Dispose()
     blackPen.Dispose()
     redPen.Dispose()
-    darkOrangePen.Dispose()
+    bluePen.Dispose()
     labfont.Dispose()
     hBrush.Dispose()
     tfont.Dispose()
