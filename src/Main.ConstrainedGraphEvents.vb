@@ -424,7 +424,7 @@ Partial Public Class Main
                 newRow("OriginalValue") = base(CInt(Val(Me.txtSelectedConstrainedBaseRun.Text) - 1)).timeFactors(index, Me.lstGSSPYAxis.SelectedIndex)
                 newRow("TargetValue") = 0
                 newRow("DisplayValue") = "NA"
-                newRow("dQ") = 10
+                newRow("dQ") = defaultDQ
                 constraints.Rows.Add(newRow)
             Else
                 constraints.Rows.Remove(constraintSelects(0))
@@ -463,7 +463,7 @@ Partial Public Class Main
                 newRow("OriginalValue") = base(CInt(Val(Me.txtSelectedConstrainedBaseRun.Text) - 1)).timeFactors(index, Me.lstGSSPXAxis.SelectedIndex)
                 newRow("TargetValue") = 0
                 newRow("DisplayValue") = "NA"
-                newRow("dQ") = 10
+                newRow("dQ") = defaultDQ
                 constraints.Rows.Add(newRow)
             Else
                 constraints.Rows.Remove(constraintSelects(0))

@@ -295,7 +295,7 @@ Partial Public Class Main
             newRow("TargetValue") = 0
             newRow("MinValue") = 0
             newRow("MaxValue") = 0
-            newRow("dQ") = 10
+            newRow("dQ") = defaultDQ
             constraints.Rows.Add(newRow)
         Next
         If onProfile Then UpdateFactorProfileGraph(currentRun, currentFactor) Else UpdateFactorContributionsGraph(currentRun, currentFactor, False, Nothing)
@@ -421,9 +421,9 @@ Partial Public Class Main
     ' One row of dgvExpressions: expression, dQ (10, as for pulls) and whether its terms are
     ' contributions; % dQ is relative to the constrained base run's Q(Robust).
     Private Sub AddExpression(ByVal expression As String, ByVal contribution As Boolean)
-        Dim r As Integer = dgvExpressions.Rows.Add({expression, "10", CStr(contribution), "", ""})
+        Dim r As Integer = dgvExpressions.Rows.Add({expression, CStr(defaultDQ), CStr(contribution), "", ""})
         If haveBaseResults AndAlso selectedConstrainedBaseRun >= 1 AndAlso selectedConstrainedBaseRun <= base.Length Then
-            dgvExpressions.Rows(r).Cells("dgvcPercentdQ").Value = Format(10 / base(selectedConstrainedBaseRun - 1).qRobust * 100, "0.00")
+            dgvExpressions.Rows(r).Cells("dgvcPercentdQ").Value = Format(defaultDQ / base(selectedConstrainedBaseRun - 1).qRobust * 100, "0.00")
         End If
         dgvConstraints_RowsChanged(Me, EventArgs.Empty)
     End Sub

@@ -294,7 +294,7 @@ Partial Public Class Main
         ' square the species input data uncertainty scatterplot
         scMD_CU.SplitterDistance = scMD_CU.Width - scMD_CU.Height
 
-        ' square UIBOXxSA scatterplots
+        ' square the observed/predicted scatterplots
         scBM_BMR_OPSP.SplitterDistance = scBM_BMR_OPSP.Width - scBM_BMR_OPSP.Height
 
         ' square the GControl scatterplots

@@ -166,8 +166,8 @@ Partial Module Module1
                 For Each calc As String In calcList
 
                     Dim Weight As Single = 1.0F
-                    Dim [iF] As Short = CShort(constrainedBaseRun - 1)
-                    Dim iSp As Short = -1
+                    Dim runIndex As Short = CShort(constrainedBaseRun - 1)
+                    Dim factorIndex As Short = -1
                     Dim i As Integer = -1
                     Dim species As String = ""
                     Dim contributors As String() = calc.Split("*")
@@ -200,10 +200,10 @@ Partial Module Module1
                     Dim contrParts As String() = species.Split(New Char() {"[", "|", "]"})
 
                     Dim bFound As Boolean = False
-                    Dim drFactor As DataRow = dtFactorNames.Rows([iF])
+                    Dim drFactor As DataRow = dtFactorNames.Rows(runIndex)
 
-                    For iSp = 0 To cfg("numBaseFactors").Value - 1
-                        If contrParts(1) = drFactor(iSp) Then
+                    For factorIndex = 0 To cfg("numBaseFactors").Value - 1
+                        If contrParts(1) = drFactor(factorIndex) Then
                             bFound = True
                             Exit For
                         End If
@@ -217,10 +217,10 @@ Partial Module Module1
 
                     ' sumTf is the weighted sum of the current base values, e.g. 2*3.0 - 1*1.5 =
                     ' 4.5.
-                    sumTf += base([iF]).timeFactors(i, iSp) * Weight
+                    sumTf += base(runIndex).timeFactors(i, factorIndex) * Weight
 
                     ' Each term is written as one-based time index, factor index, weight.
-                    newCalcList += i + 1 & "  " & iSp + 1 & "  " & Weight.ToString & "  "
+                    newCalcList += i + 1 & "  " & factorIndex + 1 & "  " & Weight.ToString & "  "
 
                     cCount += 1
                 Next
@@ -262,8 +262,8 @@ Partial Module Module1
                 For Each calc As String In calcList
 
                     Dim Weight As Single = 1.0F
-                    Dim [iF] As Short = CShort(constrainedBaseRun - 1)
-                    Dim iSp As Short = -1
+                    Dim runIndex As Short = CShort(constrainedBaseRun - 1)
+                    Dim factorIndex As Short = -1
                     Dim i As Integer = -1
                     Dim species As String = ""
                     Dim contributors As String() = calc.Split("*")
@@ -290,18 +290,18 @@ Partial Module Module1
                     Dim contrParts As String() = species.Split(New Char() {"[", "|", "]"})
 
                     Dim bFound As Boolean = False
-                    Dim drFactor As DataRow = dtFactorNames.Rows([iF])
+                    Dim drFactor As DataRow = dtFactorNames.Rows(runIndex)
 
-                    For iSp = 0 To cfg("numBaseFactors").Value - 1
-                        If contrParts(1) = drFactor(iSp) Then
+                    For factorIndex = 0 To cfg("numBaseFactors").Value - 1
+                        If contrParts(1) = drFactor(factorIndex) Then
                             bFound = True
                             Exit For
                         End If
                     Next
 
-                    ' The loop only runs to the end when no name matched, leaving iSp equal to the
+                    ' The loop only runs to the end when no name matched, leaving factorIndex equal to the
                     ' factor count.
-                    If iSp = cfg("numBaseFactors").Value Then
+                    If factorIndex = cfg("numBaseFactors").Value Then
                         MsgBox("Factor not found.  Please insure that all factors belong to this run.")
                         streamMoreParams.Close()
                         Exit Function
@@ -319,11 +319,11 @@ Partial Module Module1
                         Exit Function
                     End If
 
-                    sumTf += base([iF]).speciesFactors(i, iSp) * Weight
+                    sumTf += base(runIndex).speciesFactors(i, factorIndex) * Weight
 
                     ' Profile terms are written as factor index, then species index, the reverse
                     ' of the order used for contribution terms.
-                    newCalcList += iSp + 1 & "  " & i + 1 & "  " & Weight.ToString & "  "
+                    newCalcList += factorIndex + 1 & "  " & i + 1 & "  " & Weight.ToString & "  "
 
                     cCount += 1
                 Next

@@ -384,7 +384,7 @@ Partial Module Module1
 
         'observed predicted graph for the current species
         Dim data() As String
-        Dim oString, pString As String, a(), b(), type() As Single
+        Dim oString, pString As String, observed(), predicted(), type() As Single
         Dim [oN], oX, pN, PX, xInt, yInt As Double
         Dim k, sp As Integer
 
@@ -397,8 +397,8 @@ Partial Module Module1
 
         data = {modSpeciesNames(j), IIf(currentRunConverged, "", "Non-Convergent Run")}
 
-        ReDim a(numModeledTimes - 1)
-        ReDim b(numModeledTimes - 1)
+        ReDim observed(numModeledTimes - 1)
+        ReDim predicted(numModeledTimes - 1)
         ReDim type(numModeledTimes - 1)
         ' The axes start at zero unless some value is negative. The top is padded by 2%, so 50
         ' becomes 51.
@@ -410,7 +410,7 @@ Partial Module Module1
         yInt = 0
         ' currentGraphData holds one entry per sample, pairing each plotted point with its date
         ' and sample ID.
-        ReDim currentGraphData(a.Length - 1)
+        ReDim currentGraphData(observed.Length - 1)
 
         ' A maximum at or below zero leaves no usable positive range, so the plot is cleared.
         If oX <= 0 Or PX <= 0 Then
@@ -421,8 +421,8 @@ Partial Module Module1
         sp = LookupSpeciesName(modSpeciesNames(j))
         'want to build a conc, predicted, type, string for the graph.
         For k = 0 To numModeledTimes - 1
-            a(k) = modCon(k, j)
-            b(k) = base(i - 1).predicted(k, j)
+            observed(k) = modCon(k, j)
+            predicted(k) = base(i - 1).predicted(k, j)
             If species(sp).category = 0 Then
                 type(k) = 0
             ElseIf species(sp).category = 1 Then
@@ -430,8 +430,8 @@ Partial Module Module1
             End If
             currentGraphData(k).xSpecies = j
             currentGraphData(k).ySpecies = j
-            currentGraphData(k).xValue = a(k)
-            currentGraphData(k).yValue = b(k)
+            currentGraphData(k).xValue = observed(k)
+            currentGraphData(k).yValue = predicted(k)
             currentGraphData(k).dateTime = modTimes(k)
             currentGraphData(k).sampleID = modSampleID(k)
         Next
@@ -467,13 +467,13 @@ Partial Module Module1
 
         ' When saving, the image goes back through bm and the picture box is left untouched.
         If saveGraph Then
-            bm = DrawScatterPlotGraph(data, oString, a, CSng([oN]), CSng(oX), pString, b, CSng(pN), CSng(PX), _
+            bm = DrawScatterPlotGraph(data, oString, observed, CSng([oN]), CSng(oX), pString, predicted, CSng(pN), CSng(PX), _
                                                        "sLabel", type, xInt, yInt, _
                                                        Main.pbxOPScatterPlot.Width, _
                                                        Main.pbxOPScatterPlot.Height, True, _
                                                        CSng(base(i - 1).slope(j)), CSng(base(i - 1).intercept(j)))
         Else
-            Main.pbxOPScatterPlot.Image = DrawScatterPlotGraph(data, oString, a, CSng([oN]), CSng(oX), pString, b, CSng(pN), CSng(PX), _
+            Main.pbxOPScatterPlot.Image = DrawScatterPlotGraph(data, oString, observed, CSng([oN]), CSng(oX), pString, predicted, CSng(pN), CSng(PX), _
                                                        "sLabel", type, xInt, yInt, _
                                                        Main.pbxOPScatterPlot.Width, _
                                                        Main.pbxOPScatterPlot.Height, True, _

@@ -16,10 +16,10 @@ Partial Module Module1
         Dim t As Integer
         Dim xa As Extreme.Statistics.NumericalVariable
         Dim ya As Extreme.Statistics.NumericalVariable
-        Dim dom As Extreme.Statistics.SimpleRegressionModel
+        Dim regressionModel As Extreme.Statistics.SimpleRegressionModel
         Dim regLine As Extreme.Mathematics.Curves.Line
-        Dim yi As Extreme.Statistics.Parameter
-        Dim c As Extreme.Statistics.Parameter
+        Dim slope As Extreme.Statistics.Parameter
+        Dim intercept As Extreme.Statistics.Parameter
         Dim names() As String
 
         Dim xSpeciesIndex As Integer
@@ -121,9 +121,9 @@ Partial Module Module1
         ya = New Extreme.Statistics.NumericalVariable("y", yu)
         ' The dependent variable comes first. The equation text below treats Parameters(1) as the
         ' slope and Parameters(0) as the intercept.
-        dom = New Extreme.Statistics.SimpleRegressionModel(ya, xa)
+        regressionModel = New Extreme.Statistics.SimpleRegressionModel(ya, xa)
         Try
-            dom.Compute()
+            regressionModel.Compute()
         Catch ex As Exception
             MessageBox.Show("Insufficient data to calculate regression.")
             My.Forms.Main.pgbRuns.Value = 0
@@ -134,12 +134,12 @@ Partial Module Module1
             Exit Sub
         End Try
 
-        regLine = dom.GetRegressionLine()
-        yi = dom.Parameters(1)
-        c = dom.Parameters(0)
+        regLine = regressionModel.GetRegressionLine()
+        slope = regressionModel.Parameters(1)
+        intercept = regressionModel.Parameters(0)
         ' F5 gives five decimals, e.g. slope 0.123456 and intercept 1.5 show as "y = 0.12346x +
         ' 1.50000".
-        currentRegressionLine = "y = " & String.Format("{0:F5}", yi.Value) & "x + " & String.Format("{0:F5}", c.Value)
+        currentRegressionLine = "y = " & String.Format("{0:F5}", slope.Value) & "x + " & String.Format("{0:F5}", intercept.Value)
         ' Status labels 1 to 3 are blanked so only the equation in label 4 shows; labels 5 and 6
         ' are hidden.
         My.Forms.Main.tssl1.ForeColor = Color.Black
@@ -170,10 +170,10 @@ Partial Module Module1
         If saveGraph = True Then
             ' Slope and intercept are narrowed to Single for drawing the line; the error bars are
             ' all zero.
-            bm = Graphs.DrawScatterPlotGraph(names, xStr, xar, xMin, xMax, yStr, yar, yMin, yMax, "z", yErr, errMin, errMax, My.Forms.Main.pbxCScatterPlot.Width, My.Forms.Main.pbxCScatterPlot.Height, True, CSng(yi.Value), CSng(c.Value), Nothing, Nothing, Nothing)
+            bm = Graphs.DrawScatterPlotGraph(names, xStr, xar, xMin, xMax, yStr, yar, yMin, yMax, "z", yErr, errMin, errMax, My.Forms.Main.pbxCScatterPlot.Width, My.Forms.Main.pbxCScatterPlot.Height, True, CSng(slope.Value), CSng(intercept.Value), Nothing, Nothing, Nothing)
 
         Else
-            My.Forms.Main.pbxCScatterPlot.Image = Graphs.DrawScatterPlotGraph(names, xStr, xar, xMin, xMax, yStr, yar, yMin, yMax, "z", yErr, errMin, errMax, My.Forms.Main.pbxCScatterPlot.Width, My.Forms.Main.pbxCScatterPlot.Height, True, CSng(yi.Value), CSng(c.Value), Nothing, Nothing, Nothing)
+            My.Forms.Main.pbxCScatterPlot.Image = Graphs.DrawScatterPlotGraph(names, xStr, xar, xMin, xMax, yStr, yar, yMin, yMax, "z", yErr, errMin, errMax, My.Forms.Main.pbxCScatterPlot.Width, My.Forms.Main.pbxCScatterPlot.Height, True, CSng(slope.Value), CSng(intercept.Value), Nothing, Nothing, Nothing)
             ' pointBox is only reset when drawing on screen, not when saving.
             pointBox = False
         End If

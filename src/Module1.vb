@@ -309,7 +309,7 @@ Partial Module Module1
 
         Dim M, N, lag, X, V, A As Integer
         Dim e, G, D As Double
-        Dim rhoD(), numeratorArg(), denomArg(), gTilD(), gTilD2(), Xdata(), magicLim() As Double
+        Dim rhoD(), numeratorArg(), denomArg(), gTilD(), gTilD2(), Xdata(), columnMeans() As Double
         Dim rhoComp(,) As Double
         Dim QVals(), kVals() As Integer
 
@@ -320,7 +320,7 @@ Partial Module Module1
         ReDim rhoD(M - 1)
         ReDim rhoComp(M - 1, N - 1)
         ReDim Xdata(M - 1)
-        ReDim magicLim(N - 1)
+        ReDim columnMeans(N - 1)
         ReDim numeratorArg(M - 1)
         ReDim denomArg(N - 1)
 
@@ -340,13 +340,13 @@ Partial Module Module1
                 rhoComp(t, u) = gTilD2(t)
             Next t
             'determine average for each site
-            magicLim(u) = Stats.Mean(gTilD)
+            columnMeans(u) = Stats.Mean(gTilD)
             denomArg(u) = Stats.Mean(gTilD2)
         Next u
 
 
         For lag = 0 To M - 1
-            rhoD(lag) = FindCorrels(concData, magicLim, lag, M, N)
+            rhoD(lag) = FindCorrels(concData, columnMeans, lag, M, N)
             numeratorArg(lag) = FindCorrels(rhoComp, denomArg, lag, M, N)
 
             If lag >= 4 Then
