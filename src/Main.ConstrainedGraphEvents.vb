@@ -129,7 +129,7 @@ Partial Public Class Main
             ' number, with halves going to the even number. For example, 150 kept of 200 gives 100
             ' - 75 = 25, which shows in red, and 151 of 200 gives 100 - 75.5 = 24.5, which rounds
             ' to 24 and shows in black.
-            Dim pctSamplesExcluded As Integer = 100.0 - CDbl(numModTimes) / CDbl(allTimes.Length) * 100.0
+            Dim pctSamplesExcluded As Integer = 100.0 - numModTimes / allTimes.Length * 100.0
             If pctSamplesExcluded >= 25 Then
                 Me.tssl4.ForeColor = Color.Red
             Else

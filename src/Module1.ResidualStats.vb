@@ -61,7 +61,7 @@ Partial Module Module1
             histData(j, 0) = b.LowerBound
             histData(j, 1) = b.UpperBound
             histData(j, 2) = _
-                CDbl(b.Value / hist.TotalValue) * 100
+                (b.Value / hist.TotalValue) * 100
             If histData(j, 2) > maxPct Then maxPct = histData(j, 2)
             j += 1
         Next

@@ -393,7 +393,7 @@ Partial Module Module1
         D = 0
         For k = 0 To 2 * A
             G = G + Lam((QVals(k)) / A) * rhoD(kVals(k))
-            D = D + Lam((QVals(k)) / A) * CDbl(Math.Abs((QVals(k))) * rhoD(kVals(k)))
+            D = D + Lam((QVals(k)) / A) * (Math.Abs((QVals(k))) * rhoD(kVals(k)))
         Next
 
         ' The block length is ceil((D/G)^(2/3) * M^(1/3)). For example, D/G = 2 and M = 125 give
