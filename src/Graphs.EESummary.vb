@@ -115,7 +115,6 @@ Partial Module Graphs
             whiteSmoke.Dispose()
 
             DrawEESummaryGraph = grBmp
-            g.Dispose()
         Else
             g.SmoothingMode = SmoothingMode.Default
             Dim fntXAxis As New Font("Arial", 10.0, GraphicsUnit.Pixel)
@@ -384,7 +383,6 @@ Partial Module Graphs
             fntTitle.Dispose()
             whiteSmoke.Dispose()
             DrawEESummaryGraph = grBmp
-            g.Dispose()
         End If
         Finally
             g.Dispose()

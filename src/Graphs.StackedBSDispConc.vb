@@ -78,16 +78,8 @@ Partial Module Graphs
         'legend text
         legendStrings = New String() {title0}
 
-        maxValue = 99999
-        minValue = -99999
         minValueSum = 0
         maxValueSum = 100 'set at the beginning in case all values are missing.
-
-        If minValue < 0.00005 Then minValue = 0.00005
-
-        'determine logs of maxValue and minValue
-        minValue = Log10(minValue)
-        maxValue = Log10(maxValue)
 
         For base1col = 0 To cfg("numBaseFactors").Value - 1   ' determines the number of boxes
 

@@ -109,15 +109,8 @@ Partial Module Graphs
 
         titleNames = New String() {title0}
 
-        yMax = 99999
-        yMin = -99999
         yMinP = 0
         yMaxP = 100
-        If yMin < 0.00005 Then
-            yMin = 0.00005
-        End If
-        yMin = System.Math.Log10(yMin)
-        yMax = System.Math.Log10(yMax)
 
         rectInset = 0
         For groupNum As Integer = 0 To CInt(cfg("numBaseFactors").Value - 1)

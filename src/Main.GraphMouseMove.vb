@@ -82,10 +82,8 @@ Partial Public Class Main
         '----------------------------------------------
         If IsNothing(currentGraphData) = True Then Exit Sub
 
-        ' Static values persist between calls of this handler only. lastpointVerts holds the
-        ' screen position of the box this plot last drew.
+        ' Static values persist between calls of this handler only.
         Static currentIndex As Integer = -1
-        Static lastpointVerts As Point
         Dim j As Integer
         Dim currentDistance As Double = 0
         ' Starts larger than any on-screen distance, so the first eligible point always becomes
@@ -141,7 +139,6 @@ Partial Public Class Main
 
         'Save the current point location:
         '--------------------------------
-        lastpointVerts = pt
         pointBoxScreenVerts = pt
         ' Tells the next hover on any plot that a box is on screen and must be erased first.
         pointBox = True
@@ -240,7 +237,6 @@ Partial Public Class Main
         If IsNothing(currentGraphData) = True Then Exit Sub
 
         Static currentIndex As Integer = -1
-        Static lastopVerts As Point
         Dim j As Integer
         Dim currentDistance As Double = 0
         Dim closestDistance As Double = 999999
@@ -286,7 +282,6 @@ Partial Public Class Main
 
         'Save the current point location:
         '--------------------------------
-        lastopVerts = pt
         pointBoxScreenVerts = pt
         pointBox = True
 
@@ -526,7 +521,6 @@ Partial Public Class Main
 #Region " Sub pbxGSScatterPlot_MouseMove "
     Private Sub pbxGSScatterPlot_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxGSScatterPlot.MouseMove
 
-        Static lastgsVerts As Point
         Dim j As Integer
         Dim rect As Rectangle
 
@@ -605,7 +599,6 @@ Partial Public Class Main
 
         'Save the current point location:
         '--------------------------------
-        lastgsVerts = pt
         pointBoxScreenVerts = pt
         pointBox = True
 

@@ -21,6 +21,16 @@ Public Class DataFilesTests
         f.btnLoadUnc.PerformClick()
     End Sub
 
+    ''' <summary>Shows the first species on the concentration time series and clicks its point at index, as the user does.</summary>
+    Private Shared Function ClickTimeSeriesPoint(f As DORRINIX.Main, index As Integer) As structCurrentGraph
+        f.tcInputData.SelectedTab = f.tpgConcentrationTimeSeries
+        f.clbSpecies.SetItemChecked(0, True)
+        f.tpgConcentrationTimeSeries.Refresh()
+        Dim point = currentGraphData(index)
+        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.pbxCTimeSeries, {New MouseEventArgs(MouseButtons.Left, 1, CInt(point.x), CInt(point.y), 0)})
+        Return point
+    End Function
+
     <Fact>
     Public Sub LoadButtonsFillSpeciesGridAndLists()
         OnUI(Sub()
@@ -175,11 +185,7 @@ Public Class DataFilesTests
                  ' excluded when SiteB comes back.
                  f.SelectedSiteListBox.SetItemChecked(1, False)
                  f.SelectedSiteListBox.SelectedIndex = 0
-                 f.tcInputData.SelectedTab = f.tpgConcentrationTimeSeries
-                 f.clbSpecies.SetItemChecked(0, True)
-                 f.tpgConcentrationTimeSeries.Refresh()
-                 Dim point = currentGraphData(1)
-                 GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.pbxCTimeSeries, {New MouseEventArgs(MouseButtons.Left, 1, CInt(point.x), CInt(point.y), 0)})
+                 ClickTimeSeriesPoint(f, 1)
                  Click(f.btnRemoveSamples)
                  f.clbSpecies.SetItemChecked(0, False)
                  f.tcInputData.SelectedTab = f.tpgDataFiles
@@ -201,11 +207,7 @@ Public Class DataFilesTests
         OnUI(Sub()
                  Dim f = MainForm
                  LoadFiles(f, "csv")
-                 f.tcInputData.SelectedTab = f.tpgConcentrationTimeSeries
-                 f.clbSpecies.SetItemChecked(0, True)
-                 f.tpgConcentrationTimeSeries.Refresh()
-                 Dim point = currentGraphData(2)
-                 GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.pbxCTimeSeries, {New MouseEventArgs(MouseButtons.Left, 1, CInt(point.x), CInt(point.y), 0)})
+                 Dim point = ClickTimeSeriesPoint(f, 2)
                  Dim modeled = Function() Enumerable.Range(0, modSample.Length).Count(Function(i) modSample(i) AndAlso Not mvSample(i))
                  Assert.Equal(5, modeled())
 
