@@ -35,7 +35,7 @@ Partial Public Class Main
                 If Not IsNothing(image) Then
                     fileName = ""
                     fileName = cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & "OPScatterPlot_" & modSpeciesNames(numFactors) & SaveExtension(sender)
-                    imageFile = System.IO.File.Open(fileName, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+                    imageFile = System.IO.File.Open(fileName, System.IO.FileMode.Create, System.IO.FileAccess.Write)
                     image.Save(imageFile, SaveFormat(sender))
                     imageFile.Close()
                 End If
@@ -57,7 +57,7 @@ Partial Public Class Main
                 If Not IsNothing(image) Then
                     fileName = ""
                     fileName = cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & "OPTimeSeries_" & modSpeciesNames(numSpecies) & SaveExtension(sender)
-                    imageFile = System.IO.File.Open(fileName, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+                    imageFile = System.IO.File.Open(fileName, System.IO.FileMode.Create, System.IO.FileAccess.Write)
                     image.Save(imageFile, SaveFormat(sender))
                     imageFile.Close()
                 End If
@@ -99,7 +99,7 @@ Partial Public Class Main
                 End If
                 Me.Cursor = Cursors.WaitCursor
 
-                imageFile = System.IO.File.Open(imageFileName, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+                imageFile = System.IO.File.Open(imageFileName, System.IO.FileMode.Create, System.IO.FileAccess.Write)
                 image.Save(imageFile, SaveFormat(sender))
                 imageFile.Close()
 
@@ -192,7 +192,7 @@ Partial Public Class Main
                                 fileName = cfg.Item("outFolder").Value & "\" & cfg.Item("outFileQual").Value & "_" & lastRightClick & "U" & SaveExtension(sender)
                             End If
                             Dim imageFile As System.IO.Stream
-                            imageFile = System.IO.File.Open(fileName, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+                            imageFile = System.IO.File.Open(fileName, System.IO.FileMode.Create, System.IO.FileAccess.Write)
                             image.Save(imageFile, SaveFormat(sender))
                             imageFile.Close()
                         End If
@@ -214,7 +214,7 @@ Partial Public Class Main
 
                     pbx = cmsGraph.SourceControl
                     image = pbx.Image
-                    imageFile = System.IO.File.Open(imageFileName, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+                    imageFile = System.IO.File.Open(imageFileName, System.IO.FileMode.Create, System.IO.FileAccess.Write)
                     image.Save(imageFile, SaveFormat(sender))
                     imageFile.Close()
                 End If

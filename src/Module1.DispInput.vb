@@ -419,7 +419,7 @@ Partial Module Module1
 
                 ReDim arrBsData(0 To numBootCases - 2)
                 For j = 1 To numBootCases - 1
-                    arrBsData(j - 1) = bsDisp(j).fifthPercentilePercent(i, k)
+                    arrBsData(j - 1) = bsDisp(j).fifthPercentile(i, k)
                 Next
                 Dim twfBsData As Extreme.Statistics.NumericalVariable
                 twfBsData = New Extreme.Statistics.NumericalVariable(arrBsData)
@@ -427,7 +427,7 @@ Partial Module Module1
 
                 ReDim arrBsData(0 To numBootCases - 2)
                 For j = 1 To numBootCases - 1
-                    arrBsData(j - 1) = bsDisp(j).fifthPercentilePercent(i, k)
+                    arrBsData(j - 1) = bsDisp(j).ninetyfifthPercentile(i, k)
                 Next
                 Dim svnBsData As Extreme.Statistics.NumericalVariable
                 svnBsData = New Extreme.Statistics.NumericalVariable(arrBsData)

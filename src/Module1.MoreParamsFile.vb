@@ -162,6 +162,7 @@ Partial Module Module1
 
                 Dim newCalcList As String = ""
                 sumTf = 0.0F
+                sumTv = 0.0F
 
                 For Each calc As String In calcList
 
@@ -258,6 +259,7 @@ Partial Module Module1
 
                 Dim newCalcList As String = ""
                 sumTf = 0.0F
+                sumTv = 0.0F
 
                 For Each calc As String In calcList
 
@@ -391,7 +393,7 @@ Partial Module Module1
 
             For Each drV As DataRowView In dvMoreparams
 
-                If IsDBNull(drV("SpeciesIndex")) AndAlso drV("Type").ToString.StartsWith("Set") Then
+                If IsDBNull(drV("SpeciesIndex")) AndAlso Not drV("Type").ToString.StartsWith("Pull") Then
 
                     JTyp = 0
 
@@ -409,10 +411,10 @@ Partial Module Module1
                     ' earlier one.
                     LimNlow(IF1, IB) = JTyp '/* code for change G pull */
 
-                    If JTyp = -1 Then 'define limits
+                    If JTyp = -1 AndAlso drV("DisplayValue").ToString.Contains("/") Then 'define limits
 
                         ' DisplayValue holds "low/high", so "0.5/2" gives a low of 0.5 and a high
-                        ' of 2.
+                        ' of 2; without "/" (still "NA") both limits stay 0.
                         Dim lims As String = drV("DisplayValue").ToString.Trim
                         limLowValue(IF1, IB) = CSng(lims.Substring(0, lims.IndexOf("/")))
                         limHighValue(IF1, IB) = CSng(lims.Substring(lims.IndexOf("/") + 1))

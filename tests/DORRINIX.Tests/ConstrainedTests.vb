@@ -67,6 +67,50 @@ Public Class ConstrainedTests
     End Sub
 
     ''' <summary>
+    ''' Three samples of factor 1 toggled on the contributions graph are edited to "Pull to Value" 3,
+    ''' "Define Limits" 0.5/2 and "Define Limits" with its value left "NA", and a ratio expression
+    ''' follows: moreparams.txt gives the limits in the AA matrices (0/0 for "NA") and the expression
+    ''' line its own target 0, not the pull's.
+    ''' </summary>
+    <Fact>
+    Public Sub TimeLimitsAndPullTargetReachOnlyTheirOwnLines()
+        OnUI(Sub()
+                 Dim f = MainForm
+                 If Not haveBaseResults Then RunBaseRuns(3, "constrained")
+                 constraints.Clear()
+                 f.dgvExpressions.Rows.Clear()
+                 Click(f.btnAddConstraints)
+                 currentFactor = 1
+                 selectedSampleIndex.Clear()
+                 selectedSampleIndex.AddRange({2, 5, 7})
+                 RightClick(f.pbxFactorContributions)
+                 f.tsmiEnableConstraint.PerformClick()
+                 f.cmsGraph.Close()
+                 constraints.Rows(0)("Type") = "Pull to Value"
+                 constraints.Rows(0)("DisplayValue") = "3"
+                 constraints.Rows(1)("Type") = "Define Limits"
+                 constraints.Rows(1)("DisplayValue") = "0.5/2"
+                 constraints.Rows(2)("Type") = "Define Limits"
+                 ShowConstraintsTab(f)
+                 f.optRatio.Checked = True
+                 f.lstRatioFactor.SelectedIndex = 0
+                 f.lstRatioSpecies1.SelectedIndex = 0
+                 f.lstRatioSpecies2.SelectedIndex = 1
+                 Click(f.btnRatioAddExpression)
+
+                 Click(f.btnStartConstrainedRuns)
+
+                 Dim lines As String() = File.ReadAllLines(Path.Combine(Application.StartupPath, "moreparams.txt"))
+                 Dim tokens = Function(n As Integer) lines(n).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
+                 Assert.Equal({"-22", "3"}, {tokens(2)(0), tokens(2)(2)})
+                 Assert.Equal("0", tokens(3)(2))
+                 Dim aa As Integer = Array.IndexOf(lines, "/AA fkey")
+                 Assert.Equal({"-1", "0.5", "2"}, {tokens(aa + 1)(5), tokens(aa + 5)(5), tokens(aa + 9)(5)})
+                 Assert.Equal({"-1", "0", "0"}, {tokens(aa + 1)(7), tokens(aa + 5)(7), tokens(aa + 9)(7)})
+             End Sub)
+    End Sub
+
+    ''' <summary>
     ''' A number of constrained bootstrap runs that is not a number is refused with the program's
     ''' message before anything starts, and the bootstrap group stays enabled.
     ''' </summary>

@@ -33,6 +33,13 @@ Public Class ErrorEstimationTests
                  Click(f.btnStartBaseBSDISPRuns)
                  Assert.True(haveBaseBSDISPResults)
                  Assert.False(neverMind)
+                 ' The quartiles lie between the 5th and 95th percentiles of the same displacements.
+                 For s As Integer = 0 To numModSpecies - 1
+                     For k As Integer = 0 To 2
+                         Assert.InRange(bsDisp(0).twentyfifthPercentile(s, k), bsDisp(0).fifthPercentile(s, k), bsDisp(0).seventyfifthPercentile(s, k))
+                         Assert.InRange(bsDisp(0).seventyfifthPercentile(s, k), bsDisp(0).twentyfifthPercentile(s, k), bsDisp(0).ninetyfifthPercentile(s, k))
+                     Next
+                 Next
                  Dim summary As String = File.ReadAllText(Path.Combine(outFolder, "ee_BaseErrorEstimationSummary.txt"))
                  Assert.Contains("BS-DISP Diagnostics", summary)
                  Assert.Contains("DISP Diagnostics", summary)
