@@ -15,13 +15,7 @@ Public Class ConstrainedTests
                  If Not haveBaseResults Then RunBaseRuns(3, "constrained")
                  constraints.Clear()
                  f.dgvExpressions.Rows.Clear()
-                 Click(f.btnAddConstraints)
-                 currentFactor = 1
-                 selectedSpeciesIndex.Clear()
-                 selectedSpeciesIndex.Add(CShort(1))
-                 RightClick(f.pbxSpeciesProfile)
-                 f.tsmiEnableConstraint.PerformClick()
-                 f.cmsGraph.Close()
+                 ToggleConstraints(f, f.pbxSpeciesProfile, selectedSpeciesIndex, CShort(1))
                  Assert.Equal(1, f.dgvConstraints.Rows.Count)
 
                  ShowConstraintsTab(f)
@@ -47,14 +41,9 @@ Public Class ConstrainedTests
                  If Not haveBaseResults Then RunBaseRuns(3, "constrained")
                  constraints.Clear()
                  f.dgvExpressions.Rows.Clear()
-                 ShowConstraintsTab(f)
-                 f.optRatio.Checked = True
-                 f.lstRatioFactor.SelectedIndex = 0
-                 f.lstRatioSpecies1.SelectedIndex = 0
-                 f.lstRatioSpecies2.SelectedIndex = 1
                  f.txtRatioValue.Text = "2"
+                 AddRatioExpression(f)
                  Dim factorName As String = f.lstRatioFactor.Text
-                 Click(f.btnRatioAddExpression)
                  StoreExpressions()
                  GetExpressions()
 
@@ -79,24 +68,13 @@ Public Class ConstrainedTests
                  If Not haveBaseResults Then RunBaseRuns(3, "constrained")
                  constraints.Clear()
                  f.dgvExpressions.Rows.Clear()
-                 Click(f.btnAddConstraints)
-                 currentFactor = 1
-                 selectedSampleIndex.Clear()
-                 selectedSampleIndex.AddRange({2, 5, 7})
-                 RightClick(f.pbxFactorContributions)
-                 f.tsmiEnableConstraint.PerformClick()
-                 f.cmsGraph.Close()
+                 ToggleConstraints(f, f.pbxFactorContributions, selectedSampleIndex, 2, 5, 7)
                  constraints.Rows(0)("Type") = "Pull to Value"
                  constraints.Rows(0)("DisplayValue") = "3"
                  constraints.Rows(1)("Type") = "Define Limits"
                  constraints.Rows(1)("DisplayValue") = "0.5/2"
                  constraints.Rows(2)("Type") = "Define Limits"
-                 ShowConstraintsTab(f)
-                 f.optRatio.Checked = True
-                 f.lstRatioFactor.SelectedIndex = 0
-                 f.lstRatioSpecies1.SelectedIndex = 0
-                 f.lstRatioSpecies2.SelectedIndex = 1
-                 Click(f.btnRatioAddExpression)
+                 AddRatioExpression(f)
 
                  Click(f.btnStartConstrainedRuns)
 
@@ -139,6 +117,28 @@ Public Class ConstrainedTests
         Dim wndProc = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Dim pt As Drawing.Point = c.PointToScreen(New Drawing.Point(10, 10))
         wndProc.Invoke(c, {Message.Create(c.Handle, &H7B, c.Handle, New IntPtr(pt.X Or (pt.Y << 16)))})
+    End Sub
+
+    ' "Toggle Constraints" on factor 1 of the constrained base run for the given points of a graph.
+    Private Shared Sub ToggleConstraints(f As DORRINIX.Main, graph As PictureBox, selected As ArrayList, ParamArray points() As Object)
+        Click(f.btnAddConstraints)
+        currentFactor = 1
+        selected.Clear()
+        selected.AddRange(points)
+        RightClick(graph)
+        f.tsmiEnableConstraint.PerformClick()
+        f.cmsGraph.Close()
+    End Sub
+
+    ' The expression builder's ratio of the first two species in the first factor, at the value in
+    ' its box.
+    Private Sub AddRatioExpression(f As DORRINIX.Main)
+        ShowConstraintsTab(f)
+        f.optRatio.Checked = True
+        f.lstRatioFactor.SelectedIndex = 0
+        f.lstRatioSpecies1.SelectedIndex = 0
+        f.lstRatioSpecies2.SelectedIndex = 1
+        Click(f.btnRatioAddExpression)
     End Sub
 
     ' Buttons click only while their tab page is shown.
